@@ -11,5 +11,5 @@ Public Interface IPluginControl
 End Interface
 
 Public Interface IPluginConfigData
-    ReadOnly Property ControlList As List(Of PluginControl)
+    ReadOnly Property ControlList As List(Of IPluginControl)
 End Interface

@@ -1132,4 +1132,479 @@ Partial Public Module OblanorInterface
 
 #End Region
 
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 32 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbGetNextTool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbGetNextTool_32(ByVal nFamily As Integer, ByRef pszName As IntPtr, ByRef nType As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbGetToolFromUUID", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbGetToolFromUUID_32(ByVal sTuuid As String, ByRef pszName As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbSetCurrTool", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbSetCurrTool_32(ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbSaveCurrTool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbSaveCurrTool_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbIsCurrToolModified", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbIsCurrToolModified_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbSetCurrToolParamBool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbSetCurrToolParamBool_32(ByVal nType As Integer, ByVal bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbSetCurrToolParamInt", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbSetCurrToolParamInt_32(ByVal nType As Integer, ByVal nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbSetCurrToolParamDouble", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbSetCurrToolParamDouble_32(ByVal nType As Integer, ByVal dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbSetCurrToolParamString", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbSetCurrToolParamString_32(ByVal nType As Integer, ByVal sVal As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbSetCurrToolValInNotesBool", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbSetCurrToolValInNotesBool_32(ByVal nType As Integer, ByVal sKey As String, ByVal bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbSetCurrToolValInNotesInt", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbSetCurrToolValInNotesInt_32(ByVal nType As Integer, ByVal sKey As String, ByVal nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbSetCurrToolValInNotesDouble", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbSetCurrToolValInNotesDouble_32(ByVal nType As Integer, ByVal sKey As String, ByVal dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbSetCurrToolValInNotesString", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbSetCurrToolValInNotesString_32(ByVal nType As Integer, ByVal sKey As String, ByVal sVal As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbRemoveCurrToolValInNotes", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbRemoveCurrToolValInNotes_32(ByVal nType As Integer, ByVal sKey As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbGetCurrToolParamBool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbGetCurrToolParamBool_32(ByVal nType As Integer, ByRef bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbGetCurrToolParamInt", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbGetCurrToolParamInt_32(ByVal nType As Integer, ByRef nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbGetCurrToolParamDouble", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbGetCurrToolParamDouble_32(ByVal nType As Integer, ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbGetCurrToolParamString", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbGetCurrToolParamString_32(ByVal nType As Integer, ByRef pszVal As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbGetCurrToolValInNotesBool", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbGetCurrToolValInNotesBool_32(ByVal nType As Integer, ByVal sKey As String, ByRef bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbGetCurrToolValInNotesInt", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbGetCurrToolValInNotesInt_32(ByVal nType As Integer, ByVal sKey As String, ByRef nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbGetCurrToolValInNotesDouble", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbGetCurrToolValInNotesDouble_32(ByVal nType As Integer, ByVal sKey As String, ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbGetCurrToolValInNotesString", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbGetCurrToolValInNotesString_32(ByVal nType As Integer, ByVal sKey As String, ByVal sVal As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbGetCurrToolMaxDepth", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbGetCurrToolMaxDepth_32(ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbCurrToolDraw", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbCurrToolDraw_32(ByVal nGenCtx As Integer, ByVal nToolCtx As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbReload", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbReload_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbSave", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbSave_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbGetToolDir", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbGetToolDir_32(ByRef pszToolDir As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbGetToolHolderDir", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbGetToolHolderDir_32(ByRef pszTHolderDir As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbExport", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbExport_32(ByVal sList As String, ByVal sOutFile As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbToBeImported", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbToBeImported_32(ByVal sFile As String, ByRef pszToolsList As IntPtr, ByRef pnToolsTypesList As IntPtr, ByRef nToolsCount As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbImport", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbImport_32(ByVal sFile As String, ByVal sToImport As String, ByVal sBecame As String, ByRef pszImported As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetCurrSetup", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCurrSetup_32() As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorImportSetup", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportSetup_32(ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorUpdateCurrSetup", CallingConvention:=C_nCallConv)>
+    Private Function OblanorUpdateCurrSetup_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorEraseCurrSetup", CallingConvention:=C_nCallConv)>
+    Private Function OblanorEraseCurrSetup_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbGetMachiningNewName", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbGetMachiningNewName_32(ByVal sName As String, ByRef pszName As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbAddMachining", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbAddMachining_32(ByVal sName As String, ByVal nType As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbCopyMachining", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbCopyMachining_32(ByVal sSource As String, ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbRemoveMachining", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbRemoveMachining_32(ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbGetFirstMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetFirstMachining_32(ByVal nType As Integer, ByRef pszName As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbGetNextMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetNextMachining_32(ByVal nType As Integer, ByRef pszName As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbGetMachiningFromUUID", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbGetMachiningFromUUID_32(ByVal sMuuid As String, ByRef pszName As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbSetCurrMachining", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbSetCurrMachining_32(ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbSaveCurrMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbSaveCurrMachining_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbIsCurrMachiningModified", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbIsCurrMachiningModified_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbSetCurrMachiningParamBool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbSetCurrMachiningParamBool_32(ByVal nType As Integer, ByVal nVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbSetCurrMachiningParamInt", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbSetCurrMachiningParamInt_32(ByVal nType As Integer, ByVal nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbSetCurrMachiningParamDouble", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbSetCurrMachiningParamDouble_32(ByVal nType As Integer, ByVal dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbSetCurrMachiningParamString", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbSetCurrMachiningParamString_32(ByVal nType As Integer, ByVal sVal As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbGetCurrMachiningParamBool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetCurrMachiningParamBool_32(ByVal nType As Integer, ByRef bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbGetCurrMachiningParamInt", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetCurrMachiningParamInt_32(ByVal nType As Integer, ByRef nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbGetCurrMachiningParamDouble", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetCurrMachiningParamDouble_32(ByVal nType As Integer, ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbGetCurrMachiningParamString", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetCurrMachiningParamString_32(ByVal nType As Integer, ByRef pszVal As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbSetGeneralParamBool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbSetGeneralParamBool_32(ByVal nType As Integer, ByVal bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbSetGeneralParamInt", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbSetGeneralParamInt_32(ByVal nType As Integer, ByVal nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbSetGeneralParamDouble", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbSetGeneralParamDouble_32(ByVal nType As Integer, ByVal dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbGetGeneralParamBool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetGeneralParamBool_32(ByVal nType As Integer, ByRef bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbGetGeneralParamInt", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetGeneralParamInt_32(ByVal nType As Integer, ByRef nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbGetGeneralParamDouble", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetGeneralParamDouble_32(ByVal nType As Integer, ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbReload", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbReload_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbSave", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbSave_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbGetMachiningDir", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetMachiningDir_32(ByRef pszMachiningDir As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbExport", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbExport_32(ByVal sList As String, ByVal sOutFile As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbToBeImported", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbToBeImported_32(ByVal sFile As String, ByRef pszMachiningsList As IntPtr, ByRef pnMachiningsTypesList As IntPtr, ByRef nMachiningsCount As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMdbImport", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbImport_32(ByVal sFile As String, ByVal sToImport As String, ByVal sBecame As String, ByRef pszImported As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetFirstOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetFirstOperation_32() As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetNextOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetNextOperation_32(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetLastOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetLastOperation_32() As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetPrevOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPrevOperation_32(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetFirstActiveOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetFirstActiveOperation_32(ByVal bNeedMachNotEmpty As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetNextActiveOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetNextActiveOperation_32(ByVal nId As Integer, ByVal bNeedMachNotEmpty As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetLastActiveOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetLastActiveOperation_32(ByVal bNeedMachNotEmpty As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetPrevActiveOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPrevActiveOperation_32(ByVal nId As Integer, ByVal bNeedMachNotEmpty As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetOperationType", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetOperationType_32(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetOperationPhase", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetOperationPhase_32(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetOperationName", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetOperationName_32(ByVal nId As Integer, ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetOperationName", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetOperationName_32(ByVal nId As Integer, ByRef pszName As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetOperationId", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetOperationId_32(ByVal sName As String) As Integer
+    End Function
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 64 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbGetNextTool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbGetNextTool_64(ByVal nFamily As Integer, ByRef pszName As IntPtr, ByRef nType As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbGetToolFromUUID", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbGetToolFromUUID_64(ByVal sTuuid As String, ByRef pszName As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbSetCurrTool", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbSetCurrTool_64(ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbSaveCurrTool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbSaveCurrTool_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbIsCurrToolModified", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbIsCurrToolModified_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbSetCurrToolParamBool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbSetCurrToolParamBool_64(ByVal nType As Integer, ByVal bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbSetCurrToolParamInt", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbSetCurrToolParamInt_64(ByVal nType As Integer, ByVal nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbSetCurrToolParamDouble", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbSetCurrToolParamDouble_64(ByVal nType As Integer, ByVal dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbSetCurrToolParamString", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbSetCurrToolParamString_64(ByVal nType As Integer, ByVal sVal As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbSetCurrToolValInNotesBool", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbSetCurrToolValInNotesBool_64(ByVal nType As Integer, ByVal sKey As String, ByVal bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbSetCurrToolValInNotesInt", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbSetCurrToolValInNotesInt_64(ByVal nType As Integer, ByVal sKey As String, ByVal nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbSetCurrToolValInNotesDouble", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbSetCurrToolValInNotesDouble_64(ByVal nType As Integer, ByVal sKey As String, ByVal dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbSetCurrToolValInNotesString", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbSetCurrToolValInNotesString_64(ByVal nType As Integer, ByVal sKey As String, ByVal sVal As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbRemoveCurrToolValInNotes", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbRemoveCurrToolValInNotes_64(ByVal nType As Integer, ByVal sKey As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbGetCurrToolParamBool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbGetCurrToolParamBool_64(ByVal nType As Integer, ByRef bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbGetCurrToolParamInt", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbGetCurrToolParamInt_64(ByVal nType As Integer, ByRef nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbGetCurrToolParamDouble", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbGetCurrToolParamDouble_64(ByVal nType As Integer, ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbGetCurrToolParamString", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbGetCurrToolParamString_64(ByVal nType As Integer, ByRef pszVal As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbGetCurrToolValInNotesBool", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbGetCurrToolValInNotesBool_64(ByVal nType As Integer, ByVal sKey As String, ByRef bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbGetCurrToolValInNotesInt", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbGetCurrToolValInNotesInt_64(ByVal nType As Integer, ByVal sKey As String, ByRef nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbGetCurrToolValInNotesDouble", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbGetCurrToolValInNotesDouble_64(ByVal nType As Integer, ByVal sKey As String, ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbGetCurrToolValInNotesString", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbGetCurrToolValInNotesString_64(ByVal nType As Integer, ByVal sKey As String, ByVal sVal As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbGetCurrToolMaxDepth", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbGetCurrToolMaxDepth_64(ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbCurrToolDraw", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbCurrToolDraw_64(ByVal nGenCtx As Integer, ByVal nToolCtx As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbReload", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbReload_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbSave", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbSave_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbGetToolDir", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbGetToolDir_64(ByRef pszToolDir As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbGetToolHolderDir", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTdbGetToolHolderDir_64(ByRef pszTHolderDir As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbExport", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbExport_64(ByVal sList As String, ByVal sOutFile As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbToBeImported", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbToBeImported_64(ByVal sFile As String, ByRef pszToolsList As IntPtr, ByRef pnToolsTypesList As IntPtr, ByRef nToolsCount As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbImport", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTdbImport_64(ByVal sFile As String, ByVal sToImport As String, ByVal sBecame As String, ByRef pszImported As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetCurrSetup", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCurrSetup_64() As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorImportSetup", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportSetup_64(ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorUpdateCurrSetup", CallingConvention:=C_nCallConv)>
+    Private Function OblanorUpdateCurrSetup_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorEraseCurrSetup", CallingConvention:=C_nCallConv)>
+    Private Function OblanorEraseCurrSetup_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbGetMachiningNewName", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbGetMachiningNewName_64(ByVal sName As String, ByRef pszName As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbAddMachining", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbAddMachining_64(ByVal sName As String, ByVal nType As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbCopyMachining", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbCopyMachining_64(ByVal sSource As String, ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbRemoveMachining", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbRemoveMachining_64(ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbGetFirstMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetFirstMachining_64(ByVal nType As Integer, ByRef pszName As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbGetNextMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetNextMachining_64(ByVal nType As Integer, ByRef pszName As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbGetMachiningFromUUID", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbGetMachiningFromUUID_64(ByVal sMuuid As String, ByRef pszName As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbSetCurrMachining", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbSetCurrMachining_64(ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbSaveCurrMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbSaveCurrMachining_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbIsCurrMachiningModified", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbIsCurrMachiningModified_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbSetCurrMachiningParamBool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbSetCurrMachiningParamBool_64(ByVal nType As Integer, ByVal nVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbSetCurrMachiningParamInt", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbSetCurrMachiningParamInt_64(ByVal nType As Integer, ByVal nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbSetCurrMachiningParamDouble", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbSetCurrMachiningParamDouble_64(ByVal nType As Integer, ByVal dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbSetCurrMachiningParamString", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbSetCurrMachiningParamString_64(ByVal nType As Integer, ByVal sVal As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbGetCurrMachiningParamBool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetCurrMachiningParamBool_64(ByVal nType As Integer, ByRef bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbGetCurrMachiningParamInt", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetCurrMachiningParamInt_64(ByVal nType As Integer, ByRef nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbGetCurrMachiningParamDouble", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetCurrMachiningParamDouble_64(ByVal nType As Integer, ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbGetCurrMachiningParamString", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetCurrMachiningParamString_64(ByVal nType As Integer, ByRef pszVal As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbSetGeneralParamBool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbSetGeneralParamBool_64(ByVal nType As Integer, ByVal bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbSetGeneralParamInt", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbSetGeneralParamInt_64(ByVal nType As Integer, ByVal nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbSetGeneralParamDouble", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbSetGeneralParamDouble_64(ByVal nType As Integer, ByVal dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbGetGeneralParamBool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetGeneralParamBool_64(ByVal nType As Integer, ByRef bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbGetGeneralParamInt", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetGeneralParamInt_64(ByVal nType As Integer, ByRef nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbGetGeneralParamDouble", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetGeneralParamDouble_64(ByVal nType As Integer, ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbReload", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbReload_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbSave", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbSave_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbGetMachiningDir", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMdbGetMachiningDir_64(ByRef pszMachiningDir As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbExport", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbExport_64(ByVal sList As String, ByVal sOutFile As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbToBeImported", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbToBeImported_64(ByVal sFile As String, ByRef pszMachiningsList As IntPtr, ByRef pnMachiningsTypesList As IntPtr, ByRef nMachiningsCount As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMdbImport", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorMdbImport_64(ByVal sFile As String, ByVal sToImport As String, ByVal sBecame As String, ByRef pszImported As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetFirstOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetFirstOperation_64() As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetNextOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetNextOperation_64(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetLastOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetLastOperation_64() As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetPrevOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPrevOperation_64(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetFirstActiveOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetFirstActiveOperation_64(ByVal bNeedMachNotEmpty As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetNextActiveOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetNextActiveOperation_64(ByVal nId As Integer, ByVal bNeedMachNotEmpty As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetLastActiveOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetLastActiveOperation_64(ByVal bNeedMachNotEmpty As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetPrevActiveOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPrevActiveOperation_64(ByVal nId As Integer, ByVal bNeedMachNotEmpty As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetOperationType", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetOperationType_64(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetOperationPhase", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetOperationPhase_64(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetOperationName", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetOperationName_64(ByVal nId As Integer, ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetOperationName", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetOperationName_64(ByVal nId As Integer, ByRef pszName As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetOperationId", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetOperationId_64(ByVal sName As String) As Integer
+    End Function
+
 End Module

@@ -987,4 +987,509 @@ Partial Public Module OblanorInterface
 
 #End Region
 
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 32 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorIsOperationEmpty", CallingConvention:=C_nCallConv)>
+    Private Function OblanorIsOperationEmpty_32(ByVal nId As Integer, ByVal nEmptyType As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorRemoveOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRemoveOperation_32(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorRemoveAllPhaseOperations", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRemoveAllPhaseOperations_32(ByVal nPhase As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorRemoveAllOperations", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRemoveAllOperations_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetOperationMode", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetOperationMode_32(ByVal nId As Integer, ByVal bActive As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetOperationMode", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetOperationMode_32(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetAllOperationsMode", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetAllOperationsMode_32(ByVal bActive As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetOperationStatus", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetOperationStatus_32(ByVal nId As Integer, ByVal bShow As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetOperationStatus", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetOperationStatus_32(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetAllOperationsStatus", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetAllOperationsStatus_32(ByVal bShow As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAdjustOperationPhase", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAdjustOperationPhase_32(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorChangeOperationPhase", CallingConvention:=C_nCallConv)>
+    Private Function OblanorChangeOperationPhase_32(ByVal nId As Integer, ByVal nNewPhase As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetPhaseLastOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPhaseLastOperation_32(ByVal nPhase As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorRemoveOperationHome", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRemoveOperationHome_32(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetPhaseDisposition", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPhaseDisposition_32(ByVal nPhase As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSpecialApplyDisposition", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSpecialApplyDisposition_32(ByVal nId As Integer, ByVal bRecalc As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSpecialUpdateDisposition", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSpecialUpdateDisposition_32(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAddMachining", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorAddMachining_32(ByVal sName As String, ByVal sMachining As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateMachining", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateMachining_32(ByVal sName As String, ByVal nType As Integer, ByVal sTool As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCopyMachining", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCopyMachining_32(ByVal sName As String, ByVal sSouName As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetCurrMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetCurrMachining_32(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorResetCurrMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorResetCurrMachining_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetCurrMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCurrMachining_32() As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetMachiningParamBool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetMachiningParamBool_32(ByVal nType As Integer, ByVal nVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetMachiningParamInt", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetMachiningParamInt_32(ByVal nType As Integer, ByVal nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetMachiningParamDouble", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetMachiningParamDouble_32(ByVal nType As Integer, ByVal dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetMachiningParamString", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetMachiningParamString_32(ByVal nType As Integer, ByVal sVal As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetMachiningGeometry", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetMachiningGeometry_32(ByVal nIdCount As Integer, ByVal nId() As Integer, ByVal nSub() As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorPreviewMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPreviewMachining_32(ByVal bRecalc As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorApplyMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorApplyMachining_32(ByVal bRecalc As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorUpdateMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorUpdateMachining_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorChangePreviewMachiningToolShow", CallingConvention:=C_nCallConv)>
+    Private Function OblanorChangePreviewMachiningToolShow_32(ByVal nLookFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorPreparePreviewMachiningTool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPreparePreviewMachiningTool_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorRemovePreviewMachiningTool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRemovePreviewMachiningTool_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetPreviewMachiningToolStepCount", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPreviewMachiningToolStepCount_32() As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorPreviewMachiningTool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPreviewMachiningTool_32(ByVal nEntId As Integer, ByVal nStep As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetMachiningParamBool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetMachiningParamBool_32(ByVal nType As Integer, ByRef bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetMachiningParamInt", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetMachiningParamInt_32(ByVal nType As Integer, ByRef nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetMachiningParamDouble", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetMachiningParamDouble_32(ByVal nType As Integer, ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetMachiningParamString", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetMachiningParamString_32(ByVal nType As Integer, ByRef ptr As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetMachiningGeometry", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetMachiningGeometry_32(ByVal nInd As Integer, ByRef nId As Integer, ByRef nSub As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorIsMachiningEmpty", CallingConvention:=C_nCallConv)>
+    Private Function OblanorIsMachiningEmpty_32(ByVal nEmptyType As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetMachiningStartPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetMachiningStartPoint_32(ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetMachiningEndPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetMachiningEndPoint_32(ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorApplyAllMachinings", CallingConvention:=C_nCallConv)>
+    Private Function OblanorApplyAllMachinings_32(ByVal bRecalc As Boolean, ByVal bStopOnFirstErr As Boolean, ByRef ptr As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorUpdateAllMachinings", CallingConvention:=C_nCallConv)>
+    Private Function OblanorUpdateAllMachinings_32(ByVal bStopOnFirstErr As Boolean, ByRef ptr As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSimInit", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimInit_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSimStart", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimStart_32(ByVal bFirst As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSimMove", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimMove_32(ByRef nStatus As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSimHome", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimHome_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSimSetStep", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimSetStep_32(ByVal dStep As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSimSetUiStatus", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimSetUiStatus_32(ByVal nUiStatus As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSimEnableToolTipTrace", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimEnableToolTipTrace_32(ByVal bEnable As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSimGetAxisInfoPos", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimGetAxisInfoPos_32(ByVal nInd As Integer, ByRef ptrN As IntPtr, ByRef ptrT As IntPtr, ByRef bLinear As Boolean, ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSimGetToolInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimGetToolInfo_32(ByRef ptr As IntPtr, ByRef dSpeed As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSimGetOperationInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimGetOperationInfo_32(ByRef ptr As IntPtr, ByRef nType As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSimGetMoveInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimGetMoveInfo_32(ByRef nGmove As Integer, ByRef dSpeed As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSimExit", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimExit_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGenerate", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGenerate_32(ByVal sCncFile As String, ByVal sInfo As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorEstimate", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorEstimate_32(ByVal sEstFile As String, ByVal sInfo As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetBaseId", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetBaseId_32(ByVal sBase As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetTableId", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetTableId_32(ByVal sTable As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetAxisId", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisId_32(ByVal sAxis As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetHeadId", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetHeadId_32(ByVal sHead As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetHeadExitCount", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetHeadExitCount_32(ByVal sHead As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetAxisType", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisType_32(ByVal sAxis As String, ByRef bLinear As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetAxisDir", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisDir_32(ByVal sAxis As String, ByRef vtDir As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetAxisInvert", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisInvert_32(ByVal sAxis As String, ByRef bInvert As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetAxisOffset", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisOffset_32(ByVal sAxis As String, ByRef dOffset As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetAllHeadsNames", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetAllHeadsNames_32(ByRef ptr As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetAllTablesNames", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetAllTablesNames_32(ByRef ptr As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetCalcTool", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetCalcTool_32(ByVal sTool As String, ByVal sHead As String, ByVal nExit As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetCalcTool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCalcTool_32(ByRef ptrT As IntPtr, ByRef ptrH As IntPtr, ByRef nExit As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetAllCurrAxesNames", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetAllCurrAxesNames_32(ByRef ptr As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetCalcAngles", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCalcAngles_32(ByRef VtDirT As Vector3d, ByRef VtDirA As Vector3d, ByRef nStat As Integer, ByRef dAngA1 As Double, ByRef dAngB1 As Double, ByRef dAngA2 As Double, ByRef dAngB2 As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetCalcAnglesEx", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCalcAnglesEx_32(ByRef VtDirT As Vector3d, ByRef VtDirA As Vector3d, ByRef nStat As Integer, ByRef ptrA1 As IntPtr, ByRef ptrA2 As IntPtr, ByRef nSize As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetCalcPositions", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCalcPositions_32(ByRef PtP As Point3d, ByVal nVAngCount As Integer, ByVal vAng() As Double, ByRef nStat As Integer, ByRef dX As Double, ByRef dY As Double, ByRef dZ As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetCalcTipFromPositions", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCalcTipFromPositions_32(ByVal dX As Double, ByVal dY As Double, ByVal dZ As Double, ByVal nVAngCount As Integer, ByVal vAng() As Double, ByVal bBottom As Boolean, ByRef ptTip As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetCalcToolDirFromAngles", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCalcToolDirFromAngles_32(ByVal nVAngCount As Integer, ByVal vAng() As Double, ByRef vtDir As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorVerifyOutstroke", CallingConvention:=C_nCallConv)>
+    Private Function OblanorVerifyOutstroke_32(ByVal dX As Double, ByVal dY As Double, ByVal dZ As Double, ByVal dAngA As Double, ByVal dAngB As Double, ByRef nStat As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetOutstrokeInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetOutstrokeInfo_32(ByRef ptrI As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetAxisPos", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetAxisPos_32(ByVal sAxis As String, ByVal dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetAxisPos", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisPos_32(ByVal sAxis As String, ByRef dVal As Double) As Boolean
+    End Function
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 64 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorIsOperationEmpty", CallingConvention:=C_nCallConv)>
+    Private Function OblanorIsOperationEmpty_64(ByVal nId As Integer, ByVal nEmptyType As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorRemoveOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRemoveOperation_64(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorRemoveAllPhaseOperations", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRemoveAllPhaseOperations_64(ByVal nPhase As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorRemoveAllOperations", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRemoveAllOperations_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetOperationMode", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetOperationMode_64(ByVal nId As Integer, ByVal bActive As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetOperationMode", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetOperationMode_64(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetAllOperationsMode", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetAllOperationsMode_64(ByVal bActive As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetOperationStatus", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetOperationStatus_64(ByVal nId As Integer, ByVal bShow As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetOperationStatus", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetOperationStatus_64(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetAllOperationsStatus", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetAllOperationsStatus_64(ByVal bShow As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAdjustOperationPhase", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAdjustOperationPhase_64(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorChangeOperationPhase", CallingConvention:=C_nCallConv)>
+    Private Function OblanorChangeOperationPhase_64(ByVal nId As Integer, ByVal nNewPhase As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetPhaseLastOperation", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPhaseLastOperation_64(ByVal nPhase As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorRemoveOperationHome", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRemoveOperationHome_64(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetPhaseDisposition", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPhaseDisposition_64(ByVal nPhase As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSpecialApplyDisposition", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSpecialApplyDisposition_64(ByVal nId As Integer, ByVal bRecalc As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSpecialUpdateDisposition", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSpecialUpdateDisposition_64(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAddMachining", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorAddMachining_64(ByVal sName As String, ByVal sMachining As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateMachining", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateMachining_64(ByVal sName As String, ByVal nType As Integer, ByVal sTool As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCopyMachining", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCopyMachining_64(ByVal sName As String, ByVal sSouName As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetCurrMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetCurrMachining_64(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorResetCurrMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorResetCurrMachining_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetCurrMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCurrMachining_64() As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetMachiningParamBool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetMachiningParamBool_64(ByVal nType As Integer, ByVal nVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetMachiningParamInt", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetMachiningParamInt_64(ByVal nType As Integer, ByVal nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetMachiningParamDouble", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetMachiningParamDouble_64(ByVal nType As Integer, ByVal dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetMachiningParamString", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetMachiningParamString_64(ByVal nType As Integer, ByVal sVal As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetMachiningGeometry", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetMachiningGeometry_64(ByVal nIdCount As Integer, ByVal nId() As Integer, ByVal nSub() As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorPreviewMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPreviewMachining_64(ByVal bRecalc As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorApplyMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorApplyMachining_64(ByVal bRecalc As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorUpdateMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorUpdateMachining_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorChangePreviewMachiningToolShow", CallingConvention:=C_nCallConv)>
+    Private Function OblanorChangePreviewMachiningToolShow_64(ByVal nLookFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorPreparePreviewMachiningTool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPreparePreviewMachiningTool_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorRemovePreviewMachiningTool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRemovePreviewMachiningTool_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetPreviewMachiningToolStepCount", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPreviewMachiningToolStepCount_64() As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorPreviewMachiningTool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPreviewMachiningTool_64(ByVal nEntId As Integer, ByVal nStep As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetMachiningParamBool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetMachiningParamBool_64(ByVal nType As Integer, ByRef bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetMachiningParamInt", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetMachiningParamInt_64(ByVal nType As Integer, ByRef nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetMachiningParamDouble", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetMachiningParamDouble_64(ByVal nType As Integer, ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetMachiningParamString", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetMachiningParamString_64(ByVal nType As Integer, ByRef ptr As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetMachiningGeometry", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetMachiningGeometry_64(ByVal nInd As Integer, ByRef nId As Integer, ByRef nSub As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorIsMachiningEmpty", CallingConvention:=C_nCallConv)>
+    Private Function OblanorIsMachiningEmpty_64(ByVal nEmptyType As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetMachiningStartPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetMachiningStartPoint_64(ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetMachiningEndPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetMachiningEndPoint_64(ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorApplyAllMachinings", CallingConvention:=C_nCallConv)>
+    Private Function OblanorApplyAllMachinings_64(ByVal bRecalc As Boolean, ByVal bStopOnFirstErr As Boolean, ByRef ptr As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorUpdateAllMachinings", CallingConvention:=C_nCallConv)>
+    Private Function OblanorUpdateAllMachinings_64(ByVal bStopOnFirstErr As Boolean, ByRef ptr As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSimInit", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimInit_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSimStart", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimStart_64(ByVal bFirst As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSimMove", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimMove_64(ByRef nStatus As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSimHome", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimHome_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSimSetStep", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimSetStep_64(ByVal dStep As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSimSetUiStatus", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimSetUiStatus_64(ByVal nUiStatus As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSimEnableToolTipTrace", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimEnableToolTipTrace_64(ByVal bEnable As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSimGetAxisInfoPos", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimGetAxisInfoPos_64(ByVal nInd As Integer, ByRef ptrN As IntPtr, ByRef ptrT As IntPtr, ByRef bLinear As Boolean, ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSimGetToolInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimGetToolInfo_64(ByRef ptr As IntPtr, ByRef dSpeed As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSimGetOperationInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimGetOperationInfo_64(ByRef ptr As IntPtr, ByRef nType As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSimGetMoveInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimGetMoveInfo_64(ByRef nGmove As Integer, ByRef dSpeed As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSimExit", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSimExit_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGenerate", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGenerate_64(ByVal sCncFile As String, ByVal sInfo As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorEstimate", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorEstimate_64(ByVal sEstFile As String, ByVal sInfo As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetBaseId", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetBaseId_64(ByVal sBase As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetTableId", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetTableId_64(ByVal sTable As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetAxisId", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisId_64(ByVal sAxis As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetHeadId", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetHeadId_64(ByVal sHead As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetHeadExitCount", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetHeadExitCount_64(ByVal sHead As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetAxisType", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisType_64(ByVal sAxis As String, ByRef bLinear As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetAxisDir", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisDir_64(ByVal sAxis As String, ByRef vtDir As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetAxisInvert", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisInvert_64(ByVal sAxis As String, ByRef bInvert As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetAxisOffset", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisOffset_64(ByVal sAxis As String, ByRef dOffset As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetAllHeadsNames", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetAllHeadsNames_64(ByRef ptr As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetAllTablesNames", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetAllTablesNames_64(ByRef ptr As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetCalcTool", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetCalcTool_64(ByVal sTool As String, ByVal sHead As String, ByVal nExit As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetCalcTool", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCalcTool_64(ByRef ptrT As IntPtr, ByRef ptrH As IntPtr, ByRef nExit As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetAllCurrAxesNames", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetAllCurrAxesNames_64(ByRef ptr As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetCalcAngles", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCalcAngles_64(ByRef VtDirT As Vector3d, ByRef VtDirA As Vector3d, ByRef nStat As Integer, ByRef dAngA1 As Double, ByRef dAngB1 As Double, ByRef dAngA2 As Double, ByRef dAngB2 As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetCalcAnglesEx", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCalcAnglesEx_64(ByRef VtDirT As Vector3d, ByRef VtDirA As Vector3d, ByRef nStat As Integer, ByRef ptrA1 As IntPtr, ByRef ptrA2 As IntPtr, ByRef nSize As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetCalcPositions", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCalcPositions_64(ByRef PtP As Point3d, ByVal nVAngCount As Integer, ByVal vAng() As Double, ByRef nStat As Integer, ByRef dX As Double, ByRef dY As Double, ByRef dZ As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetCalcTipFromPositions", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCalcTipFromPositions_64(ByVal dX As Double, ByVal dY As Double, ByVal dZ As Double, ByVal nVAngCount As Integer, ByVal vAng() As Double, ByVal bBottom As Boolean, ByRef ptTip As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetCalcToolDirFromAngles", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCalcToolDirFromAngles_64(ByVal nVAngCount As Integer, ByVal vAng() As Double, ByRef vtDir As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorVerifyOutstroke", CallingConvention:=C_nCallConv)>
+    Private Function OblanorVerifyOutstroke_64(ByVal dX As Double, ByVal dY As Double, ByVal dZ As Double, ByVal dAngA As Double, ByVal dAngB As Double, ByRef nStat As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetOutstrokeInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetOutstrokeInfo_64(ByRef ptrI As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetAxisPos", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetAxisPos_64(ByVal sAxis As String, ByVal dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetAxisPos", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisPos_64(ByVal sAxis As String, ByRef dVal As Double) As Boolean
+    End Function
+
 End Module

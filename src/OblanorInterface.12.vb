@@ -846,4 +846,539 @@ Partial Public Module OblanorInterface
         End If
     End Function
 
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 32 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetAxisMin", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisMin_32(ByVal sAxis As String, ByRef dMin As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetAxisMax", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisMax_32(ByVal sAxis As String, ByRef dMax As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetAxisHomePos", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisHomePos_32(ByVal sAxis As String, ByRef dHome As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLoadTool", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLoadTool_32(ByVal sHead As String, ByVal nExit As Integer, ByVal sTool As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorResetHeadSet", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorResetHeadSet_32(ByVal sHead As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetMachineLook", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetMachineLook_32(ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorInitScene", CallingConvention:=C_nCallConv)>
+    Private Function OblanorInitScene_32(ByRef hWnd As IntPtr, ByVal nDriver As Integer, ByVal b2Buff As Boolean, ByVal nColorBits As Integer, ByVal nDepthBits As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetSceneInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetSceneInfo_32(ByRef pt As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetBackground", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetBackground_32(ByRef colTop As Color3d, ByRef colBottom As Color3d, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetLineAttribs", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetLineAttribs_32(ByVal nWidth As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetMarkAttribs", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetMarkAttribs_32(ByRef colMark As Color3d, ByRef colMark2 As Color3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetSelSurfAttribs", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetSelSurfAttribs_32(ByRef colSelSurf As Color3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetGeoLineAttribs", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGeoLineAttribs_32(ByRef colGl As Color3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetGeoTriaAttribs", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGeoTriaAttribs_32(ByRef colGt As Color3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetWinRectAttribs", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetWinRectAttribs_32(ByVal bOutline As Boolean, ByRef colWr As Color3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetGlobFrameShow", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGlobFrameShow_32(ByVal bShow As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetGridShow", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGridShow_32(ByVal bShowGrid As Boolean, ByVal bShowFrame As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetGridGeo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGridGeo_32(ByVal dSnapStep As Double, ByVal nMinLineSstep As Integer, ByVal nMajLineSstep As Integer, ByVal nExtSstep As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetGridGeoAdv", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGridGeoAdv_32(ByVal dSnapStep As Double, ByVal nMinLineSstep As Integer, ByVal nMajLineSstep As Integer, ByVal dXmin As Double, ByVal dXmax As Double, ByVal dYmin As Double, ByVal dYmax As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetGridColor", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGridColor_32(ByRef colMinLine As Color3d, ByRef colMajLine As Color3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorResize", CallingConvention:=C_nCallConv)>
+    Private Function OblanorResize_32(ByVal nW As Integer, ByVal nH As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorDraw", CallingConvention:=C_nCallConv)>
+    Private Function OblanorDraw_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorRedraw", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRedraw_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSelect", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSelect_32(ByVal nX As Integer, ByVal nY As Integer, ByVal nSelW As Integer, ByVal nSelH As Integer, ByRef nSel As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetObjFilterForSelWin", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetObjFilterForSelWin_32(ByVal bZeroDim As Boolean, ByVal bCurve As Boolean, ByVal bSurf As Boolean, ByVal bVolume As Boolean, ByVal bExtra As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorUnselectableAdd", CallingConvention:=C_nCallConv)>
+    Private Function OblanorUnselectableAdd_32(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorUnselectableRemove", CallingConvention:=C_nCallConv)>
+    Private Function OblanorUnselectableRemove_32(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorUnselectableClearAll", CallingConvention:=C_nCallConv)>
+    Private Function OblanorUnselectableClearAll_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetFirstObjInSelWin", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetFirstObjInSelWin_32() As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetNextObjInSelWin", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetNextObjInSelWin_32() As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetPointFromSelect", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPointFromSelect_32(ByVal nSelId As Integer, ByVal nX As Integer, ByVal nY As Integer, ByRef ptP As Point3d, ByRef nAux As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetGraphicSnapPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetGraphicSnapPoint_32(ByVal nSnap As Integer, ByVal nX As Integer, ByVal nY As Integer, ByVal nSelW As Integer, ByVal nSelH As Integer, ByRef ptP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetGridSnapPointZ", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetGridSnapPointZ_32(ByVal bSketch As Boolean, ByVal nX As Integer, ByVal nY As Integer, ByRef ptGrid As Point3d, ByRef ptP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetLastSnapId", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetLastSnapId_32() As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetLastSnapDir", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetLastSnapDir_32(ByRef VtDir As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetPlaneSnapPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPlaneSnapPoint_32(ByVal nX As Integer, ByVal nY As Integer, ByRef VtN As Vector3d, ByVal dDist As Double, ByRef ptP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetShowMode", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetShowMode_32(ByVal nShowMode As SM, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetShowMode", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetShowMode_32() As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetShowCurveDirection", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetShowCurveDirection_32(ByVal bShow As Boolean, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetShowCurveDirection", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetShowCurveDirection_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetShowTriaAdv", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetShowTriaAdv_32(ByVal bAdvanced As Boolean, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetShowTriaAdv", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetShowTriaAdv_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetShowSurfBezierTol", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetShowSurfBezierTol_32(ByVal dLinTol As Double, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetShowSurfBezierTol", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetShowSurfBezierTol_32() As Double
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetShowZmap", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetShowZmap_32(ByVal nShowMode As Integer, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetShowZmap", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetShowZmap_32() As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorZoom", CallingConvention:=C_nCallConv)>
+    Private Function OblanorZoom_32(ByVal nZoom As ZM, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorZoomRadius", CallingConvention:=C_nCallConv)>
+    Private Function OblanorZoomRadius_32(ByVal dRad As Double, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorZoomObject", CallingConvention:=C_nCallConv)>
+    Private Function OblanorZoomObject_32(ByVal nId As Integer, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorZoomOnPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorZoomOnPoint_32(ByVal nX As Integer, ByVal nY As Integer, ByVal dCoeff As Double, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetGeoLine", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGeoLine_32(ByRef ptP1 As Point3d, ByRef ptP2 As Point3d, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorResetGeoLine", CallingConvention:=C_nCallConv)>
+    Private Function OblanorResetGeoLine_32(ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetGeoTria", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGeoTria_32(ByRef ptP1 As Point3d, ByRef ptP2 As Point3d, ByRef ptP3 As Point3d, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorResetGeoTria", CallingConvention:=C_nCallConv)>
+    Private Function OblanorResetGeoTria_32(ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetWinRect", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetWinRect_32(ByVal nX As Integer, ByVal nY As Integer, ByVal nX2 As Integer, ByVal nY2 As Integer, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorResetWinRect", CallingConvention:=C_nCallConv)>
+    Private Function OblanorResetWinRect_32(ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorZoomWin", CallingConvention:=C_nCallConv)>
+    Private Function OblanorZoomWin_32(ByVal nX As Integer, ByVal nY As Integer, ByVal nX2 As Integer, ByVal nY2 As Integer, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetView", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetView_32(ByVal nView As VT, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetGenericView", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGenericView_32(ByVal dAngVertDeg As Double, ByVal dAngHorizDeg As Double, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorPanView", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPanView_32(ByVal nX As Integer, ByVal nY As Integer, ByVal nX2 As Integer, ByVal nY2 As Integer, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorRotateView", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRotateView_32(ByVal nX As Integer, ByVal nY As Integer, ByVal nX2 As Integer, ByVal nY2 As Integer, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetView", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetView_32(ByRef nDir As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetGenericView", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetGenericView_32(ByRef dAngVertDeg As Double, ByRef dAngHorizDeg As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetViewUp", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetViewUp_32(ByRef vtUp As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorProjectPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorProjectPoint_32(ByRef ptP As Point3d, ByRef ptWin As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorUnProjectPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorUnProjectPoint_32(ByVal nX As Integer, ByVal nY As Integer, ByRef ptP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetTextureMaxLinPixels", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetTextureMaxLinPixels_32(ByVal nMaxLinPix As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLoadTexture", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLoadTexture_32(ByVal sName As String, ByVal sFile As String, ByVal dMMxPix As Double, ByVal dDimX As Double, ByVal dDimY As Double, ByVal nRepeat As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorUnloadTexture", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorUnloadTexture_32(ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetTexturePixels", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetTexturePixels_32(ByVal sName As String, ByRef nWidth As Integer, ByRef nHeight As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetTextureDimensions", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetTextureDimensions_32(ByVal sName As String, ByRef dDimX As Double, ByRef dDimY As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorChangeTextureDimensions", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorChangeTextureDimensions_32(ByVal sName As String, ByVal dDimX As Double, ByVal dDimY As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetImage", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetImage_32(ByVal nShowMode As SM, ByRef colTop As Color3d, ByRef colBottom As Color3d, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetCameraType", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetCameraType_32(ByVal bOrthoOrPersp As Boolean, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetZoomType", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetZoomType_32(ByVal nZoomType As Integer, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetImagePixels", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetImagePixels_32(ByVal sFile As String, ByRef nPixelX As Integer, ByRef nPixelY As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAddPhoto", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorAddPhoto_32(ByVal sName As String, ByVal sFile As String, ByRef ptOri As Point3d, ByRef ptCen As Point3d, ByVal dMMxPix As Double, ByVal nParentId As Integer, ByRef ptMin As Point3d, ByRef ptMax As Point3d) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAddPhoto2", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorAddPhoto2_32(ByVal sName As String, ByVal sFile As String, ByRef ptOri As Point3d, ByRef ptCen As Point3d, ByVal dDimX As Double, ByVal dDimY As Double, ByVal nParentId As Integer, ByRef ptMin As Point3d, ByRef ptMax As Point3d) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMovePhoto", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMovePhoto_32(ByVal nId As Integer, ByRef VtMove As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorRotatePhoto", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRotatePhoto_32(ByVal nId As Integer, ByRef PtAx As Point3d, ByRef VtAx As Vector3d, ByVal dAngDeg As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetPhotoPath", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPhotoPath_32(ByVal nId As Integer, ByRef pt As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorChangePhotoPath", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorChangePhotoPath_32(ByVal nId As Integer, ByVal sFile As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetPhotoOrigin", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPhotoOrigin_32(ByVal nId As Integer, ByRef ptOri As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetPhotoCenter", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPhotoCenter_32(ByVal nId As Integer, ByRef ptCen As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorChangePhotoCenterAsFlatScan", CallingConvention:=C_nCallConv)>
+    Private Function OblanorChangePhotoCenterAsFlatScan_32(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetPhotoDimensions", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPhotoDimensions_32(ByVal nId As Integer, ByRef dDimX As Double, ByRef dDimY As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetPhotoPixels", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPhotoPixels_32(ByVal nId As Integer, ByRef nPixelX As Integer, ByRef nPixelY As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetPhotoImagePixels", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPhotoImagePixels_32(ByVal nId As Integer, ByRef nPixelX As Integer, ByRef nPixelY As Integer) As Boolean
+    End Function
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 64 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetAxisMin", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisMin_64(ByVal sAxis As String, ByRef dMin As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetAxisMax", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisMax_64(ByVal sAxis As String, ByRef dMax As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetAxisHomePos", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetAxisHomePos_64(ByVal sAxis As String, ByRef dHome As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLoadTool", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLoadTool_64(ByVal sHead As String, ByVal nExit As Integer, ByVal sTool As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorResetHeadSet", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorResetHeadSet_64(ByVal sHead As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetMachineLook", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetMachineLook_64(ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorInitScene", CallingConvention:=C_nCallConv)>
+    Private Function OblanorInitScene_64(ByRef hWnd As IntPtr, ByVal nDriver As Integer, ByVal b2Buff As Boolean, ByVal nColorBits As Integer, ByVal nDepthBits As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetSceneInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetSceneInfo_64(ByRef pt As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetBackground", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetBackground_64(ByRef colTop As Color3d, ByRef colBottom As Color3d, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetLineAttribs", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetLineAttribs_64(ByVal nWidth As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetMarkAttribs", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetMarkAttribs_64(ByRef colMark As Color3d, ByRef colMark2 As Color3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetSelSurfAttribs", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetSelSurfAttribs_64(ByRef colSelSurf As Color3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetGeoLineAttribs", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGeoLineAttribs_64(ByRef colGl As Color3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetGeoTriaAttribs", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGeoTriaAttribs_64(ByRef colGt As Color3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetWinRectAttribs", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetWinRectAttribs_64(ByVal bOutline As Boolean, ByRef colWr As Color3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetGlobFrameShow", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGlobFrameShow_64(ByVal bShow As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetGridShow", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGridShow_64(ByVal bShowGrid As Boolean, ByVal bShowFrame As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetGridGeo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGridGeo_64(ByVal dSnapStep As Double, ByVal nMinLineSstep As Integer, ByVal nMajLineSstep As Integer, ByVal nExtSstep As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetGridGeoAdv", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGridGeoAdv_64(ByVal dSnapStep As Double, ByVal nMinLineSstep As Integer, ByVal nMajLineSstep As Integer, ByVal dXmin As Double, ByVal dXmax As Double, ByVal dYmin As Double, ByVal dYmax As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetGridColor", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGridColor_64(ByRef colMinLine As Color3d, ByRef colMajLine As Color3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorResize", CallingConvention:=C_nCallConv)>
+    Private Function OblanorResize_64(ByVal nW As Integer, ByVal nH As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorDraw", CallingConvention:=C_nCallConv)>
+    Private Function OblanorDraw_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorRedraw", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRedraw_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSelect", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSelect_64(ByVal nX As Integer, ByVal nY As Integer, ByVal nSelW As Integer, ByVal nSelH As Integer, ByRef nSel As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetObjFilterForSelWin", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetObjFilterForSelWin_64(ByVal bZeroDim As Boolean, ByVal bCurve As Boolean, ByVal bSurf As Boolean, ByVal bVolume As Boolean, ByVal bExtra As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorUnselectableAdd", CallingConvention:=C_nCallConv)>
+    Private Function OblanorUnselectableAdd_64(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorUnselectableRemove", CallingConvention:=C_nCallConv)>
+    Private Function OblanorUnselectableRemove_64(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorUnselectableClearAll", CallingConvention:=C_nCallConv)>
+    Private Function OblanorUnselectableClearAll_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetFirstObjInSelWin", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetFirstObjInSelWin_64() As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetNextObjInSelWin", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetNextObjInSelWin_64() As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetPointFromSelect", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPointFromSelect_64(ByVal nSelId As Integer, ByVal nX As Integer, ByVal nY As Integer, ByRef ptP As Point3d, ByRef nAux As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetGraphicSnapPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetGraphicSnapPoint_64(ByVal nSnap As Integer, ByVal nX As Integer, ByVal nY As Integer, ByVal nSelW As Integer, ByVal nSelH As Integer, ByRef ptP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetGridSnapPointZ", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetGridSnapPointZ_64(ByVal bSketch As Boolean, ByVal nX As Integer, ByVal nY As Integer, ByRef ptGrid As Point3d, ByRef ptP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetLastSnapId", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetLastSnapId_64() As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetLastSnapDir", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetLastSnapDir_64(ByRef VtDir As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetPlaneSnapPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPlaneSnapPoint_64(ByVal nX As Integer, ByVal nY As Integer, ByRef VtN As Vector3d, ByVal dDist As Double, ByRef ptP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetShowMode", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetShowMode_64(ByVal nShowMode As SM, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetShowMode", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetShowMode_64() As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetShowCurveDirection", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetShowCurveDirection_64(ByVal bShow As Boolean, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetShowCurveDirection", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetShowCurveDirection_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetShowTriaAdv", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetShowTriaAdv_64(ByVal bAdvanced As Boolean, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetShowTriaAdv", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetShowTriaAdv_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetShowSurfBezierTol", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetShowSurfBezierTol_64(ByVal dLinTol As Double, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetShowSurfBezierTol", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetShowSurfBezierTol_64() As Double
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetShowZmap", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetShowZmap_64(ByVal nShowMode As Integer, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetShowZmap", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetShowZmap_64() As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorZoom", CallingConvention:=C_nCallConv)>
+    Private Function OblanorZoom_64(ByVal nZoom As ZM, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorZoomRadius", CallingConvention:=C_nCallConv)>
+    Private Function OblanorZoomRadius_64(ByVal dRad As Double, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorZoomObject", CallingConvention:=C_nCallConv)>
+    Private Function OblanorZoomObject_64(ByVal nId As Integer, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorZoomOnPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorZoomOnPoint_64(ByVal nX As Integer, ByVal nY As Integer, ByVal dCoeff As Double, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetGeoLine", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGeoLine_64(ByRef ptP1 As Point3d, ByRef ptP2 As Point3d, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorResetGeoLine", CallingConvention:=C_nCallConv)>
+    Private Function OblanorResetGeoLine_64(ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetGeoTria", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGeoTria_64(ByRef ptP1 As Point3d, ByRef ptP2 As Point3d, ByRef ptP3 As Point3d, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorResetGeoTria", CallingConvention:=C_nCallConv)>
+    Private Function OblanorResetGeoTria_64(ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetWinRect", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetWinRect_64(ByVal nX As Integer, ByVal nY As Integer, ByVal nX2 As Integer, ByVal nY2 As Integer, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorResetWinRect", CallingConvention:=C_nCallConv)>
+    Private Function OblanorResetWinRect_64(ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorZoomWin", CallingConvention:=C_nCallConv)>
+    Private Function OblanorZoomWin_64(ByVal nX As Integer, ByVal nY As Integer, ByVal nX2 As Integer, ByVal nY2 As Integer, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetView", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetView_64(ByVal nView As VT, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetGenericView", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGenericView_64(ByVal dAngVertDeg As Double, ByVal dAngHorizDeg As Double, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorPanView", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPanView_64(ByVal nX As Integer, ByVal nY As Integer, ByVal nX2 As Integer, ByVal nY2 As Integer, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorRotateView", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRotateView_64(ByVal nX As Integer, ByVal nY As Integer, ByVal nX2 As Integer, ByVal nY2 As Integer, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetView", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetView_64(ByRef nDir As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetGenericView", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetGenericView_64(ByRef dAngVertDeg As Double, ByRef dAngHorizDeg As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetViewUp", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetViewUp_64(ByRef vtUp As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorProjectPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorProjectPoint_64(ByRef ptP As Point3d, ByRef ptWin As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorUnProjectPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorUnProjectPoint_64(ByVal nX As Integer, ByVal nY As Integer, ByRef ptP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetTextureMaxLinPixels", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetTextureMaxLinPixels_64(ByVal nMaxLinPix As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLoadTexture", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLoadTexture_64(ByVal sName As String, ByVal sFile As String, ByVal dMMxPix As Double, ByVal dDimX As Double, ByVal dDimY As Double, ByVal nRepeat As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorUnloadTexture", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorUnloadTexture_64(ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetTexturePixels", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetTexturePixels_64(ByVal sName As String, ByRef nWidth As Integer, ByRef nHeight As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetTextureDimensions", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetTextureDimensions_64(ByVal sName As String, ByRef dDimX As Double, ByRef dDimY As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorChangeTextureDimensions", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorChangeTextureDimensions_64(ByVal sName As String, ByVal dDimX As Double, ByVal dDimY As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetImage", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetImage_64(ByVal nShowMode As SM, ByRef colTop As Color3d, ByRef colBottom As Color3d, ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetCameraType", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetCameraType_64(ByVal bOrthoOrPersp As Boolean, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetZoomType", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetZoomType_64(ByVal nZoomType As Integer, ByVal bRedraw As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetImagePixels", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetImagePixels_64(ByVal sFile As String, ByRef nPixelX As Integer, ByRef nPixelY As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAddPhoto", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorAddPhoto_64(ByVal sName As String, ByVal sFile As String, ByRef ptOri As Point3d, ByRef ptCen As Point3d, ByVal dMMxPix As Double, ByVal nParentId As Integer, ByRef ptMin As Point3d, ByRef ptMax As Point3d) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAddPhoto2", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorAddPhoto2_64(ByVal sName As String, ByVal sFile As String, ByRef ptOri As Point3d, ByRef ptCen As Point3d, ByVal dDimX As Double, ByVal dDimY As Double, ByVal nParentId As Integer, ByRef ptMin As Point3d, ByRef ptMax As Point3d) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMovePhoto", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMovePhoto_64(ByVal nId As Integer, ByRef VtMove As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorRotatePhoto", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRotatePhoto_64(ByVal nId As Integer, ByRef PtAx As Point3d, ByRef VtAx As Vector3d, ByVal dAngDeg As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetPhotoPath", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPhotoPath_64(ByVal nId As Integer, ByRef pt As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorChangePhotoPath", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorChangePhotoPath_64(ByVal nId As Integer, ByVal sFile As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetPhotoOrigin", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPhotoOrigin_64(ByVal nId As Integer, ByRef ptOri As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetPhotoCenter", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPhotoCenter_64(ByVal nId As Integer, ByRef ptCen As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorChangePhotoCenterAsFlatScan", CallingConvention:=C_nCallConv)>
+    Private Function OblanorChangePhotoCenterAsFlatScan_64(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetPhotoDimensions", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPhotoDimensions_64(ByVal nId As Integer, ByRef dDimX As Double, ByRef dDimY As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetPhotoPixels", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPhotoPixels_64(ByVal nId As Integer, ByRef nPixelX As Integer, ByRef nPixelY As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetPhotoImagePixels", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPhotoImagePixels_64(ByVal nId As Integer, ByRef nPixelX As Integer, ByRef nPixelY As Integer) As Boolean
+    End Function
+
 End Module

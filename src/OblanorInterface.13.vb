@@ -825,4 +825,209 @@ Partial Public Module OblanorInterface
    End Function
 
 
+   '-------------------------------------------------------------------------------
+   ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 32 bit
+   '-------------------------------------------------------------------------------
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorAddPicture", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+   Private Function OblanorAddPicture_32(ByVal nParentId As Integer, ByVal sName As String, ByVal sFile As String, ByVal dDimX As Double, ByVal dDimY As Double, ByVal nRefType As GDB_RT) As Integer
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorVectorNormalize", CallingConvention:=C_nCallConv)>
+   Private Function OblanorVectorNormalize_32(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByVal dEps As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorVectorRotate", CallingConvention:=C_nCallConv)>
+   Private Function OblanorVectorRotate_32(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef VtAx As Vector3d, ByVal dAngRotDeg As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorVectorScale", CallingConvention:=C_nCallConv)>
+   Private Function OblanorVectorScale_32(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d, ByVal dCoeffX As Double, ByVal dCoeffY As Double, ByVal dCoeffZ As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorVectorMirror", CallingConvention:=C_nCallConv)>
+   Private Function OblanorVectorMirror_32(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef VtNorm As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorVectorShear", CallingConvention:=C_nCallConv)>
+   Private Function OblanorVectorShear_32(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef VtNorm As Vector3d, ByRef VtDir As Vector3d, ByVal dCoeff As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorVectorToGlob", CallingConvention:=C_nCallConv)>
+   Private Function OblanorVectorToGlob_32(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorVectorToLoc", CallingConvention:=C_nCallConv)>
+   Private Function OblanorVectorToLoc_32(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorVectorLocToLoc", CallingConvention:=C_nCallConv)>
+   Private Function OblanorVectorLocToLoc_32(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtO1 As Point3d, ByRef VtX1 As Vector3d, ByRef VtY1 As Vector3d, ByRef VtZ1 As Vector3d, ByRef PtO2 As Point3d, ByRef VtX2 As Vector3d, ByRef VtY2 As Vector3d, ByRef VtZ2 As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorGetVectorRotation", CallingConvention:=C_nCallConv)>
+   Private Function OblanorGetVectorRotation_32(ByRef VtS As Vector3d, ByRef VtE As Vector3d, ByRef VtAx As Vector3d, ByRef dAngRotDeg As Double, ByRef bDet As Boolean) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorPointTranslate", CallingConvention:=C_nCallConv)>
+   Private Function OblanorPointTranslate_32(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef VtMove As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorPointRotate", CallingConvention:=C_nCallConv)>
+   Private Function OblanorPointRotate_32(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtAx As Point3d, ByRef VtAx As Vector3d, ByVal dAngRotDeg As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorPointScale", CallingConvention:=C_nCallConv)>
+   Private Function OblanorPointScale_32(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d, ByVal dCoeffX As Double, ByVal dCoeffY As Double, ByVal dCoeffZ As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorPointMirror", CallingConvention:=C_nCallConv)>
+   Private Function OblanorPointMirror_32(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtOn As Point3d, ByRef VtNorm As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorPointShear", CallingConvention:=C_nCallConv)>
+   Private Function OblanorPointShear_32(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtOn As Point3d, ByRef VtNorm As Vector3d, ByRef VtDir As Vector3d, ByVal dCoeff As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorPointToGlob", CallingConvention:=C_nCallConv)>
+   Private Function OblanorPointToGlob_32(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorPointToLoc", CallingConvention:=C_nCallConv)>
+   Private Function OblanorPointToLoc_32(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorPointLocToLoc", CallingConvention:=C_nCallConv)>
+   Private Function OblanorPointLocToLoc_32(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtO1 As Point3d, ByRef VtX1 As Vector3d, ByRef VtY1 As Vector3d, ByRef VtZ1 As Vector3d, ByRef PtO2 As Point3d, ByRef VtX2 As Vector3d, ByRef VtY2 As Vector3d, ByRef VtZ2 As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorFrameFrom3Points", CallingConvention:=C_nCallConv)>
+   Private Function OblanorFrameFrom3Points_32(ByRef PtO As Point3d, ByRef PtOnX As Point3d, ByRef PtOnY As Point3d, ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorFrameOCS", CallingConvention:=C_nCallConv)>
+   Private Function OblanorFrameOCS_32(ByRef PtO As Point3d, ByRef VtDirZ As Vector3d, ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorFrameGetType", CallingConvention:=C_nCallConv)>
+   Private Function OblanorFrameGetType_32(ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d) As Integer
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorFrameTranslate", CallingConvention:=C_nCallConv)>
+   Private Function OblanorFrameTranslate_32(ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d, ByRef VtMove As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorFrameRotate", CallingConvention:=C_nCallConv)>
+   Private Function OblanorFrameRotate_32(ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d, ByRef PtAx As Point3d, ByRef VtAx As Vector3d, ByVal dAngRotDeg As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorFrameToGlob", CallingConvention:=C_nCallConv)>
+   Private Function OblanorFrameToGlob_32(ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d, ByRef PtO1 As Point3d, ByRef VtX1 As Vector3d, ByRef VtY1 As Vector3d, ByRef VtZ1 As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorFrameToLoc", CallingConvention:=C_nCallConv)>
+   Private Function OblanorFrameToLoc_32(ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d, ByRef PtO1 As Point3d, ByRef VtX1 As Vector3d, ByRef VtY1 As Vector3d, ByRef VtZ1 As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorFrameLocToLoc", CallingConvention:=C_nCallConv)>
+   Private Function OblanorFrameLocToLoc_32(ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d, ByRef PtO1 As Point3d, ByRef VtX1 As Vector3d, ByRef VtY1 As Vector3d, ByRef VtZ1 As Vector3d, ByRef PtO2 As Point3d, ByRef VtX2 As Vector3d, ByRef VtY2 As Vector3d, ByRef VtZ2 As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorBBoxTranslate", CallingConvention:=C_nCallConv)>
+   Private Function OblanorBBoxTranslate_32(ByRef PtMin As Point3d, ByRef PtMax As Point3d, ByRef VtMove As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorBBoxRotate", CallingConvention:=C_nCallConv)>
+   Private Function OblanorBBoxRotate_32(ByRef PtMin As Point3d, ByRef PtMax As Point3d, ByRef PtAx As Point3d, ByRef VtAx As Vector3d, ByVal dAngRotDeg As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorBBoxToGlob", CallingConvention:=C_nCallConv)>
+   Private Function OblanorBBoxToGlob_32(ByRef PtMin As Point3d, ByRef PtMax As Point3d, ByRef PtO1 As Point3d, ByRef VtX1 As Vector3d, ByRef VtY1 As Vector3d, ByRef VtZ1 As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorBBoxToLoc", CallingConvention:=C_nCallConv)>
+   Private Function OblanorBBoxToLoc_32(ByRef PtMin As Point3d, ByRef PtMax As Point3d, ByRef PtO1 As Point3d, ByRef VtX1 As Vector3d, ByRef VtY1 As Vector3d, ByRef VtZ1 As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorBBoxLocToLoc", CallingConvention:=C_nCallConv)>
+   Private Function OblanorBBoxLocToLoc_32(ByRef PtMin As Point3d, ByRef PtMax As Point3d, ByRef PtO1 As Point3d, ByRef VtX1 As Vector3d, ByRef VtY1 As Vector3d, ByRef VtZ1 As Vector3d, ByRef PtO2 As Point3d, ByRef VtX2 As Vector3d, ByRef VtY2 As Vector3d, ByRef VtZ2 As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorLoadMessages", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+   Private Function OblanorLoadMessages_32(ByVal sMsgFilePath As String) As Boolean
+   End Function
+   <DllImport(C_sDllEgn, EntryPoint:="OblanorGetMsg", CallingConvention:=C_nCallConv)>
+   Private Function OblanorGetMsg_32(ByVal nId As Integer) As IntPtr
+   End Function
+   '-------------------------------------------------------------------------------
+   ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 64 bit
+   '-------------------------------------------------------------------------------
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorAddPicture", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+   Private Function OblanorAddPicture_64(ByVal nParentId As Integer, ByVal sName As String, ByVal sFile As String, ByVal dDimX As Double, ByVal dDimY As Double, ByVal nRefType As GDB_RT) As Integer
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorVectorNormalize", CallingConvention:=C_nCallConv)>
+   Private Function OblanorVectorNormalize_64(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByVal dEps As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorVectorRotate", CallingConvention:=C_nCallConv)>
+   Private Function OblanorVectorRotate_64(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef VtAx As Vector3d, ByVal dAngRotDeg As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorVectorScale", CallingConvention:=C_nCallConv)>
+   Private Function OblanorVectorScale_64(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d, ByVal dCoeffX As Double, ByVal dCoeffY As Double, ByVal dCoeffZ As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorVectorMirror", CallingConvention:=C_nCallConv)>
+   Private Function OblanorVectorMirror_64(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef VtNorm As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorVectorShear", CallingConvention:=C_nCallConv)>
+   Private Function OblanorVectorShear_64(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef VtNorm As Vector3d, ByRef VtDir As Vector3d, ByVal dCoeff As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorVectorToGlob", CallingConvention:=C_nCallConv)>
+   Private Function OblanorVectorToGlob_64(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorVectorToLoc", CallingConvention:=C_nCallConv)>
+   Private Function OblanorVectorToLoc_64(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorVectorLocToLoc", CallingConvention:=C_nCallConv)>
+   Private Function OblanorVectorLocToLoc_64(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtO1 As Point3d, ByRef VtX1 As Vector3d, ByRef VtY1 As Vector3d, ByRef VtZ1 As Vector3d, ByRef PtO2 As Point3d, ByRef VtX2 As Vector3d, ByRef VtY2 As Vector3d, ByRef VtZ2 As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetVectorRotation", CallingConvention:=C_nCallConv)>
+   Private Function OblanorGetVectorRotation_64(ByRef VtS As Vector3d, ByRef VtE As Vector3d, ByRef VtAx As Vector3d, ByRef dAngRotDeg As Double, ByRef bDet As Boolean) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorPointTranslate", CallingConvention:=C_nCallConv)>
+   Private Function OblanorPointTranslate_64(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef VtMove As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorPointRotate", CallingConvention:=C_nCallConv)>
+   Private Function OblanorPointRotate_64(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtAx As Point3d, ByRef VtAx As Vector3d, ByVal dAngRotDeg As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorPointScale", CallingConvention:=C_nCallConv)>
+   Private Function OblanorPointScale_64(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d, ByVal dCoeffX As Double, ByVal dCoeffY As Double, ByVal dCoeffZ As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorPointMirror", CallingConvention:=C_nCallConv)>
+   Private Function OblanorPointMirror_64(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtOn As Point3d, ByRef VtNorm As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorPointShear", CallingConvention:=C_nCallConv)>
+   Private Function OblanorPointShear_64(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtOn As Point3d, ByRef VtNorm As Vector3d, ByRef VtDir As Vector3d, ByVal dCoeff As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorPointToGlob", CallingConvention:=C_nCallConv)>
+   Private Function OblanorPointToGlob_64(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorPointToLoc", CallingConvention:=C_nCallConv)>
+   Private Function OblanorPointToLoc_64(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorPointLocToLoc", CallingConvention:=C_nCallConv)>
+   Private Function OblanorPointLocToLoc_64(ByRef X As Double, ByRef Y As Double, ByRef Z As Double, ByRef PtO1 As Point3d, ByRef VtX1 As Vector3d, ByRef VtY1 As Vector3d, ByRef VtZ1 As Vector3d, ByRef PtO2 As Point3d, ByRef VtX2 As Vector3d, ByRef VtY2 As Vector3d, ByRef VtZ2 As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorFrameFrom3Points", CallingConvention:=C_nCallConv)>
+   Private Function OblanorFrameFrom3Points_64(ByRef PtO As Point3d, ByRef PtOnX As Point3d, ByRef PtOnY As Point3d, ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorFrameOCS", CallingConvention:=C_nCallConv)>
+   Private Function OblanorFrameOCS_64(ByRef PtO As Point3d, ByRef VtDirZ As Vector3d, ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorFrameGetType", CallingConvention:=C_nCallConv)>
+   Private Function OblanorFrameGetType_64(ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d) As Integer
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorFrameTranslate", CallingConvention:=C_nCallConv)>
+   Private Function OblanorFrameTranslate_64(ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d, ByRef VtMove As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorFrameRotate", CallingConvention:=C_nCallConv)>
+   Private Function OblanorFrameRotate_64(ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d, ByRef PtAx As Point3d, ByRef VtAx As Vector3d, ByVal dAngRotDeg As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorFrameToGlob", CallingConvention:=C_nCallConv)>
+   Private Function OblanorFrameToGlob_64(ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d, ByRef PtO1 As Point3d, ByRef VtX1 As Vector3d, ByRef VtY1 As Vector3d, ByRef VtZ1 As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorFrameToLoc", CallingConvention:=C_nCallConv)>
+   Private Function OblanorFrameToLoc_64(ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d, ByRef PtO1 As Point3d, ByRef VtX1 As Vector3d, ByRef VtY1 As Vector3d, ByRef VtZ1 As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorFrameLocToLoc", CallingConvention:=C_nCallConv)>
+   Private Function OblanorFrameLocToLoc_64(ByRef PtOrig As Point3d, ByRef VtX As Vector3d, ByRef VtY As Vector3d, ByRef VtZ As Vector3d, ByRef PtO1 As Point3d, ByRef VtX1 As Vector3d, ByRef VtY1 As Vector3d, ByRef VtZ1 As Vector3d, ByRef PtO2 As Point3d, ByRef VtX2 As Vector3d, ByRef VtY2 As Vector3d, ByRef VtZ2 As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorBBoxTranslate", CallingConvention:=C_nCallConv)>
+   Private Function OblanorBBoxTranslate_64(ByRef PtMin As Point3d, ByRef PtMax As Point3d, ByRef VtMove As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorBBoxRotate", CallingConvention:=C_nCallConv)>
+   Private Function OblanorBBoxRotate_64(ByRef PtMin As Point3d, ByRef PtMax As Point3d, ByRef PtAx As Point3d, ByRef VtAx As Vector3d, ByVal dAngRotDeg As Double) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorBBoxToGlob", CallingConvention:=C_nCallConv)>
+   Private Function OblanorBBoxToGlob_64(ByRef PtMin As Point3d, ByRef PtMax As Point3d, ByRef PtO1 As Point3d, ByRef VtX1 As Vector3d, ByRef VtY1 As Vector3d, ByRef VtZ1 As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorBBoxToLoc", CallingConvention:=C_nCallConv)>
+   Private Function OblanorBBoxToLoc_64(ByRef PtMin As Point3d, ByRef PtMax As Point3d, ByRef PtO1 As Point3d, ByRef VtX1 As Vector3d, ByRef VtY1 As Vector3d, ByRef VtZ1 As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorBBoxLocToLoc", CallingConvention:=C_nCallConv)>
+   Private Function OblanorBBoxLocToLoc_64(ByRef PtMin As Point3d, ByRef PtMax As Point3d, ByRef PtO1 As Point3d, ByRef VtX1 As Vector3d, ByRef VtY1 As Vector3d, ByRef VtZ1 As Vector3d, ByRef PtO2 As Point3d, ByRef VtX2 As Vector3d, ByRef VtY2 As Vector3d, ByRef VtZ2 As Vector3d) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorLoadMessages", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+   Private Function OblanorLoadMessages_64(ByVal sMsgFilePath As String) As Boolean
+   End Function
+   <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetMsg", CallingConvention:=C_nCallConv)>
+   Private Function OblanorGetMsg_64(ByVal nId As Integer) As IntPtr
+   End Function
+
 End Module

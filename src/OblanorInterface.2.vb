@@ -825,4 +825,449 @@ Partial Public Module OblanorInterface
 
 #End Region
 
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 32 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorImportPnt", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportPnt_32(ByVal sFilePath As String, ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorImportStl", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportStl_32(ByVal sFilePath As String, ByVal dScaleFactor As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorImportOff", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportOff_32(ByVal sFilePath As String, ByVal dScaleFactor As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorImportPly", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportPly_32(ByVal sFilePath As String, ByVal dScaleFactor As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorImport3MF", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImport3MF_32(ByVal sFilePath As String, ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorImport3dm", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImport3dm_32(ByVal sFilePath As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAdvancedImportIsEnabled", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAdvancedImportIsEnabled_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAdvancedImport", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorAdvancedImport_32(ByVal sFilePath As String, ByVal dLinTol As Double, ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorExportDxf", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorExportDxf_32(ByVal nId As Integer, ByVal sFilePath As String, ByVal nFlag As Integer, ByVal nFilter As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorExportStl", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorExportStl_32(ByVal nId As Integer, ByVal sFilePath As String, ByVal nFilter As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorExport3MF", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorExport3MF_32(ByVal nId As Integer, ByVal sFilePath As String, ByVal nFilter As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorExport3dm", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorExport3dm_32(ByVal nId As Integer, ByVal sFilePath As String, ByVal nFilter As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorExportSvg", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorExportSvg_32(ByVal nId As Integer, ByVal sFilePath As String, ByVal nFilter As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetThreeJSLibDir", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetThreeJSLibDir_32(ByVal sThreeJSLibDir As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorExportThreeJS", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorExportThreeJS_32(ByVal nId As Integer, ByVal sFilePath As String, ByVal nFilter As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorInitBeamMgr", CallingConvention:=C_nCallConv)>
+    Private Function OblanorInitBeamMgr_32(ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamSetFlag", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamSetFlag_32(ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamCreatePart", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamCreatePart_32() As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamSetPart", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamSetPart_32(ByVal nPartId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamErasePart", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamErasePart_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamUpdatePart", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamUpdatePart_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamSetPartProdNbr", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamSetPartProdNbr_32(ByVal nProdNbr As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamSetPartName", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorBeamSetPartName_32(ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamSetPartCount", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamSetPartCount_32(ByVal nCount As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamSetPartBox", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamSetPartBox_32(ByVal dLength As Double, ByVal dHeight As Double, ByVal dWidth As Double, ByVal bUpdate As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamGetSideData", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamGetSideData_32(ByVal nSide As Integer, ByRef ptOri As Point3d, ByRef vtLen As Vector3d, ByRef vtTkt As Vector3d, ByRef vtDir As Vector3d, ByRef dLength As Double, ByRef dWidth As Double, ByRef dHeight As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamShowFacesName", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamShowFacesName_32(ByVal bShow As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamShowLoadingSide", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamShowLoadingSide_32(ByVal bShow As Boolean, ByVal bFromLeft As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamAddProcess", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorBeamAddProcess_32(ByVal nGroup As Integer, ByVal nProc As Integer, ByVal nSide As Integer, ByVal sDes As String, ByVal nProcId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal nVParCount As Integer, ByVal vPar() As Double, ByVal sPar As String, ByVal sUAtts As String, ByVal nCrvId As Integer, ByVal nCrv2Id As Integer, ByVal bUpdate As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamModifyProcess", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorBeamModifyProcess_32(ByVal nGeomId As Integer, ByVal nGroup As Integer, ByVal nProc As Integer, ByVal nSide As Integer, ByVal sDes As String, ByVal nProcId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal nVParCount As Integer, ByVal vPar() As Double, ByVal sPar As String, ByVal sUAtts As String, ByVal nCrvId As Integer, ByVal nCrv2Id As Integer, ByVal bUpdate As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamEraseProcess", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamEraseProcess_32(ByVal nGeomId As Integer, ByVal bUpdate As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamEnableProcess", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamEnableProcess_32(ByVal nGeomId As Integer, ByVal bEnable As Boolean, ByVal bUpdate As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamCalcAllSolids", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamCalcAllSolids_32(ByVal bShow As Boolean, ByVal bRecalc As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamShowAllSolids", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamShowAllSolids_32(ByVal bShow As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamCalcSolid", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamCalcSolid_32(ByVal nPartId As Integer, ByVal bRecalc As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamGetSolid", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamGetSolid_32(ByVal nPartId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamShowSolid", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamShowSolid_32(ByVal nPartId As Integer, ByVal bShow As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamGetBuildingIsOn", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamGetBuildingIsOn_32(ByVal nAssGrpId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorBeamShowBuilding", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamShowBuilding_32(ByVal nAssGrpId As Integer, ByVal bShow As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorInitTscExec", CallingConvention:=C_nCallConv)>
+    Private Function OblanorInitTscExec_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTscExecFile", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTscExecFile_32(ByVal sFilePath As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTscExecLine", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTscExecLine_32(ByVal sLine As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaCreateGlobTable", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaCreateGlobTable_32(ByVal sVar As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaSetGlobBoolVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaSetGlobBoolVar_32(ByVal sVar As String, ByVal bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaSetGlobIntVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaSetGlobIntVar_32(ByVal sVar As String, ByVal nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaSetGlobNumVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaSetGlobNumVar_32(ByVal sVar As String, ByVal dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaSetGlobStringVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaSetGlobStringVar_32(ByVal sVar As String, ByVal sVal As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaSetGlobVectorVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaSetGlobVectorVar_32(ByVal sVar As String, ByRef vtVal As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaSetGlobPointVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaSetGlobPointVar_32(ByVal sVar As String, ByRef ptVal As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaGetGlobBoolVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaGetGlobBoolVar_32(ByVal sVar As String, ByRef bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaGetGlobIntVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaGetGlobIntVar_32(ByVal sVar As String, ByRef nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaGetGlobNumVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaGetGlobNumVar_32(ByVal sVar As String, ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaGetGlobStringVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaGetGlobStringVar_32(ByVal sVar As String, ByRef psVal As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaGetGlobVectorVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaGetGlobVectorVar_32(ByVal sVar As String, ByRef vtVal As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaGetGlobPointVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaGetGlobPointVar_32(ByVal sVar As String, ByRef ptVal As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaResetGlobVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaResetGlobVar_32(ByVal sVar As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaExistsFunction", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaExistsFunction_32(ByVal sFun As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaCallFunction", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaCallFunction_32(ByVal sFun As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaEvalNumExpr", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaEvalNumExpr_32(ByVal sLine As String, ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaEvalStringExpr", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaEvalStringExpr_32(ByVal sLine As String, ByRef psVal As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaExecLine", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaExecLine_32(ByVal sLine As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaExecFile", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaExecFile_32(ByVal sFilePath As String, ByVal bLogInfo As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaRequire", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaRequire_32(ByVal sFilePath As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLuaGetLastError", CallingConvention:=C_nCallConv)>
+    Private Function OblanorLuaGetLastError_32(ByRef psVal As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateGroup", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateGroup_32(ByVal nParentId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateGeoPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateGeoPoint_32(ByVal nParentId As Integer, ByRef PtP As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateGeoVector", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateGeoVector_32(ByVal nParentId As Integer, ByRef vtV As Vector3d, ByRef PtB As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateGeoFrame", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateGeoFrame_32(ByVal nParentId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateLine", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateLine_32(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtEnd As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateLineEx", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateLineEx_32(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByVal nSepS As SEP, ByVal nIdS As Integer, ByRef PtEnd As Point3d, ByVal nSepE As SEP, ByVal nIdE As Integer, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateLinePDL", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateLinePDL_32(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByVal dDirDeg As Double, ByVal dLen As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateLinePVL", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateLinePVL_32(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef VtDir As Vector3d, ByVal dLen As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateCircle", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCircle_32(ByVal nParentId As Integer, ByRef PtCen As Point3d, ByVal dRad As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 64 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorImportPnt", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportPnt_64(ByVal sFilePath As String, ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorImportStl", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportStl_64(ByVal sFilePath As String, ByVal dScaleFactor As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorImportOff", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportOff_64(ByVal sFilePath As String, ByVal dScaleFactor As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorImportPly", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportPly_64(ByVal sFilePath As String, ByVal dScaleFactor As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorImport3MF", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImport3MF_64(ByVal sFilePath As String, ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorImport3dm", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImport3dm_64(ByVal sFilePath As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAdvancedImportIsEnabled", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAdvancedImportIsEnabled_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAdvancedImport", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorAdvancedImport_64(ByVal sFilePath As String, ByVal dLinTol As Double, ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorExportDxf", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorExportDxf_64(ByVal nId As Integer, ByVal sFilePath As String, ByVal nFlag As Integer, ByVal nFilter As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorExportStl", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorExportStl_64(ByVal nId As Integer, ByVal sFilePath As String, ByVal nFilter As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorExport3MF", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorExport3MF_64(ByVal nId As Integer, ByVal sFilePath As String, ByVal nFilter As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorExport3dm", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorExport3dm_64(ByVal nId As Integer, ByVal sFilePath As String, ByVal nFilter As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorExportSvg", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorExportSvg_64(ByVal nId As Integer, ByVal sFilePath As String, ByVal nFilter As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetThreeJSLibDir", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetThreeJSLibDir_64(ByVal sThreeJSLibDir As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorExportThreeJS", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorExportThreeJS_64(ByVal nId As Integer, ByVal sFilePath As String, ByVal nFilter As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorInitBeamMgr", CallingConvention:=C_nCallConv)>
+    Private Function OblanorInitBeamMgr_64(ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamSetFlag", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamSetFlag_64(ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamCreatePart", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamCreatePart_64() As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamSetPart", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamSetPart_64(ByVal nPartId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamErasePart", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamErasePart_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamUpdatePart", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamUpdatePart_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamSetPartProdNbr", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamSetPartProdNbr_64(ByVal nProdNbr As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamSetPartName", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorBeamSetPartName_64(ByVal sName As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamSetPartCount", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamSetPartCount_64(ByVal nCount As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamSetPartBox", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamSetPartBox_64(ByVal dLength As Double, ByVal dHeight As Double, ByVal dWidth As Double, ByVal bUpdate As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamGetSideData", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamGetSideData_64(ByVal nSide As Integer, ByRef ptOri As Point3d, ByRef vtLen As Vector3d, ByRef vtTkt As Vector3d, ByRef vtDir As Vector3d, ByRef dLength As Double, ByRef dWidth As Double, ByRef dHeight As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamShowFacesName", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamShowFacesName_64(ByVal bShow As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamShowLoadingSide", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamShowLoadingSide_64(ByVal bShow As Boolean, ByVal bFromLeft As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamAddProcess", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorBeamAddProcess_64(ByVal nGroup As Integer, ByVal nProc As Integer, ByVal nSide As Integer, ByVal sDes As String, ByVal nProcId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal nVParCount As Integer, ByVal vPar() As Double, ByVal sPar As String, ByVal sUAtts As String, ByVal nCrvId As Integer, ByVal nCrv2Id As Integer, ByVal bUpdate As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamModifyProcess", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorBeamModifyProcess_64(ByVal nGeomId As Integer, ByVal nGroup As Integer, ByVal nProc As Integer, ByVal nSide As Integer, ByVal sDes As String, ByVal nProcId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal nVParCount As Integer, ByVal vPar() As Double, ByVal sPar As String, ByVal sUAtts As String, ByVal nCrvId As Integer, ByVal nCrv2Id As Integer, ByVal bUpdate As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamEraseProcess", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamEraseProcess_64(ByVal nGeomId As Integer, ByVal bUpdate As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamEnableProcess", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamEnableProcess_64(ByVal nGeomId As Integer, ByVal bEnable As Boolean, ByVal bUpdate As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamCalcAllSolids", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamCalcAllSolids_64(ByVal bShow As Boolean, ByVal bRecalc As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamShowAllSolids", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamShowAllSolids_64(ByVal bShow As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamCalcSolid", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamCalcSolid_64(ByVal nPartId As Integer, ByVal bRecalc As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamGetSolid", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamGetSolid_64(ByVal nPartId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamShowSolid", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamShowSolid_64(ByVal nPartId As Integer, ByVal bShow As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamGetBuildingIsOn", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamGetBuildingIsOn_64(ByVal nAssGrpId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorBeamShowBuilding", CallingConvention:=C_nCallConv)>
+    Private Function OblanorBeamShowBuilding_64(ByVal nAssGrpId As Integer, ByVal bShow As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorInitTscExec", CallingConvention:=C_nCallConv)>
+    Private Function OblanorInitTscExec_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTscExecFile", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTscExecFile_64(ByVal sFilePath As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTscExecLine", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorTscExecLine_64(ByVal sLine As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaCreateGlobTable", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaCreateGlobTable_64(ByVal sVar As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaSetGlobBoolVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaSetGlobBoolVar_64(ByVal sVar As String, ByVal bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaSetGlobIntVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaSetGlobIntVar_64(ByVal sVar As String, ByVal nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaSetGlobNumVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaSetGlobNumVar_64(ByVal sVar As String, ByVal dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaSetGlobStringVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaSetGlobStringVar_64(ByVal sVar As String, ByVal sVal As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaSetGlobVectorVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaSetGlobVectorVar_64(ByVal sVar As String, ByRef vtVal As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaSetGlobPointVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaSetGlobPointVar_64(ByVal sVar As String, ByRef ptVal As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaGetGlobBoolVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaGetGlobBoolVar_64(ByVal sVar As String, ByRef bVal As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaGetGlobIntVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaGetGlobIntVar_64(ByVal sVar As String, ByRef nVal As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaGetGlobNumVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaGetGlobNumVar_64(ByVal sVar As String, ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaGetGlobStringVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaGetGlobStringVar_64(ByVal sVar As String, ByRef psVal As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaGetGlobVectorVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaGetGlobVectorVar_64(ByVal sVar As String, ByRef vtVal As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaGetGlobPointVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaGetGlobPointVar_64(ByVal sVar As String, ByRef ptVal As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaResetGlobVar", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaResetGlobVar_64(ByVal sVar As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaExistsFunction", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaExistsFunction_64(ByVal sFun As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaCallFunction", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaCallFunction_64(ByVal sFun As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaEvalNumExpr", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaEvalNumExpr_64(ByVal sLine As String, ByRef dVal As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaEvalStringExpr", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaEvalStringExpr_64(ByVal sLine As String, ByRef psVal As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaExecLine", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaExecLine_64(ByVal sLine As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaExecFile", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaExecFile_64(ByVal sFilePath As String, ByVal bLogInfo As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaRequire", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorLuaRequire_64(ByVal sFilePath As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLuaGetLastError", CallingConvention:=C_nCallConv)>
+    Private Function OblanorLuaGetLastError_64(ByRef psVal As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateGroup", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateGroup_64(ByVal nParentId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateGeoPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateGeoPoint_64(ByVal nParentId As Integer, ByRef PtP As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateGeoVector", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateGeoVector_64(ByVal nParentId As Integer, ByRef vtV As Vector3d, ByRef PtB As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateGeoFrame", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateGeoFrame_64(ByVal nParentId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateLine", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateLine_64(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtEnd As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateLineEx", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateLineEx_64(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByVal nSepS As SEP, ByVal nIdS As Integer, ByRef PtEnd As Point3d, ByVal nSepE As SEP, ByVal nIdE As Integer, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateLinePDL", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateLinePDL_64(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByVal dDirDeg As Double, ByVal dLen As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateLinePVL", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateLinePVL_64(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef VtDir As Vector3d, ByVal dLen As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateCircle", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCircle_64(ByVal nParentId As Integer, ByRef PtCen As Point3d, ByVal dRad As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+
 End Module

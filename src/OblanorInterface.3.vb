@@ -533,4 +533,287 @@ Partial Public Module OblanorInterface
         End If
     End Function
 
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 32 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateCircleCP", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCircleCP_32(ByVal nParentId As Integer, ByRef PtCen As Point3d, ByRef PtOn As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateCircleCPEx", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCircleCPEx_32(ByVal nParentId As Integer, ByRef PtCen As Point3d, ByRef PtOn As Point3d, ByVal nSepO As SEP, ByVal nIdO As Integer, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateCircle2P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCircle2P_32(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtEnd As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateCircle3P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCircle3P_32(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtMid As Point3d, ByRef PtEnd As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateArc", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateArc_32(ByVal nParentId As Integer, ByRef PtCen As Point3d, ByVal dRad As Double, ByVal dAngIniDeg As Double, ByVal dAngCenDeg As Double, ByVal dDeltaN As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateArc3P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateArc3P_32(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtMid As Point3d, ByRef PtEnd As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateArcC2P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateArcC2P_32(ByVal nParentId As Integer, ByRef PtCen As Point3d, ByRef PtStart As Point3d, ByRef PtEnd As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateArcC2PEx", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateArcC2PEx_32(ByVal nParentId As Integer, ByRef PtCen As Point3d, ByRef PtStart As Point3d, ByVal nSepS As SEP, ByVal nIdS As Integer, ByRef PtEnd As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateArc2PR", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateArc2PR_32(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtEnd As Point3d, ByVal dRad As Double, ByVal bCCW As Boolean, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateArc2PD", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateArc2PD_32(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtEnd As Point3d, ByVal dDirSDeg As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateArc2PDEx", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateArc2PDEx_32(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtEnd As Point3d, ByVal nSepE As SEP, ByVal nIdE As Integer, ByVal dDirSDeg As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateArc2PV", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateArc2PV_32(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtEnd As Point3d, ByRef VtDirS As Vector3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateBiArc", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateBiArc_32(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtEnd As Point3d, ByVal dDirSDeg As Double, ByVal dDirEDeg As Double, ByVal dPar As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateCurveFillet", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCurveFillet_32(ByVal nParentId As Integer, ByVal nCrv1 As Integer, ByRef PtNear1 As Point3d, ByVal nCrv2 As Integer, ByRef PtNear2 As Point3d, ByVal dRad As Double, ByVal bTrimExt As Boolean, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateCurveChamfer", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCurveChamfer_32(ByVal nParentId As Integer, ByVal nCrv1 As Integer, ByRef PtNear1 As Point3d, ByVal nCrv2 As Integer, ByRef PtNear2 As Point3d, ByVal dDist As Double, ByVal bTrimExt As Boolean, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateCurveBezier", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCurveBezier_32(ByVal nParentId As Integer, ByVal nNumCtrlPts As Integer, ByVal dData() As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateCurveCompo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCurveCompo_32(ByVal nParentId As Integer, ByVal nCrvIdCount As Integer, ByVal nCrvId() As Integer, ByVal bCrvErase As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateCurveCompoByChain", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCurveCompoByChain_32(ByVal nParentId As Integer, ByVal nNumCrv As Integer, ByVal nCrvId() As Integer, ByRef PtNearStart As Point3d, ByVal bCrvErase As Boolean, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateCurveCompoByReorder", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCurveCompoByReorder_32(ByVal nParentId As Integer, ByVal nNumCrv As Integer, ByVal nCrvId() As Integer, ByRef PtNearStart As Point3d, ByVal bCrvErase As Boolean, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateRectangle2P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateRectangle2P_32(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtCross As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateRectangle3P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateRectangle3P_32(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtCross As Point3d, ByRef PtDir As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreatePolygonFromRadius", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreatePolygonFromRadius_32(ByVal nParentId As Integer, ByVal nNumSides As Integer, ByRef PtCen As Point3d, ByRef PtCorn As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreatePolygonFromApothem", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreatePolygonFromApothem_32(ByVal nParentId As Integer, ByVal nNumSides As Integer, ByRef PtCen As Point3d, ByRef PtMid As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreatePolygonFromSide", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreatePolygonFromSide_32(ByVal nParentId As Integer, ByVal nNumSides As Integer, ByRef PtStart As Point3d, ByRef PtFin As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfBezierGetCurveU", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfBezierGetCurveU_32(ByVal nIdSurf As Integer, ByVal dV As Double, ByVal nDestGroup As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfBezierGetCurveV", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfBezierGetCurveV_32(ByVal nIdSurf As Integer, ByVal dU As Double, ByVal nDestGroup As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateSurfFrRectangle", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfFrRectangle_32(ByVal nParentId As Integer, ByRef ptMin As Point3d, ByRef ptMax As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateSurfFlatRegion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfFlatRegion_32(ByVal nParentId As Integer, ByVal nCrvIdCount As Integer, ByVal nCrvId() As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateSurfTmBBox", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmBBox_32(ByVal nParentId As Integer, ByRef ptMin As Point3d, ByRef ptMax As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateSurfTmSphere", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmSphere_32(ByVal nParentId As Integer, ByRef ptOrig As Point3d, ByVal dRad As Double, ByVal dLinTol As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateSurfTmByFlatContour", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmByFlatContour_32(ByVal nParentId As Integer, ByVal nCrvId As Integer, ByVal dLinTol As Double) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateSurfTmByRegion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmByRegion_32(ByVal nParentId As Integer, ByVal nCrvIdCount As Integer, ByVal nCrvId() As Integer, ByVal dLinTol As Double) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateSurfTmByExtrusion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmByExtrusion_32(ByVal nParentId As Integer, ByVal nNumCrv As Integer, ByVal nCrvId() As Integer, ByRef VtExtr As Vector3d, ByVal dLinTol As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateSurfTmByRegionExtrusion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmByRegionExtrusion_32(ByVal nParentId As Integer, ByVal nNumCrv As Integer, ByVal nCrvId() As Integer, ByRef VtExtr As Vector3d, ByVal dLinTol As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateSurfTmByRevolve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmByRevolve_32(ByVal nParentId As Integer, ByVal nCrvId As Integer, ByRef PtAx As Point3d, ByRef VtAx As Vector3d, ByVal bCapEnds As Boolean, ByVal dLinTol As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateSurfTmByScrewing", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmByScrewing_32(ByVal nParentId As Integer, ByVal nCrvId As Integer, ByRef PtAx As Point3d, ByRef VtAx As Vector3d, ByVal dAngRotDeg As Double, ByVal dMove As Double, ByVal bCapEnds As Boolean, ByVal dLinTol As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateSurfTmSwept", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmSwept_32(ByVal nParentId As Integer, ByVal nSectId As Integer, ByVal nGuideId As Integer, ByRef VtAx As Vector3d, ByVal bCapEnds As Boolean, ByVal dLinTol As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateSurfTmRuled", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmRuled_32(ByVal nParentId As Integer, ByVal nCrvId1 As Integer, ByVal nCrvId2 As Integer, ByVal nType As Integer, ByVal dLinTol As Double) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateSurfTmByTriangles", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmByTriangles_32(ByVal nParentId As Integer, ByVal nNumSrf As Integer, ByVal nSrfId() As Integer, ByVal bSrfErase As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateSurfTmBySewing", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmBySewing_32(ByVal nParentId As Integer, ByVal nNumSrf As Integer, ByVal nSrfId() As Integer, ByVal bSrfErase As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateText", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateText_32(ByVal nParentId As Integer, ByRef ptP As Point3d, ByVal sText As String, ByVal dH As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateTextEx", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateTextEx_32(ByVal nParentId As Integer, ByRef ptP As Point3d, ByVal dAngRotDeg As Double, ByVal sText As String, ByVal sFont As String, ByVal bItalic As Boolean, ByVal dH As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateTextAdv", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateTextAdv_32(ByVal nParentId As Integer, ByRef ptP As Point3d, ByVal dAngRotDeg As Double, ByVal sText As String, ByVal sFont As String, ByVal nW As Integer, ByVal bItalic As Boolean, ByVal dH As Double, ByVal dRat As Double, ByVal dAddAdv As Double, ByVal nInsPos As Integer, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetCurrDimensionStyle", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetCurrDimensionStyle_32(ByVal dExtLineLen As Double, ByVal dArrowLen As Double, ByVal dTextDist As Double, ByVal nLenIsMM As Integer, ByVal nDecDigit As Integer, ByVal sFont As String, ByVal dTextHeight As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorResetCurrDimensionStyle", CallingConvention:=C_nCallConv)>
+    Private Function OblanorResetCurrDimensionStyle_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateHorizontalDimension", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateHorizontalDimension_32(ByVal nParentId As Integer, ByRef ptP1 As Point3d, ByRef ptP2 As Point3d, ByRef ptDim As Point3d, ByVal sText As String, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 64 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateCircleCP", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCircleCP_64(ByVal nParentId As Integer, ByRef PtCen As Point3d, ByRef PtOn As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateCircleCPEx", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCircleCPEx_64(ByVal nParentId As Integer, ByRef PtCen As Point3d, ByRef PtOn As Point3d, ByVal nSepO As SEP, ByVal nIdO As Integer, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateCircle2P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCircle2P_64(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtEnd As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateCircle3P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCircle3P_64(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtMid As Point3d, ByRef PtEnd As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateArc", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateArc_64(ByVal nParentId As Integer, ByRef PtCen As Point3d, ByVal dRad As Double, ByVal dAngIniDeg As Double, ByVal dAngCenDeg As Double, ByVal dDeltaN As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateArc3P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateArc3P_64(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtMid As Point3d, ByRef PtEnd As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateArcC2P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateArcC2P_64(ByVal nParentId As Integer, ByRef PtCen As Point3d, ByRef PtStart As Point3d, ByRef PtEnd As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateArcC2PEx", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateArcC2PEx_64(ByVal nParentId As Integer, ByRef PtCen As Point3d, ByRef PtStart As Point3d, ByVal nSepS As SEP, ByVal nIdS As Integer, ByRef PtEnd As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateArc2PR", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateArc2PR_64(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtEnd As Point3d, ByVal dRad As Double, ByVal bCCW As Boolean, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateArc2PD", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateArc2PD_64(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtEnd As Point3d, ByVal dDirSDeg As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateArc2PDEx", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateArc2PDEx_64(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtEnd As Point3d, ByVal nSepE As SEP, ByVal nIdE As Integer, ByVal dDirSDeg As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateArc2PV", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateArc2PV_64(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtEnd As Point3d, ByRef VtDirS As Vector3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateBiArc", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateBiArc_64(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtEnd As Point3d, ByVal dDirSDeg As Double, ByVal dDirEDeg As Double, ByVal dPar As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateCurveFillet", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCurveFillet_64(ByVal nParentId As Integer, ByVal nCrv1 As Integer, ByRef PtNear1 As Point3d, ByVal nCrv2 As Integer, ByRef PtNear2 As Point3d, ByVal dRad As Double, ByVal bTrimExt As Boolean, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateCurveChamfer", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCurveChamfer_64(ByVal nParentId As Integer, ByVal nCrv1 As Integer, ByRef PtNear1 As Point3d, ByVal nCrv2 As Integer, ByRef PtNear2 As Point3d, ByVal dDist As Double, ByVal bTrimExt As Boolean, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateCurveBezier", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCurveBezier_64(ByVal nParentId As Integer, ByVal nNumCtrlPts As Integer, ByVal dData() As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateCurveCompo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCurveCompo_64(ByVal nParentId As Integer, ByVal nCrvIdCount As Integer, ByVal nCrvId() As Integer, ByVal bCrvErase As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateCurveCompoByChain", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCurveCompoByChain_64(ByVal nParentId As Integer, ByVal nNumCrv As Integer, ByVal nCrvId() As Integer, ByRef PtNearStart As Point3d, ByVal bCrvErase As Boolean, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateCurveCompoByReorder", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateCurveCompoByReorder_64(ByVal nParentId As Integer, ByVal nNumCrv As Integer, ByVal nCrvId() As Integer, ByRef PtNearStart As Point3d, ByVal bCrvErase As Boolean, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateRectangle2P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateRectangle2P_64(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtCross As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateRectangle3P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateRectangle3P_64(ByVal nParentId As Integer, ByRef PtStart As Point3d, ByRef PtCross As Point3d, ByRef PtDir As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreatePolygonFromRadius", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreatePolygonFromRadius_64(ByVal nParentId As Integer, ByVal nNumSides As Integer, ByRef PtCen As Point3d, ByRef PtCorn As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreatePolygonFromApothem", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreatePolygonFromApothem_64(ByVal nParentId As Integer, ByVal nNumSides As Integer, ByRef PtCen As Point3d, ByRef PtMid As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreatePolygonFromSide", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreatePolygonFromSide_64(ByVal nParentId As Integer, ByVal nNumSides As Integer, ByRef PtStart As Point3d, ByRef PtFin As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfBezierGetCurveU", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfBezierGetCurveU_64(ByVal nIdSurf As Integer, ByVal dV As Double, ByVal nDestGroup As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfBezierGetCurveV", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfBezierGetCurveV_64(ByVal nIdSurf As Integer, ByVal dU As Double, ByVal nDestGroup As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateSurfFrRectangle", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfFrRectangle_64(ByVal nParentId As Integer, ByRef ptMin As Point3d, ByRef ptMax As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateSurfFlatRegion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfFlatRegion_64(ByVal nParentId As Integer, ByVal nCrvIdCount As Integer, ByVal nCrvId() As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateSurfTmBBox", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmBBox_64(ByVal nParentId As Integer, ByRef ptMin As Point3d, ByRef ptMax As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateSurfTmSphere", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmSphere_64(ByVal nParentId As Integer, ByRef ptOrig As Point3d, ByVal dRad As Double, ByVal dLinTol As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateSurfTmByFlatContour", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmByFlatContour_64(ByVal nParentId As Integer, ByVal nCrvId As Integer, ByVal dLinTol As Double) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateSurfTmByRegion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmByRegion_64(ByVal nParentId As Integer, ByVal nCrvIdCount As Integer, ByVal nCrvId() As Integer, ByVal dLinTol As Double) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateSurfTmByExtrusion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmByExtrusion_64(ByVal nParentId As Integer, ByVal nNumCrv As Integer, ByVal nCrvId() As Integer, ByRef VtExtr As Vector3d, ByVal dLinTol As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateSurfTmByRegionExtrusion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmByRegionExtrusion_64(ByVal nParentId As Integer, ByVal nNumCrv As Integer, ByVal nCrvId() As Integer, ByRef VtExtr As Vector3d, ByVal dLinTol As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateSurfTmByRevolve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmByRevolve_64(ByVal nParentId As Integer, ByVal nCrvId As Integer, ByRef PtAx As Point3d, ByRef VtAx As Vector3d, ByVal bCapEnds As Boolean, ByVal dLinTol As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateSurfTmByScrewing", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmByScrewing_64(ByVal nParentId As Integer, ByVal nCrvId As Integer, ByRef PtAx As Point3d, ByRef VtAx As Vector3d, ByVal dAngRotDeg As Double, ByVal dMove As Double, ByVal bCapEnds As Boolean, ByVal dLinTol As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateSurfTmSwept", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmSwept_64(ByVal nParentId As Integer, ByVal nSectId As Integer, ByVal nGuideId As Integer, ByRef VtAx As Vector3d, ByVal bCapEnds As Boolean, ByVal dLinTol As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateSurfTmRuled", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmRuled_64(ByVal nParentId As Integer, ByVal nCrvId1 As Integer, ByVal nCrvId2 As Integer, ByVal nType As Integer, ByVal dLinTol As Double) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateSurfTmByTriangles", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmByTriangles_64(ByVal nParentId As Integer, ByVal nNumSrf As Integer, ByVal nSrfId() As Integer, ByVal bSrfErase As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateSurfTmBySewing", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateSurfTmBySewing_64(ByVal nParentId As Integer, ByVal nNumSrf As Integer, ByVal nSrfId() As Integer, ByVal bSrfErase As Boolean) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateText", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateText_64(ByVal nParentId As Integer, ByRef ptP As Point3d, ByVal sText As String, ByVal dH As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateTextEx", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateTextEx_64(ByVal nParentId As Integer, ByRef ptP As Point3d, ByVal dAngRotDeg As Double, ByVal sText As String, ByVal sFont As String, ByVal bItalic As Boolean, ByVal dH As Double, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateTextAdv", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateTextAdv_64(ByVal nParentId As Integer, ByRef ptP As Point3d, ByVal dAngRotDeg As Double, ByVal sText As String, ByVal sFont As String, ByVal nW As Integer, ByVal bItalic As Boolean, ByVal dH As Double, ByVal dRat As Double, ByVal dAddAdv As Double, ByVal nInsPos As Integer, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetCurrDimensionStyle", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetCurrDimensionStyle_64(ByVal dExtLineLen As Double, ByVal dArrowLen As Double, ByVal dTextDist As Double, ByVal nLenIsMM As Integer, ByVal nDecDigit As Integer, ByVal sFont As String, ByVal dTextHeight As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorResetCurrDimensionStyle", CallingConvention:=C_nCallConv)>
+    Private Function OblanorResetCurrDimensionStyle_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateHorizontalDimension", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateHorizontalDimension_64(ByVal nParentId As Integer, ByRef ptP1 As Point3d, ByRef ptP2 As Point3d, ByRef ptDim As Point3d, ByVal sText As String, ByVal nRefType As GDB_RT) As Integer
+    End Function
+
 End Module

@@ -733,4 +733,431 @@ Partial Public Module OblanorInterface
     End Function
 #End Region
 
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 32 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateVerticalDimension", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateVerticalDimension_32(ByVal nParentId As Integer, ByRef ptP1 As Point3d, ByRef ptP2 As Point3d, ByRef ptDim As Point3d, ByVal sText As String, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateAlignedDimension", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateAlignedDimension_32(ByVal nParentId As Integer, ByRef ptP1 As Point3d, ByRef ptP2 As Point3d, ByRef ptDim As Point3d, ByVal sText As String, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateAngularDimension", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateAngularDimension_32(ByVal nParentId As Integer, ByRef ptV As Point3d, ByRef ptP1 As Point3d, ByRef ptP2 As Point3d, ByRef ptDim As Point3d, ByVal sText As String, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateAngularDimensionEx", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateAngularDimensionEx_32(ByVal nParentId As Integer, ByRef ptV1 As Point3d, ByRef ptP1 As Point3d, ByRef ptV2 As Point3d, ByRef ptP2 As Point3d, ByRef ptDim As Point3d, ByVal sText As String, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateDiametralDimension", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateDiametralDimension_32(ByVal nParentId As Integer, ByVal nCrvId As Integer, ByRef ptDim As Point3d, ByVal sText As String, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateRadialDimension", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateRadialDimension_32(ByVal nParentId As Integer, ByVal nCrvId As Integer, ByRef ptDim As Point3d, ByVal sText As String, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorChangeGroupFrame", CallingConvention:=C_nCallConv)>
+    Private Function OblanorChangeGroupFrame_32(ByVal nId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorChangeVectorBase", CallingConvention:=C_nCallConv)>
+    Private Function OblanorChangeVectorBase_32(ByVal nId As Integer, ByRef PtBase As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorInvertVector", CallingConvention:=C_nCallConv)>
+    Private Function OblanorInvertVector_32(ByVal nVecIdCount As Integer, ByVal nVecId() As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorFlipText", CallingConvention:=C_nCallConv)>
+    Private Function OblanorFlipText_32(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMirrorText", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMirrorText_32(ByVal nId As Integer, ByVal bOnL As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyText", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorModifyText_32(ByVal nId As Integer, ByVal sText As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorChangeTextFont", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorChangeTextFont_32(ByVal nId As Integer, ByVal sNewFont As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorChangeTextHeight", CallingConvention:=C_nCallConv)>
+    Private Function OblanorChangeTextHeight_32(ByVal nId As Integer, ByVal dNewH As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorChangeTextItalic", CallingConvention:=C_nCallConv)>
+    Private Function OblanorChangeTextItalic_32(ByVal nId As Integer, ByVal bNewItalic As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorExplodeText", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExplodeText_32(ByVal nId As Integer, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorInvertCurve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorInvertCurve_32(ByVal nCrvIdCount As Integer, ByVal nCrvId() As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorOffsetCurve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorOffsetCurve_32(ByVal nId As Integer, ByVal dDist As Double, ByVal nType As OFF_TYPE) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorOffsetCurveAdv", CallingConvention:=C_nCallConv)>
+    Private Function OblanorOffsetCurveAdv_32(ByVal nId As Integer, ByVal dDist As Double, ByVal nType As OFF_TYPE, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorApproxCurve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorApproxCurve_32(ByVal nId As Integer, ByVal nApprType As Integer, ByVal dLinTol As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorProjectCurveOnPlane", CallingConvention:=C_nCallConv)>
+    Private Function OblanorProjectCurveOnPlane_32(ByVal nId As Integer, ByRef PtOn As Point3d, ByRef VtN As Vector3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorChangeClosedCurveStartPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorChangeClosedCurveStartPoint_32(ByVal nId As Integer, ByRef PtStart As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyCurveStartPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCurveStartPoint_32(ByVal nId As Integer, ByRef PtStart As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyCurveEndPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCurveEndPoint_32(ByVal nId As Integer, ByRef PtEnd As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyCurveExtrusion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCurveExtrusion_32(ByVal nId As Integer, ByRef VtExtr As Vector3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyCurveThickness", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCurveThickness_32(ByVal nId As Integer, ByVal dTh As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTrimCurveStartAtLen", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTrimCurveStartAtLen_32(ByVal nId As Integer, ByVal dLen As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTrimCurveEndAtLen", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTrimCurveEndAtLen_32(ByVal nId As Integer, ByVal dLen As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorExtendCurveStartByLen", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExtendCurveStartByLen_32(ByVal nId As Integer, ByVal dLen As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorExtendCurveEndByLen", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExtendCurveEndByLen_32(ByVal nId As Integer, ByVal dLen As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTrimExtendCurveByLen", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTrimExtendCurveByLen_32(ByVal nId As Integer, ByVal dLen As Double, ByRef PtNear As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTrimCurveWithRegion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTrimCurveWithRegion_32(ByVal nCrvId As Integer, ByVal nRegId As Integer, ByVal bInVsOut As Boolean, ByVal bOn As Boolean, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSplitCurve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSplitCurve_32(ByVal nId As Integer, ByVal nParts As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSplitCurveAtPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSplitCurveAtPoint_32(ByVal nId As Integer, ByRef PtOn As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyCircleCP", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCircleCP_32(ByVal nId As Integer, ByRef PtOn As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyCircle3P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCircle3P_32(ByVal nId As Integer, ByRef Pt1 As Point3d, ByRef Pt2 As Point3d, ByRef Pt3 As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyArcRadius", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyArcRadius_32(ByVal nId As Integer, ByVal dRad As Double, ByVal bKeepCenter As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyArcC2P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyArcC2P_32(ByVal nId As Integer, ByRef PtEnd As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyArc3P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyArc3P_32(ByVal nId As Integer, ByRef PtMid As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyArcByFlip", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyArcByFlip_32(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyArcToExplementary", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyArcToExplementary_32(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCloseCurveCompo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCloseCurveCompo_32(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAddCurveCompoCurve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAddCurveCompoCurve_32(ByVal nId As Integer, ByVal nAddCrvId As Integer, ByVal bEraseOrig As Boolean, ByVal bEndVsStart As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAddCurveCompoLine", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAddCurveCompoLine_32(ByVal nId As Integer, ByRef PtNew As Point3d, ByVal bEndVsStart As Boolean, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAddCurveCompoArcTg", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAddCurveCompoArcTg_32(ByVal nId As Integer, ByRef PtNew As Point3d, ByVal bEndVsStart As Boolean, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAddCurveCompoArc2P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAddCurveCompoArc2P_32(ByVal nId As Integer, ByRef PtMid As Point3d, ByRef PtNew As Point3d, ByVal bEndVsStart As Boolean, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorRemoveCurveCompoCurve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRemoveCurveCompoCurve_32(ByVal nId As Integer, ByVal bLast As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAddCurveCompoJoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAddCurveCompoJoint_32(ByVal nId As Integer, ByVal dU As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyCurveCompoJoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCurveCompoJoint_32(ByVal nId As Integer, ByVal nU As Integer, ByRef PtJoint As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetCurveCompoJointCount", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCurveCompoJointCount_32(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorRemoveCurveCompoJoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRemoveCurveCompoJoint_32(ByVal nId As Integer, ByVal nU As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMoveCurveCompoCurve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMoveCurveCompoCurve_32(ByVal nId As Integer, ByVal nCrv As Integer, ByRef VtMove As Vector3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyCurveCompoCurveToArc", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCurveCompoCurveToArc_32(ByVal nId As Integer, ByVal nCrv As Integer, ByRef PtMid As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyCurveCompoCurveToLine", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCurveCompoCurveToLine_32(ByVal nId As Integer, ByVal nCrv As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorExplodeCurveCompo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExplodeCurveCompo_32(ByVal nId As Integer, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMergeCurvesInCurveCompo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMergeCurvesInCurveCompo_32(ByVal nId As Integer, ByVal dLinTol As Double, ByVal bStartEnd As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorInvertSurface", CallingConvention:=C_nCallConv)>
+    Private Function OblanorInvertSurface_32(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorExplodeSurface", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExplodeSurface_32(ByVal nId As Integer, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorApproxSurface", CallingConvention:=C_nCallConv)>
+    Private Function OblanorApproxSurface_32(ByVal nId As Integer, ByVal dLinTol As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfFrAdd", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrAdd_32(ByVal nId1 As Integer, ByVal nId2 As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfFrSubtract", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrSubtract_32(ByVal nId1 As Integer, ByVal nId2 As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfFrIntersect", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrIntersect_32(ByVal nId1 As Integer, ByVal nId2 As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfFrOffset", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrOffset_32(ByVal nId As Integer, ByVal dDist As Double, ByVal nType As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorExtractSurfFrChunkLoops", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExtractSurfFrChunkLoops_32(ByVal nId As Integer, ByVal nChunk As Integer, ByVal nDestGrpId As Integer, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfTmMoveVertex", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmMoveVertex_32(ByVal nId As Integer, ByVal nVert As Integer, ByRef ptNewVert As Point3d, ByVal nRefType As Integer, ByVal bUpdate As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfTmMoveFacet", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmMoveFacet_32(ByVal nId As Integer, ByVal nFacet As Integer, ByRef vtMove As Vector3d, ByVal nRefType As Integer, ByVal bUpdate As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetSurfTmSilhouette", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetSurfTmSilhouette_32(ByVal nId As Integer, ByRef vtDir As Vector3d, ByVal dToler As Double, ByVal nDestGrpId As Integer, ByVal nRefType As Integer, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorExtractSurfTmLoops", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExtractSurfTmLoops_32(ByVal nId As Integer, ByVal nDestGrpId As Integer, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorExtractSurfTmFacetLoops", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExtractSurfTmFacetLoops_32(ByVal nId As Integer, ByVal nFacet As Integer, ByVal nDestGrpId As Integer, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCopySurfTmFacet", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCopySurfTmFacet_32(ByVal nId As Integer, ByVal nFacet As Integer, ByVal nDestGrpId As Integer) As Integer
+    End Function
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 64 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateVerticalDimension", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateVerticalDimension_64(ByVal nParentId As Integer, ByRef ptP1 As Point3d, ByRef ptP2 As Point3d, ByRef ptDim As Point3d, ByVal sText As String, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateAlignedDimension", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateAlignedDimension_64(ByVal nParentId As Integer, ByRef ptP1 As Point3d, ByRef ptP2 As Point3d, ByRef ptDim As Point3d, ByVal sText As String, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateAngularDimension", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateAngularDimension_64(ByVal nParentId As Integer, ByRef ptV As Point3d, ByRef ptP1 As Point3d, ByRef ptP2 As Point3d, ByRef ptDim As Point3d, ByVal sText As String, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateAngularDimensionEx", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateAngularDimensionEx_64(ByVal nParentId As Integer, ByRef ptV1 As Point3d, ByRef ptP1 As Point3d, ByRef ptV2 As Point3d, ByRef ptP2 As Point3d, ByRef ptDim As Point3d, ByVal sText As String, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateDiametralDimension", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateDiametralDimension_64(ByVal nParentId As Integer, ByVal nCrvId As Integer, ByRef ptDim As Point3d, ByVal sText As String, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateRadialDimension", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorCreateRadialDimension_64(ByVal nParentId As Integer, ByVal nCrvId As Integer, ByRef ptDim As Point3d, ByVal sText As String, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorChangeGroupFrame", CallingConvention:=C_nCallConv)>
+    Private Function OblanorChangeGroupFrame_64(ByVal nId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorChangeVectorBase", CallingConvention:=C_nCallConv)>
+    Private Function OblanorChangeVectorBase_64(ByVal nId As Integer, ByRef PtBase As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorInvertVector", CallingConvention:=C_nCallConv)>
+    Private Function OblanorInvertVector_64(ByVal nVecIdCount As Integer, ByVal nVecId() As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorFlipText", CallingConvention:=C_nCallConv)>
+    Private Function OblanorFlipText_64(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMirrorText", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMirrorText_64(ByVal nId As Integer, ByVal bOnL As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyText", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorModifyText_64(ByVal nId As Integer, ByVal sText As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorChangeTextFont", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorChangeTextFont_64(ByVal nId As Integer, ByVal sNewFont As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorChangeTextHeight", CallingConvention:=C_nCallConv)>
+    Private Function OblanorChangeTextHeight_64(ByVal nId As Integer, ByVal dNewH As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorChangeTextItalic", CallingConvention:=C_nCallConv)>
+    Private Function OblanorChangeTextItalic_64(ByVal nId As Integer, ByVal bNewItalic As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorExplodeText", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExplodeText_64(ByVal nId As Integer, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorInvertCurve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorInvertCurve_64(ByVal nCrvIdCount As Integer, ByVal nCrvId() As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorOffsetCurve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorOffsetCurve_64(ByVal nId As Integer, ByVal dDist As Double, ByVal nType As OFF_TYPE) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorOffsetCurveAdv", CallingConvention:=C_nCallConv)>
+    Private Function OblanorOffsetCurveAdv_64(ByVal nId As Integer, ByVal dDist As Double, ByVal nType As OFF_TYPE, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorApproxCurve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorApproxCurve_64(ByVal nId As Integer, ByVal nApprType As Integer, ByVal dLinTol As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorProjectCurveOnPlane", CallingConvention:=C_nCallConv)>
+    Private Function OblanorProjectCurveOnPlane_64(ByVal nId As Integer, ByRef PtOn As Point3d, ByRef VtN As Vector3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorChangeClosedCurveStartPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorChangeClosedCurveStartPoint_64(ByVal nId As Integer, ByRef PtStart As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyCurveStartPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCurveStartPoint_64(ByVal nId As Integer, ByRef PtStart As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyCurveEndPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCurveEndPoint_64(ByVal nId As Integer, ByRef PtEnd As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyCurveExtrusion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCurveExtrusion_64(ByVal nId As Integer, ByRef VtExtr As Vector3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyCurveThickness", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCurveThickness_64(ByVal nId As Integer, ByVal dTh As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTrimCurveStartAtLen", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTrimCurveStartAtLen_64(ByVal nId As Integer, ByVal dLen As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTrimCurveEndAtLen", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTrimCurveEndAtLen_64(ByVal nId As Integer, ByVal dLen As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorExtendCurveStartByLen", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExtendCurveStartByLen_64(ByVal nId As Integer, ByVal dLen As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorExtendCurveEndByLen", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExtendCurveEndByLen_64(ByVal nId As Integer, ByVal dLen As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTrimExtendCurveByLen", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTrimExtendCurveByLen_64(ByVal nId As Integer, ByVal dLen As Double, ByRef PtNear As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTrimCurveWithRegion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTrimCurveWithRegion_64(ByVal nCrvId As Integer, ByVal nRegId As Integer, ByVal bInVsOut As Boolean, ByVal bOn As Boolean, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSplitCurve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSplitCurve_64(ByVal nId As Integer, ByVal nParts As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSplitCurveAtPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSplitCurveAtPoint_64(ByVal nId As Integer, ByRef PtOn As Point3d, ByVal nRefType As GDB_RT) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyCircleCP", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCircleCP_64(ByVal nId As Integer, ByRef PtOn As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyCircle3P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCircle3P_64(ByVal nId As Integer, ByRef Pt1 As Point3d, ByRef Pt2 As Point3d, ByRef Pt3 As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyArcRadius", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyArcRadius_64(ByVal nId As Integer, ByVal dRad As Double, ByVal bKeepCenter As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyArcC2P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyArcC2P_64(ByVal nId As Integer, ByRef PtEnd As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyArc3P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyArc3P_64(ByVal nId As Integer, ByRef PtMid As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyArcByFlip", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyArcByFlip_64(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyArcToExplementary", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyArcToExplementary_64(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCloseCurveCompo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCloseCurveCompo_64(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAddCurveCompoCurve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAddCurveCompoCurve_64(ByVal nId As Integer, ByVal nAddCrvId As Integer, ByVal bEraseOrig As Boolean, ByVal bEndVsStart As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAddCurveCompoLine", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAddCurveCompoLine_64(ByVal nId As Integer, ByRef PtNew As Point3d, ByVal bEndVsStart As Boolean, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAddCurveCompoArcTg", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAddCurveCompoArcTg_64(ByVal nId As Integer, ByRef PtNew As Point3d, ByVal bEndVsStart As Boolean, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAddCurveCompoArc2P", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAddCurveCompoArc2P_64(ByVal nId As Integer, ByRef PtMid As Point3d, ByRef PtNew As Point3d, ByVal bEndVsStart As Boolean, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorRemoveCurveCompoCurve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRemoveCurveCompoCurve_64(ByVal nId As Integer, ByVal bLast As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAddCurveCompoJoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAddCurveCompoJoint_64(ByVal nId As Integer, ByVal dU As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyCurveCompoJoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCurveCompoJoint_64(ByVal nId As Integer, ByVal nU As Integer, ByRef PtJoint As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetCurveCompoJointCount", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCurveCompoJointCount_64(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorRemoveCurveCompoJoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRemoveCurveCompoJoint_64(ByVal nId As Integer, ByVal nU As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMoveCurveCompoCurve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMoveCurveCompoCurve_64(ByVal nId As Integer, ByVal nCrv As Integer, ByRef VtMove As Vector3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyCurveCompoCurveToArc", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCurveCompoCurveToArc_64(ByVal nId As Integer, ByVal nCrv As Integer, ByRef PtMid As Point3d, ByVal nRefType As GDB_RT) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyCurveCompoCurveToLine", CallingConvention:=C_nCallConv)>
+    Private Function OblanorModifyCurveCompoCurveToLine_64(ByVal nId As Integer, ByVal nCrv As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorExplodeCurveCompo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExplodeCurveCompo_64(ByVal nId As Integer, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMergeCurvesInCurveCompo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMergeCurvesInCurveCompo_64(ByVal nId As Integer, ByVal dLinTol As Double, ByVal bStartEnd As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorInvertSurface", CallingConvention:=C_nCallConv)>
+    Private Function OblanorInvertSurface_64(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorExplodeSurface", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExplodeSurface_64(ByVal nId As Integer, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorApproxSurface", CallingConvention:=C_nCallConv)>
+    Private Function OblanorApproxSurface_64(ByVal nId As Integer, ByVal dLinTol As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfFrAdd", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrAdd_64(ByVal nId1 As Integer, ByVal nId2 As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfFrSubtract", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrSubtract_64(ByVal nId1 As Integer, ByVal nId2 As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfFrIntersect", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrIntersect_64(ByVal nId1 As Integer, ByVal nId2 As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfFrOffset", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrOffset_64(ByVal nId As Integer, ByVal dDist As Double, ByVal nType As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorExtractSurfFrChunkLoops", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExtractSurfFrChunkLoops_64(ByVal nId As Integer, ByVal nChunk As Integer, ByVal nDestGrpId As Integer, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfTmMoveVertex", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmMoveVertex_64(ByVal nId As Integer, ByVal nVert As Integer, ByRef ptNewVert As Point3d, ByVal nRefType As Integer, ByVal bUpdate As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfTmMoveFacet", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmMoveFacet_64(ByVal nId As Integer, ByVal nFacet As Integer, ByRef vtMove As Vector3d, ByVal nRefType As Integer, ByVal bUpdate As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetSurfTmSilhouette", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetSurfTmSilhouette_64(ByVal nId As Integer, ByRef vtDir As Vector3d, ByVal dToler As Double, ByVal nDestGrpId As Integer, ByVal nRefType As Integer, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorExtractSurfTmLoops", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExtractSurfTmLoops_64(ByVal nId As Integer, ByVal nDestGrpId As Integer, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorExtractSurfTmFacetLoops", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExtractSurfTmFacetLoops_64(ByVal nId As Integer, ByVal nFacet As Integer, ByVal nDestGrpId As Integer, ByRef nCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCopySurfTmFacet", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCopySurfTmFacet_64(ByVal nId As Integer, ByVal nFacet As Integer, ByVal nDestGrpId As Integer) As Integer
+    End Function
+
 End Module

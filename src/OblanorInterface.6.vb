@@ -1324,4 +1324,473 @@ _SetInfo:
 		End If
 	End Function
 
+	'-------------------------------------------------------------------------------
+	' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 32 bit
+	'-------------------------------------------------------------------------------
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGroupDump", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGroupDump_32(ByVal nId As Integer, ByRef pDump As IntPtr) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGeoObjDump", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGeoObjDump_32(ByVal nId As Integer, ByRef pDump As IntPtr) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetLevel", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetLevel_32(ByVal nId As Integer, ByVal nLevel As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorRevertLevel", CallingConvention:=C_nCallConv)>
+	Private Function OblanorRevertLevel_32(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetLevel", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetLevel_32(ByVal nId As Integer, ByRef nLevel As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetCalcLevel", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetCalcLevel_32(ByVal nId As Integer, ByRef nLevel As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetMode", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetMode_32(ByVal nId As Integer, ByVal nMode As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorRevertMode", CallingConvention:=C_nCallConv)>
+	Private Function OblanorRevertMode_32(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetMode", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetMode_32(ByVal nId As Integer, ByRef nMode As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetCalcMode", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetCalcMode_32(ByVal nId As Integer, ByRef nMode As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetStatus", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetStatus_32(ByVal nId As Integer, ByVal nStat As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorRevertStatus", CallingConvention:=C_nCallConv)>
+	Private Function OblanorRevertStatus_32(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetStatus", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetStatus_32(ByVal nId As Integer, ByRef nStat As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetCalcStatus", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetCalcStatus_32(ByVal nId As Integer, ByRef nStat As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetMark", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetMark_32(ByVal nId As Integer, ByVal nMark As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorResetMark", CallingConvention:=C_nCallConv)>
+	Private Function OblanorResetMark_32(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetMark", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetMark_32(ByVal nId As Integer, ByRef bMark As Boolean) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetCalcMark", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetCalcMark_32(ByVal nId As Integer, ByRef bMark As Boolean) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetColor", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetColor_32(ByVal nId As Integer, ByRef ColObj As Color3d, ByVal bSetAlpha As Boolean) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetAlpha", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetAlpha_32(ByVal nId As Integer, ByVal nAlpha As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorResetColor", CallingConvention:=C_nCallConv)>
+	Private Function OblanorResetColor_32(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetColor", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetColor_32(ByVal nId As Integer, ByRef ColObj As Color3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetCalcColor", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetCalcColor_32(ByVal nId As Integer, ByRef ColObj As Color3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetName", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetName_32(ByVal nId As Integer, ByVal sName As String) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetName", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetName_32(ByVal nId As Integer, ByRef pName As IntPtr) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorExistsName", CallingConvention:=C_nCallConv)>
+	Private Function OblanorExistsName_32(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorRemoveName", CallingConvention:=C_nCallConv)>
+	Private Function OblanorRemoveName_32(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetInfo", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetInfo_32(ByVal nId As Integer, ByVal sKey As String, ByVal sInfo As String) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetInfoBool", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetInfoBool_32(ByVal nId As Integer, ByVal sKey As String, ByVal bInfo As Boolean) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetInfoInt", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetInfoInt_32(ByVal nId As Integer, ByVal sKey As String, ByVal nInfo As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetInfoDouble", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetInfoDouble_32(ByVal nId As Integer, ByVal sKey As String, ByVal dInfo As Double) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetInfoVector", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetInfoVector_32(ByVal nId As Integer, ByVal sKey As String, ByRef vtV As Vector3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetInfoPoint", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetInfoPoint_32(ByVal nId As Integer, ByVal sKey As String, ByRef ptP As Point3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetInfoBBox", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetInfoBBox_32(ByVal nId As Integer, ByVal sKey As String, ByRef ptMin As Point3d, ByRef ptMax As Point3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetInfoFrame", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetInfoFrame_32(ByVal nId As Integer, ByVal sKey As String, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetInfo", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorGetInfo_32(ByVal nId As Integer, ByVal sKey As String, ByRef pInfo As IntPtr) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetInfoBool", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorGetInfoBool_32(ByVal nId As Integer, ByVal sKey As String, ByRef bInfo As Boolean) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetInfoInt", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorGetInfoInt_32(ByVal nId As Integer, ByVal sKey As String, ByRef nInfo As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetInfoDouble", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorGetInfoDouble_32(ByVal nId As Integer, ByVal sKey As String, ByRef dInfo As Double) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetInfoVector", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorGetInfoVector_32(ByVal nId As Integer, ByVal sKey As String, ByRef vtV As Vector3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetInfoPoint", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorGetInfoPoint_32(ByVal nId As Integer, ByVal sKey As String, ByRef ptP As Point3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetInfoBBox", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorGetInfoBBox_32(ByVal nId As Integer, ByVal sKey As String, ByRef pt1 As Point3d, ByRef pt2 As Point3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetInfoFrame", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorGetInfoFrame_32(ByVal nId As Integer, ByVal sKey As String, ByRef pOrig As Point3d, ByRef vtX As Vector3d, ByRef vtY As Vector3d, ByRef vtZ As Vector3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetAllInfo", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetAllInfo_32(ByVal nId As Integer, ByRef pInfos As IntPtr) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorExistsInfo", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorExistsInfo_32(ByVal nId As Integer, ByVal sKey As String) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorRemoveInfo", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorRemoveInfo_32(ByVal nId As Integer, ByVal sKey As String) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetTextureName", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetTextureName_32(ByVal nId As Integer, ByVal sName As String) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetTextureFrame", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetTextureFrame_32(ByVal nId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal nRefType As GDB_RT) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorRemoveTextureData", CallingConvention:=C_nCallConv)>
+	Private Function OblanorRemoveTextureData_32(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetTextureName", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetTextureName_32(ByVal nId As Integer, ByRef pName As IntPtr) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetTextureFrame", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetTextureFrame_32(ByVal nId As Integer, ByVal nRefId As Integer, ByRef pt As Point3d, ByRef vtX As Vector3d, ByRef vtY As Vector3d, ByRef vtZ As Vector3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetObjFilterForSelect", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetObjFilterForSelect_32(ByVal bZeroDim As Boolean, ByVal bCurve As Boolean, ByVal bSurf As Boolean, ByVal bVolume As Boolean, ByVal bExtra As Boolean) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSelectObj", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSelectObj_32(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorDeselectObj", CallingConvention:=C_nCallConv)>
+	Private Function OblanorDeselectObj_32(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSelectAll", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSelectAll_32(ByVal bOnlyIfVisible As Boolean) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorDeselectAll", CallingConvention:=C_nCallConv)>
+	Private Function OblanorDeselectAll_32() As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSelectGroupObjs", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSelectGroupObjs_32(ByVal nGroupId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorDeselectGroupObjs", CallingConvention:=C_nCallConv)>
+	Private Function OblanorDeselectGroupObjs_32(ByVal nGroupId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorIsSelectedObj", CallingConvention:=C_nCallConv)>
+	Private Function OblanorIsSelectedObj_32(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetSelectedObjCount", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetSelectedObjCount_32() As Integer
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetFirstSelectedObj", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetFirstSelectedObj_32() As Integer
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetNextSelectedObj", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetNextSelectedObj_32() As Integer
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetLastSelectedObj", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetLastSelectedObj_32() As Integer
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetPrevSelectedObj", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetPrevSelectedObj_32() As Integer
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorSetSelInfo", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetSelInfo_32(ByVal nId As Integer, ByVal nSub As Integer, ByRef ptSel As Point3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetLastSelInfo", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetLastSelInfo_32(ByRef nLastId As Integer, ByRef nLastSub As Integer, ByRef ptLastSel As Point3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorGetPrevSelInfo", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetPrevSelInfo_32(ByRef nPrevId As Integer, ByRef nPrevSub As Integer, ByRef ptPrevSel As Point3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorTransform", CallingConvention:=C_nCallConv)>
+	Private Function OblanorTransform_32(ByVal nId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal nRefType As GDB_RT) As Integer
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorMove", CallingConvention:=C_nCallConv)>
+	Private Function OblanorMove_32(ByVal nId As Integer, ByRef VtMove As Vector3d, ByVal nRefType As GDB_RT) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorRotate", CallingConvention:=C_nCallConv)>
+	Private Function OblanorRotate_32(ByVal nId As Integer, ByRef PtAx As Point3d, ByRef VtAx As Vector3d, ByVal dAngRotDeg As Double, ByVal nRefType As GDB_RT) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorScale", CallingConvention:=C_nCallConv)>
+	Private Function OblanorScale_32(ByVal nId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal dCoeffX As Double, ByVal dCoeffY As Double, ByVal dCoeffZ As Double, ByVal nRefType As GDB_RT) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorMirror", CallingConvention:=C_nCallConv)>
+	Private Function OblanorMirror_32(ByVal nId As Integer, ByRef PtOn As Point3d, ByRef VtNorm As Vector3d, ByVal nRefType As GDB_RT) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorShear", CallingConvention:=C_nCallConv)>
+	Private Function OblanorShear_32(ByVal nId As Integer, ByRef PtOn As Point3d, ByRef VtNorm As Vector3d, ByRef VtDir As Vector3d, ByVal dCoeff As Double, ByVal nRefType As GDB_RT) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorMoveGroup", CallingConvention:=C_nCallConv)>
+	Private Function OblanorMoveGroup_32(ByVal nId As Integer, ByRef VtMove As Vector3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorRotateGroup", CallingConvention:=C_nCallConv)>
+	Private Function OblanorRotateGroup_32(ByVal nId As Integer, ByRef PtAx As Point3d, ByRef VtAx As Vector3d, ByVal dAngRotDeg As Double) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorScaleGroup", CallingConvention:=C_nCallConv)>
+	Private Function OblanorScaleGroup_32(ByVal nId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal dCoeffX As Double, ByVal dCoeffY As Double, ByVal dCoeffZ As Double) As Boolean
+	End Function
+	<DllImport(C_sDllEgn, EntryPoint:="OblanorMirrorGroup", CallingConvention:=C_nCallConv)>
+	Private Function OblanorMirrorGroup_32(ByVal nId As Integer, ByRef PtOn As Point3d, ByRef VtNorm As Vector3d) As Boolean
+	End Function
+	'-------------------------------------------------------------------------------
+	' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 64 bit
+	'-------------------------------------------------------------------------------
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGroupDump", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGroupDump_64(ByVal nId As Integer, ByRef pDump As IntPtr) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGeoObjDump", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGeoObjDump_64(ByVal nId As Integer, ByRef pDump As IntPtr) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetLevel", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetLevel_64(ByVal nId As Integer, ByVal nLevel As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorRevertLevel", CallingConvention:=C_nCallConv)>
+	Private Function OblanorRevertLevel_64(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetLevel", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetLevel_64(ByVal nId As Integer, ByRef nLevel As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetCalcLevel", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetCalcLevel_64(ByVal nId As Integer, ByRef nLevel As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetMode", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetMode_64(ByVal nId As Integer, ByVal nMode As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorRevertMode", CallingConvention:=C_nCallConv)>
+	Private Function OblanorRevertMode_64(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetMode", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetMode_64(ByVal nId As Integer, ByRef nMode As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetCalcMode", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetCalcMode_64(ByVal nId As Integer, ByRef nMode As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetStatus", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetStatus_64(ByVal nId As Integer, ByVal nStat As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorRevertStatus", CallingConvention:=C_nCallConv)>
+	Private Function OblanorRevertStatus_64(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetStatus", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetStatus_64(ByVal nId As Integer, ByRef nStat As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetCalcStatus", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetCalcStatus_64(ByVal nId As Integer, ByRef nStat As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetMark", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetMark_64(ByVal nId As Integer, ByVal nMark As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorResetMark", CallingConvention:=C_nCallConv)>
+	Private Function OblanorResetMark_64(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetMark", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetMark_64(ByVal nId As Integer, ByRef bMark As Boolean) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetCalcMark", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetCalcMark_64(ByVal nId As Integer, ByRef bMark As Boolean) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetColor", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetColor_64(ByVal nId As Integer, ByRef ColObj As Color3d, ByVal bSetAlpha As Boolean) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetAlpha", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetAlpha_64(ByVal nId As Integer, ByVal nAlpha As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorResetColor", CallingConvention:=C_nCallConv)>
+	Private Function OblanorResetColor_64(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetColor", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetColor_64(ByVal nId As Integer, ByRef ColObj As Color3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetCalcColor", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetCalcColor_64(ByVal nId As Integer, ByRef ColObj As Color3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetName", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetName_64(ByVal nId As Integer, ByVal sName As String) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetName", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetName_64(ByVal nId As Integer, ByRef pName As IntPtr) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorExistsName", CallingConvention:=C_nCallConv)>
+	Private Function OblanorExistsName_64(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorRemoveName", CallingConvention:=C_nCallConv)>
+	Private Function OblanorRemoveName_64(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetInfo", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetInfo_64(ByVal nId As Integer, ByVal sKey As String, ByVal sInfo As String) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetInfoBool", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetInfoBool_64(ByVal nId As Integer, ByVal sKey As String, ByVal bInfo As Boolean) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetInfoInt", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetInfoInt_64(ByVal nId As Integer, ByVal sKey As String, ByVal nInfo As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetInfoDouble", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetInfoDouble_64(ByVal nId As Integer, ByVal sKey As String, ByVal dInfo As Double) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetInfoVector", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetInfoVector_64(ByVal nId As Integer, ByVal sKey As String, ByRef vtV As Vector3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetInfoPoint", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetInfoPoint_64(ByVal nId As Integer, ByVal sKey As String, ByRef ptP As Point3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetInfoBBox", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetInfoBBox_64(ByVal nId As Integer, ByVal sKey As String, ByRef ptMin As Point3d, ByRef ptMax As Point3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetInfoFrame", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetInfoFrame_64(ByVal nId As Integer, ByVal sKey As String, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetInfo", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorGetInfo_64(ByVal nId As Integer, ByVal sKey As String, ByRef pInfo As IntPtr) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetInfoBool", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorGetInfoBool_64(ByVal nId As Integer, ByVal sKey As String, ByRef bInfo As Boolean) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetInfoInt", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorGetInfoInt_64(ByVal nId As Integer, ByVal sKey As String, ByRef nInfo As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetInfoDouble", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorGetInfoDouble_64(ByVal nId As Integer, ByVal sKey As String, ByRef dInfo As Double) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetInfoVector", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorGetInfoVector_64(ByVal nId As Integer, ByVal sKey As String, ByRef vtV As Vector3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetInfoPoint", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorGetInfoPoint_64(ByVal nId As Integer, ByVal sKey As String, ByRef ptP As Point3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetInfoBBox", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorGetInfoBBox_64(ByVal nId As Integer, ByVal sKey As String, ByRef pt1 As Point3d, ByRef pt2 As Point3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetInfoFrame", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorGetInfoFrame_64(ByVal nId As Integer, ByVal sKey As String, ByRef pOrig As Point3d, ByRef vtX As Vector3d, ByRef vtY As Vector3d, ByRef vtZ As Vector3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetAllInfo", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetAllInfo_64(ByVal nId As Integer, ByRef pInfos As IntPtr) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorExistsInfo", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorExistsInfo_64(ByVal nId As Integer, ByVal sKey As String) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorRemoveInfo", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorRemoveInfo_64(ByVal nId As Integer, ByVal sKey As String) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetTextureName", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+	Private Function OblanorSetTextureName_64(ByVal nId As Integer, ByVal sName As String) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetTextureFrame", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetTextureFrame_64(ByVal nId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal nRefType As GDB_RT) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorRemoveTextureData", CallingConvention:=C_nCallConv)>
+	Private Function OblanorRemoveTextureData_64(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetTextureName", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetTextureName_64(ByVal nId As Integer, ByRef pName As IntPtr) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetTextureFrame", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetTextureFrame_64(ByVal nId As Integer, ByVal nRefId As Integer, ByRef pt As Point3d, ByRef vtX As Vector3d, ByRef vtY As Vector3d, ByRef vtZ As Vector3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetObjFilterForSelect", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetObjFilterForSelect_64(ByVal bZeroDim As Boolean, ByVal bCurve As Boolean, ByVal bSurf As Boolean, ByVal bVolume As Boolean, ByVal bExtra As Boolean) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSelectObj", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSelectObj_64(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorDeselectObj", CallingConvention:=C_nCallConv)>
+	Private Function OblanorDeselectObj_64(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSelectAll", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSelectAll_64(ByVal bOnlyIfVisible As Boolean) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorDeselectAll", CallingConvention:=C_nCallConv)>
+	Private Function OblanorDeselectAll_64() As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSelectGroupObjs", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSelectGroupObjs_64(ByVal nGroupId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorDeselectGroupObjs", CallingConvention:=C_nCallConv)>
+	Private Function OblanorDeselectGroupObjs_64(ByVal nGroupId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorIsSelectedObj", CallingConvention:=C_nCallConv)>
+	Private Function OblanorIsSelectedObj_64(ByVal nId As Integer) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetSelectedObjCount", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetSelectedObjCount_64() As Integer
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetFirstSelectedObj", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetFirstSelectedObj_64() As Integer
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetNextSelectedObj", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetNextSelectedObj_64() As Integer
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetLastSelectedObj", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetLastSelectedObj_64() As Integer
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetPrevSelectedObj", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetPrevSelectedObj_64() As Integer
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorSetSelInfo", CallingConvention:=C_nCallConv)>
+	Private Function OblanorSetSelInfo_64(ByVal nId As Integer, ByVal nSub As Integer, ByRef ptSel As Point3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetLastSelInfo", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetLastSelInfo_64(ByRef nLastId As Integer, ByRef nLastSub As Integer, ByRef ptLastSel As Point3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorGetPrevSelInfo", CallingConvention:=C_nCallConv)>
+	Private Function OblanorGetPrevSelInfo_64(ByRef nPrevId As Integer, ByRef nPrevSub As Integer, ByRef ptPrevSel As Point3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorTransform", CallingConvention:=C_nCallConv)>
+	Private Function OblanorTransform_64(ByVal nId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal nRefType As GDB_RT) As Integer
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorMove", CallingConvention:=C_nCallConv)>
+	Private Function OblanorMove_64(ByVal nId As Integer, ByRef VtMove As Vector3d, ByVal nRefType As GDB_RT) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorRotate", CallingConvention:=C_nCallConv)>
+	Private Function OblanorRotate_64(ByVal nId As Integer, ByRef PtAx As Point3d, ByRef VtAx As Vector3d, ByVal dAngRotDeg As Double, ByVal nRefType As GDB_RT) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorScale", CallingConvention:=C_nCallConv)>
+	Private Function OblanorScale_64(ByVal nId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal dCoeffX As Double, ByVal dCoeffY As Double, ByVal dCoeffZ As Double, ByVal nRefType As GDB_RT) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorMirror", CallingConvention:=C_nCallConv)>
+	Private Function OblanorMirror_64(ByVal nId As Integer, ByRef PtOn As Point3d, ByRef VtNorm As Vector3d, ByVal nRefType As GDB_RT) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorShear", CallingConvention:=C_nCallConv)>
+	Private Function OblanorShear_64(ByVal nId As Integer, ByRef PtOn As Point3d, ByRef VtNorm As Vector3d, ByRef VtDir As Vector3d, ByVal dCoeff As Double, ByVal nRefType As GDB_RT) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorMoveGroup", CallingConvention:=C_nCallConv)>
+	Private Function OblanorMoveGroup_64(ByVal nId As Integer, ByRef VtMove As Vector3d) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorRotateGroup", CallingConvention:=C_nCallConv)>
+	Private Function OblanorRotateGroup_64(ByVal nId As Integer, ByRef PtAx As Point3d, ByRef VtAx As Vector3d, ByVal dAngRotDeg As Double) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorScaleGroup", CallingConvention:=C_nCallConv)>
+	Private Function OblanorScaleGroup_64(ByVal nId As Integer, ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d, ByVal dCoeffX As Double, ByVal dCoeffY As Double, ByVal dCoeffZ As Double) As Boolean
+	End Function
+	<DllImport(C_sDllEgn64, EntryPoint:="OblanorMirrorGroup", CallingConvention:=C_nCallConv)>
+	Private Function OblanorMirrorGroup_64(ByVal nId As Integer, ByRef PtOn As Point3d, ByRef VtNorm As Vector3d) As Boolean
+	End Function
+
 End Module

@@ -836,4 +836,353 @@ Partial Public Module OblanorInterface
     Public Function OblanorSurfTmFacetsContact(ByVal nId As Integer, ByVal nF1 As Integer, ByVal nF2 As Integer, ByRef bAdjac As Boolean, ByRef PtP1 As Point3d, ByRef PtP2 As Point3d, ByRef dAng As Double) As Boolean
         Return OblanorSurfTmFacetsContact(nId, nF1, nF2, nId, bAdjac, PtP1, PtP2, dAng)
     End Function
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 32 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorShearGroup", CallingConvention:=C_nCallConv)>
+    Private Function OblanorShearGroup_32(ByVal nId As Integer, ByRef PtOn As Point3d, ByRef VtNorm As Vector3d, ByRef VtDir As Vector3d, ByVal dCoeff As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorStartPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorStartPoint_32(ByVal nId As Integer, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorEndPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorEndPoint_32(ByVal nId As Integer, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMidPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMidPoint_32(ByVal nId As Integer, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCenterPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCenterPoint_32(ByVal nId As Integer, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCentroid", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCentroid_32(ByVal nId As Integer, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAtParamPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAtParamPoint_32(ByVal nId As Integer, ByVal dU As Double, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorNearPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorNearPoint_32(ByVal nId As Integer, ByRef PtNear As Point3d, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorIntersectionPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorIntersectionPoint_32(ByVal nId1 As Integer, ByVal nId2 As Integer, ByRef PtNear As Point3d, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorStartVector", CallingConvention:=C_nCallConv)>
+    Private Function OblanorStartVector_32(ByVal nId As Integer, ByVal nRefId As Integer, ByRef VtV As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorEndVector", CallingConvention:=C_nCallConv)>
+    Private Function OblanorEndVector_32(ByVal nId As Integer, ByVal nRefId As Integer, ByRef VtV As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMidVector", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMidVector_32(ByVal nId As Integer, ByVal nRefId As Integer, ByRef VtV As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAtParamVector", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAtParamVector_32(ByVal nId As Integer, ByVal dU As Double, ByVal nSide As Integer, ByVal nRefId As Integer, ByRef VtV As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorFrame", CallingConvention:=C_nCallConv)>
+    Private Function OblanorFrame_32(ByVal nId As Integer, ByVal nRefId As Integer, ByRef ptO As Point3d, ByRef vtI As Vector3d, ByRef vtJ As Vector3d, ByRef vtK As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCurveDomain", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveDomain_32(ByVal nId As Integer, ByRef dStart As Double, ByRef dEnd As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCurveLength", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveLength_32(ByVal nId As Integer, ByRef dLen As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCurveParamAtLength", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveParamAtLength_32(ByVal nId As Integer, ByVal dLen As Double, ByRef dU As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCurveLengthAtPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveLengthAtPoint_32(ByVal nId As Integer, ByRef ptOn As Point3d, ByVal dExtend As Double, ByRef dLen As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCurveIsClosed", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveIsClosed_32(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCurveIsFlat", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveIsFlat_32(ByVal nId As Integer, ByVal bUseExtrusion As Boolean, ByVal dToler As Double, ByRef VtN As Vector3d, ByRef dDist As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCurveIsACircle", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveIsACircle_32(ByVal nId As Integer, ByVal dToler As Double, ByRef ptP As Point3d, ByRef vtN As Vector3d, ByRef dRad As Double, ByRef bCCW As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCurveIsARectangle", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveIsARectangle_32(ByVal nId As Integer, ByVal dToler As Double, ByRef ptP As Point3d, ByRef vtL1 As Vector3d, ByRef vtL2 As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCurveIsATrapezoid", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveIsATrapezoid_32(ByVal nId As Integer, ByVal dToler As Double, ByRef ptP As Point3d, ByRef vtB1 As Vector3d, ByRef vtL1 As Vector3d, ByRef vtB2 As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCurveAreaXY", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveAreaXY_32(ByVal nId As Integer, ByRef dArea As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCurveArea", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveArea_32(ByVal nId As Integer, ByRef VtN As Vector3d, ByRef dDist As Double, ByRef dArea As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCurveNearestExtremityToPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveNearestExtremityToPoint_32(ByVal nId As Integer, ByRef ptP As Point3d, ByRef bStart As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCurveExtrusion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveExtrusion_32(ByVal nId As Integer, ByVal nRefId As Integer, ByRef VtExtr As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCurveThickness", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveThickness_32(ByVal nId As Integer, ByRef dThick As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCurveSelfIntersCount", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveSelfIntersCount_32(ByVal nId As Integer, ByRef nCount As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCurveMinAreaRectangleXY", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveMinAreaRectangleXY_32(ByVal nId As Integer, ByVal nRefId As Integer, ByRef ptO As Point3d, ByRef vtI As Vector3d, ByRef vtJ As Vector3d, ByRef vtK As Vector3d, ByRef dDimX As Double, ByRef dDimY As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorClosedCurveClassify", CallingConvention:=C_nCallConv)>
+    Private Function OblanorClosedCurveClassify_32(ByVal nId1 As Integer, ByVal nId2 As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCurveWithRegionClassify", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveWithRegionClassify_32(ByVal nCurveId As Integer, ByVal nRegionId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorArcRadius", CallingConvention:=C_nCallConv)>
+    Private Function OblanorArcRadius_32(ByVal nId As Integer, ByRef dRad As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorArcAngCenter", CallingConvention:=C_nCallConv)>
+    Private Function OblanorArcAngCenter_32(ByVal nId As Integer, ByRef dAngDeg As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorArcDeltaN", CallingConvention:=C_nCallConv)>
+    Private Function OblanorArcDeltaN_32(ByVal nId As Integer, ByRef dDeltaN As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorArcNormVersor", CallingConvention:=C_nCallConv)>
+    Private Function OblanorArcNormVersor_32(ByVal nId As Integer, ByVal nRefId As Integer, ByRef VtNorm As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCopyCompoSubCurve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCopyCompoSubCurve_32(ByVal nId As Integer, ByVal nSubCrvToCopy As Integer, ByVal nParentId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCopyParamRange", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCopyParamRange_32(ByVal nId As Integer, ByVal dUStart As Double, ByVal dUEnd As Double, ByVal nParentId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfArea", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfArea_32(ByVal nId As Integer, ByRef dArea As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfIsClosed", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfIsClosed_32(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfVolume", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfVolume_32(ByVal nId As Integer, ByRef dVol As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfFrNormVersor", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrNormVersor_32(ByVal nId As Integer, ByVal nRefId As Integer, ByRef VtNorm As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfFrGrossArea", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrGrossArea_32(ByVal nId As Integer, ByRef dArea As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfFrChunkCount", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrChunkCount_32(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfFrChunkSimpleClassify", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrChunkSimpleClassify_32(ByVal nId1 As Integer, ByVal nChunk1 As Integer, ByVal nId2 As Integer, ByVal nChunk2 As Integer, ByVal dToler As Double) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfFrChunkCenter", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrChunkCenter_32(ByVal nId As Integer, ByVal nC As Integer, ByVal nRefId As Integer, ByRef PtP As Point3d, ByRef VtNorm As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfTmPartCount", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmPartCount_32(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfTmFacetCount", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmFacetCount_32(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfTmFacetFromTria", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmFacetFromTria_32(ByVal nId As Integer, ByVal nT As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfTmGetVertex", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmGetVertex_32(ByVal nId As Integer, ByVal nVert As Integer, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfTmGetNearestVertex", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmGetNearestVertex_32(ByVal nId As Integer, ByRef PtNear As Point3d, ByVal nRefId As Integer, ByRef nVert As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfTmFacetNearestEndPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmFacetNearestEndPoint_32(ByVal nId As Integer, ByVal nF As Integer, ByRef PtNear As Point3d, ByVal nRefId As Integer, ByRef PtP As Point3d, ByRef VtNorm As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfTmFacetCenter", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmFacetCenter_32(ByVal nId As Integer, ByVal nF As Integer, ByVal nRefId As Integer, ByRef PtP As Point3d, ByRef VtNorm As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfTmFacetNormVersor", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmFacetNormVersor_32(ByVal nId As Integer, ByVal nF As Integer, ByVal nRefId As Integer, ByRef VtNorm As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfTmFacetOppositeSide", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmFacetOppositeSide_32(ByVal nId As Integer, ByVal nFacet As Integer, ByRef vtDir As Vector3d, ByVal nRefId As Integer, ByRef ptP1 As Point3d, ByRef ptP2 As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfTmFacetAdjacencies", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmFacetAdjacencies_32(ByVal nId As Integer, ByVal nF As Integer, ByRef pAdj As IntPtr, ByRef nCnt As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfTmFacetsContact", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmFacetsContact_32(ByVal nId As Integer, ByVal nF1 As Integer, ByVal nF2 As Integer, ByVal nRefId As Integer, ByRef bAdjac As Boolean, ByRef PtP1 As Point3d, ByRef PtP2 As Point3d, ByRef dAng As Double) As Boolean
+    End Function
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 64 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorShearGroup", CallingConvention:=C_nCallConv)>
+    Private Function OblanorShearGroup_64(ByVal nId As Integer, ByRef PtOn As Point3d, ByRef VtNorm As Vector3d, ByRef VtDir As Vector3d, ByVal dCoeff As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorStartPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorStartPoint_64(ByVal nId As Integer, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorEndPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorEndPoint_64(ByVal nId As Integer, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMidPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMidPoint_64(ByVal nId As Integer, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCenterPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCenterPoint_64(ByVal nId As Integer, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCentroid", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCentroid_64(ByVal nId As Integer, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAtParamPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAtParamPoint_64(ByVal nId As Integer, ByVal dU As Double, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorNearPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorNearPoint_64(ByVal nId As Integer, ByRef PtNear As Point3d, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorIntersectionPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorIntersectionPoint_64(ByVal nId1 As Integer, ByVal nId2 As Integer, ByRef PtNear As Point3d, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorStartVector", CallingConvention:=C_nCallConv)>
+    Private Function OblanorStartVector_64(ByVal nId As Integer, ByVal nRefId As Integer, ByRef VtV As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorEndVector", CallingConvention:=C_nCallConv)>
+    Private Function OblanorEndVector_64(ByVal nId As Integer, ByVal nRefId As Integer, ByRef VtV As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMidVector", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMidVector_64(ByVal nId As Integer, ByVal nRefId As Integer, ByRef VtV As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAtParamVector", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAtParamVector_64(ByVal nId As Integer, ByVal dU As Double, ByVal nSide As Integer, ByVal nRefId As Integer, ByRef VtV As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorFrame", CallingConvention:=C_nCallConv)>
+    Private Function OblanorFrame_64(ByVal nId As Integer, ByVal nRefId As Integer, ByRef ptO As Point3d, ByRef vtI As Vector3d, ByRef vtJ As Vector3d, ByRef vtK As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCurveDomain", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveDomain_64(ByVal nId As Integer, ByRef dStart As Double, ByRef dEnd As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCurveLength", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveLength_64(ByVal nId As Integer, ByRef dLen As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCurveParamAtLength", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveParamAtLength_64(ByVal nId As Integer, ByVal dLen As Double, ByRef dU As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCurveLengthAtPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveLengthAtPoint_64(ByVal nId As Integer, ByRef ptOn As Point3d, ByVal dExtend As Double, ByRef dLen As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCurveIsClosed", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveIsClosed_64(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCurveIsFlat", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveIsFlat_64(ByVal nId As Integer, ByVal bUseExtrusion As Boolean, ByVal dToler As Double, ByRef VtN As Vector3d, ByRef dDist As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCurveIsACircle", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveIsACircle_64(ByVal nId As Integer, ByVal dToler As Double, ByRef ptP As Point3d, ByRef vtN As Vector3d, ByRef dRad As Double, ByRef bCCW As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCurveIsARectangle", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveIsARectangle_64(ByVal nId As Integer, ByVal dToler As Double, ByRef ptP As Point3d, ByRef vtL1 As Vector3d, ByRef vtL2 As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCurveIsATrapezoid", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveIsATrapezoid_64(ByVal nId As Integer, ByVal dToler As Double, ByRef ptP As Point3d, ByRef vtB1 As Vector3d, ByRef vtL1 As Vector3d, ByRef vtB2 As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCurveAreaXY", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveAreaXY_64(ByVal nId As Integer, ByRef dArea As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCurveArea", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveArea_64(ByVal nId As Integer, ByRef VtN As Vector3d, ByRef dDist As Double, ByRef dArea As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCurveNearestExtremityToPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveNearestExtremityToPoint_64(ByVal nId As Integer, ByRef ptP As Point3d, ByRef bStart As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCurveExtrusion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveExtrusion_64(ByVal nId As Integer, ByVal nRefId As Integer, ByRef VtExtr As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCurveThickness", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveThickness_64(ByVal nId As Integer, ByRef dThick As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCurveSelfIntersCount", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveSelfIntersCount_64(ByVal nId As Integer, ByRef nCount As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCurveMinAreaRectangleXY", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveMinAreaRectangleXY_64(ByVal nId As Integer, ByVal nRefId As Integer, ByRef ptO As Point3d, ByRef vtI As Vector3d, ByRef vtJ As Vector3d, ByRef vtK As Vector3d, ByRef dDimX As Double, ByRef dDimY As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorClosedCurveClassify", CallingConvention:=C_nCallConv)>
+    Private Function OblanorClosedCurveClassify_64(ByVal nId1 As Integer, ByVal nId2 As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCurveWithRegionClassify", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCurveWithRegionClassify_64(ByVal nCurveId As Integer, ByVal nRegionId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorArcRadius", CallingConvention:=C_nCallConv)>
+    Private Function OblanorArcRadius_64(ByVal nId As Integer, ByRef dRad As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorArcAngCenter", CallingConvention:=C_nCallConv)>
+    Private Function OblanorArcAngCenter_64(ByVal nId As Integer, ByRef dAngDeg As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorArcDeltaN", CallingConvention:=C_nCallConv)>
+    Private Function OblanorArcDeltaN_64(ByVal nId As Integer, ByRef dDeltaN As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorArcNormVersor", CallingConvention:=C_nCallConv)>
+    Private Function OblanorArcNormVersor_64(ByVal nId As Integer, ByVal nRefId As Integer, ByRef VtNorm As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCopyCompoSubCurve", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCopyCompoSubCurve_64(ByVal nId As Integer, ByVal nSubCrvToCopy As Integer, ByVal nParentId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCopyParamRange", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCopyParamRange_64(ByVal nId As Integer, ByVal dUStart As Double, ByVal dUEnd As Double, ByVal nParentId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfArea", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfArea_64(ByVal nId As Integer, ByRef dArea As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfIsClosed", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfIsClosed_64(ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfVolume", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfVolume_64(ByVal nId As Integer, ByRef dVol As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfFrNormVersor", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrNormVersor_64(ByVal nId As Integer, ByVal nRefId As Integer, ByRef VtNorm As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfFrGrossArea", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrGrossArea_64(ByVal nId As Integer, ByRef dArea As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfFrChunkCount", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrChunkCount_64(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfFrChunkSimpleClassify", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrChunkSimpleClassify_64(ByVal nId1 As Integer, ByVal nChunk1 As Integer, ByVal nId2 As Integer, ByVal nChunk2 As Integer, ByVal dToler As Double) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfFrChunkCenter", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfFrChunkCenter_64(ByVal nId As Integer, ByVal nC As Integer, ByVal nRefId As Integer, ByRef PtP As Point3d, ByRef VtNorm As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfTmPartCount", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmPartCount_64(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfTmFacetCount", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmFacetCount_64(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfTmFacetFromTria", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmFacetFromTria_64(ByVal nId As Integer, ByVal nT As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfTmGetVertex", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmGetVertex_64(ByVal nId As Integer, ByVal nVert As Integer, ByVal nRefId As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfTmGetNearestVertex", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmGetNearestVertex_64(ByVal nId As Integer, ByRef PtNear As Point3d, ByVal nRefId As Integer, ByRef nVert As Integer, ByRef PtP As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfTmFacetNearestEndPoint", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmFacetNearestEndPoint_64(ByVal nId As Integer, ByVal nF As Integer, ByRef PtNear As Point3d, ByVal nRefId As Integer, ByRef PtP As Point3d, ByRef VtNorm As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfTmFacetCenter", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmFacetCenter_64(ByVal nId As Integer, ByVal nF As Integer, ByVal nRefId As Integer, ByRef PtP As Point3d, ByRef VtNorm As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfTmFacetNormVersor", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmFacetNormVersor_64(ByVal nId As Integer, ByVal nF As Integer, ByVal nRefId As Integer, ByRef VtNorm As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfTmFacetOppositeSide", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmFacetOppositeSide_64(ByVal nId As Integer, ByVal nFacet As Integer, ByRef vtDir As Vector3d, ByVal nRefId As Integer, ByRef ptP1 As Point3d, ByRef ptP2 As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfTmFacetAdjacencies", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmFacetAdjacencies_64(ByVal nId As Integer, ByVal nF As Integer, ByRef pAdj As IntPtr, ByRef nCnt As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfTmFacetsContact", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmFacetsContact_64(ByVal nId As Integer, ByVal nF1 As Integer, ByVal nF2 As Integer, ByVal nRefId As Integer, ByRef bAdjac As Boolean, ByRef PtP1 As Point3d, ByRef PtP2 As Point3d, ByRef dAng As Double) As Boolean
+    End Function
+
 End Module

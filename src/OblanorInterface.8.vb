@@ -855,4 +855,311 @@ Partial Public Module OblanorInterface
         End If
     End Function
 
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 32 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTextNormVersor", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTextNormVersor_32(ByVal nId As Integer, ByVal nRefId As Integer, ByRef VtNorm As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTextGetContent", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTextGetContent_32(ByVal nId As Integer, ByRef pText As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTextGetFont", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTextGetFont_32(ByVal nId As Integer, ByRef pFont As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTextGetHeight", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTextGetHeight_32(ByVal nId As Integer, ByRef dH As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTextGetItalic", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTextGetItalic_32(ByVal nId As Integer, ByRef bItalic As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorPointToIdGlob", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPointToIdGlob_32(ByRef PtP As Point3d, ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorPointToIdLoc", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPointToIdLoc_32(ByRef PtP As Point3d, ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorVectorToIdGlob", CallingConvention:=C_nCallConv)>
+    Private Function OblanorVectorToIdGlob_32(ByRef VtV As Vector3d, ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorVectorToIdLoc", CallingConvention:=C_nCallConv)>
+    Private Function OblanorVectorToIdLoc_32(ByRef VtV As Vector3d, ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorPointCurveDist", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPointCurveDist_32(ByRef ptP As Point3d, ByVal nId As Integer, ByVal nRefId As Integer, ByRef dDist As Double, ByRef dU As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorPointCurveDistSide", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPointCurveDistSide_32(ByRef ptP As Point3d, ByVal nId As Integer, ByRef vtN As Vector3d, ByVal nRefId As Integer, ByRef dDist As Double, ByRef ptMin As Point3d, ByRef nSide As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorPointSurfTmDist", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPointSurfTmDist_32(ByRef ptP As Point3d, ByVal nId As Integer, ByRef vtN As Vector3d, ByVal nRefId As Integer, ByRef dDist As Double, ByRef ptMin As Point3d, ByRef nTria As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorLineSurfTmInters", CallingConvention:=C_nCallConv)>
+    Private Function OblanorLineSurfTmInters_32(ByRef ptP As Point3d, ByRef vtDir As Vector3d, ByVal nId As Integer, ByVal nRefId As Integer, ByRef nFlagPtr As IntPtr, ByRef dParPtr As IntPtr, ByRef nCount As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorPlaneSurfTmInters", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPlaneSurfTmInters_32(ByRef ptOn As Point3d, ByRef vtN As Vector3d, ByVal nId As Integer, ByVal nDestGrpId As Integer, ByVal nRefId As Integer, ByVal dToler As Double, ByRef nPntCount As Integer, ByRef nCrvCount As Integer, ByRef nSrfCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSurfTmSurfTmInters", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmSurfTmInters_32(ByVal nId1 As Integer, ByVal nId2 As Integer, ByVal nDestGrpId As Integer, ByVal dToler As Double, ByRef nPntCount As Integer, ByRef nCrvCount As Integer, ByRef nSrfCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMaxFillerStart", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMaxFillerStart_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMaxFillerAddPart", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMaxFillerAddPart_32(ByVal PartId As Integer, ByVal dLen As Double, ByVal dDispLen As Double, ByVal nCount As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMaxFillerCompute", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMaxFillerCompute_32(ByVal dLenToFill As Double, ByVal dStartGap As Double, ByVal dMidGap As Double, ByVal dEndGap As Double, ByVal nSortType As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMaxFillerGetResults", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMaxFillerGetResults_32(ByRef nFilledParts As Integer, ByRef nDiffParts As Integer, ByRef dTotFillRatio As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMaxFillerGetOneResult", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMaxFillerGetOneResult_32(ByVal nInd As Integer, ByRef nPartId As Integer, ByRef nCount As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateAdjustFlatParts", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateAdjustFlatParts_32(ByVal nType As Integer, ByVal dToler As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateFlatParts", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateFlatParts_32(ByVal nType As Integer, ByVal dToler As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAdjustFlatParts", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAdjustFlatParts_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAdjustFlatPart", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAdjustFlatPart_32(ByVal nPartId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAdjustFlatPartLayer", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAdjustFlatPartLayer_32(ByVal nLayerId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCalcFlatPartUpRegion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCalcFlatPartUpRegion_32(ByVal nPartId As Integer, ByVal bCalc As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCalcFlatPartDownRegion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCalcFlatPartDownRegion_32(ByVal nPartId As Integer, ByVal dH As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorPackBoxCluster", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPackBoxCluster_32(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal dXmin As Double, ByVal dYmin As Double, ByVal dXmax As Double, ByVal dYmax As Double, ByVal dOffs As Double, ByVal bBottomUp As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMoveBoxCluster", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMoveBoxCluster_32(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByRef vtMove As Vector3d, ByVal dXmin As Double, ByVal dYmin As Double, ByVal dXmax As Double, ByVal dYmax As Double, ByVal dOffs As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetClusterBBoxGlob", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetClusterBBoxGlob_32(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByRef PtMin As Point3d, ByRef PtMax As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateOutRegionRectangle", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateOutRegionRectangle_32(ByVal nParentId As Integer, ByVal dXmin As Double, ByVal dYmin As Double, ByVal dXmax As Double, ByVal dYmax As Double, ByVal dZ As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateOutRegion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateOutRegion_32(ByVal nParentId As Integer, ByVal nOutCrvId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateReferenceRegion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateReferenceRegion_32(ByVal nParentId As Integer, ByVal nOutCrvId As Integer, ByVal bBottomUp As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorCreateDamagedRegion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateDamagedRegion_32(ByVal nParentId As Integer, ByVal nDmgCrvId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorVerifyPartCluster", CallingConvention:=C_nCallConv)>
+    Private Function OblanorVerifyPartCluster_32(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal bReducedCut As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorPackPartClusterInRectangle", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPackPartClusterInRectangle_32(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal bReducedCut As Boolean, ByVal bBottomUp As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorPackPartCluster", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPackPartCluster_32(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal bReducedCut As Boolean, ByVal bBottomUp As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMovePartCluster", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMovePartCluster_32(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal bReducedCut As Boolean, ByRef vtMove As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorRotatePartCluster", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRotatePartCluster_32(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal bReducedCut As Boolean, ByRef ptCen As Point3d, ByRef dRotAngDeg As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTgMovePartClusterOnCollision", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTgMovePartClusterOnCollision_32(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal bReducedCut As Boolean, ByRef vtMove As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAlignPartClusterOnCollision", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAlignPartClusterOnCollision_32(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal bReducedCut As Boolean, ByRef bMoved As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorMoveToSnapPointOnCollision", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMoveToSnapPointOnCollision_32(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal bReducedCut As Boolean, ByVal dMaxMove As Double, ByRef bMoved As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSaveCollInfo", CallingConvention:=C_nCallConv)>
+    Private Sub OblanorSaveCollInfo_32()
+    End Sub
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorRestoreCollInfo", CallingConvention:=C_nCallConv)>
+    Private Sub OblanorRestoreCollInfo_32()
+    End Sub
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetPartClusterCenterGlob", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPartClusterCenterGlob_32(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByRef ptCen As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorAutomaticPackParts", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAutomaticPackParts_32(<[In](), Out()> ByVal MyId() As Integer, ByVal nMyIdCount As Integer, ByVal bMinimizeOnXvsY As Boolean, ByVal bReducedCut As Boolean, ByVal bGuillotineMode As Boolean, ByVal nMaxTime As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorVerifyMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorVerifyMachining_32(ByVal nId As Integer, ByRef nResult As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorVerifyCutAsSplitting", CallingConvention:=C_nCallConv)>
+    Private Function OblanorVerifyCutAsSplitting_32(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorInitMachMgr", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorInitMachMgr_32(ByVal sMachinesDir As String, ByVal sToolMakersDir As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetLastMachMgrErrorId", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetLastMachMgrErrorId_32() As Integer
+    End Function
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 64 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTextNormVersor", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTextNormVersor_64(ByVal nId As Integer, ByVal nRefId As Integer, ByRef VtNorm As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTextGetContent", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTextGetContent_64(ByVal nId As Integer, ByRef pText As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTextGetFont", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTextGetFont_64(ByVal nId As Integer, ByRef pFont As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTextGetHeight", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTextGetHeight_64(ByVal nId As Integer, ByRef dH As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTextGetItalic", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTextGetItalic_64(ByVal nId As Integer, ByRef bItalic As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorPointToIdGlob", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPointToIdGlob_64(ByRef PtP As Point3d, ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorPointToIdLoc", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPointToIdLoc_64(ByRef PtP As Point3d, ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorVectorToIdGlob", CallingConvention:=C_nCallConv)>
+    Private Function OblanorVectorToIdGlob_64(ByRef VtV As Vector3d, ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorVectorToIdLoc", CallingConvention:=C_nCallConv)>
+    Private Function OblanorVectorToIdLoc_64(ByRef VtV As Vector3d, ByVal nId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorPointCurveDist", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPointCurveDist_64(ByRef ptP As Point3d, ByVal nId As Integer, ByVal nRefId As Integer, ByRef dDist As Double, ByRef dU As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorPointCurveDistSide", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPointCurveDistSide_64(ByRef ptP As Point3d, ByVal nId As Integer, ByRef vtN As Vector3d, ByVal nRefId As Integer, ByRef dDist As Double, ByRef ptMin As Point3d, ByRef nSide As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorPointSurfTmDist", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPointSurfTmDist_64(ByRef ptP As Point3d, ByVal nId As Integer, ByRef vtN As Vector3d, ByVal nRefId As Integer, ByRef dDist As Double, ByRef ptMin As Point3d, ByRef nTria As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorLineSurfTmInters", CallingConvention:=C_nCallConv)>
+    Private Function OblanorLineSurfTmInters_64(ByRef ptP As Point3d, ByRef vtDir As Vector3d, ByVal nId As Integer, ByVal nRefId As Integer, ByRef nFlagPtr As IntPtr, ByRef dParPtr As IntPtr, ByRef nCount As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorPlaneSurfTmInters", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPlaneSurfTmInters_64(ByRef ptOn As Point3d, ByRef vtN As Vector3d, ByVal nId As Integer, ByVal nDestGrpId As Integer, ByVal nRefId As Integer, ByVal dToler As Double, ByRef nPntCount As Integer, ByRef nCrvCount As Integer, ByRef nSrfCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSurfTmSurfTmInters", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSurfTmSurfTmInters_64(ByVal nId1 As Integer, ByVal nId2 As Integer, ByVal nDestGrpId As Integer, ByVal dToler As Double, ByRef nPntCount As Integer, ByRef nCrvCount As Integer, ByRef nSrfCount As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMaxFillerStart", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMaxFillerStart_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMaxFillerAddPart", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMaxFillerAddPart_64(ByVal PartId As Integer, ByVal dLen As Double, ByVal dDispLen As Double, ByVal nCount As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMaxFillerCompute", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMaxFillerCompute_64(ByVal dLenToFill As Double, ByVal dStartGap As Double, ByVal dMidGap As Double, ByVal dEndGap As Double, ByVal nSortType As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMaxFillerGetResults", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMaxFillerGetResults_64(ByRef nFilledParts As Integer, ByRef nDiffParts As Integer, ByRef dTotFillRatio As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMaxFillerGetOneResult", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMaxFillerGetOneResult_64(ByVal nInd As Integer, ByRef nPartId As Integer, ByRef nCount As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateAdjustFlatParts", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateAdjustFlatParts_64(ByVal nType As Integer, ByVal dToler As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateFlatParts", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateFlatParts_64(ByVal nType As Integer, ByVal dToler As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAdjustFlatParts", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAdjustFlatParts_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAdjustFlatPart", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAdjustFlatPart_64(ByVal nPartId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAdjustFlatPartLayer", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAdjustFlatPartLayer_64(ByVal nLayerId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCalcFlatPartUpRegion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCalcFlatPartUpRegion_64(ByVal nPartId As Integer, ByVal bCalc As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCalcFlatPartDownRegion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCalcFlatPartDownRegion_64(ByVal nPartId As Integer, ByVal dH As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorPackBoxCluster", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPackBoxCluster_64(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal dXmin As Double, ByVal dYmin As Double, ByVal dXmax As Double, ByVal dYmax As Double, ByVal dOffs As Double, ByVal bBottomUp As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMoveBoxCluster", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMoveBoxCluster_64(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByRef vtMove As Vector3d, ByVal dXmin As Double, ByVal dYmin As Double, ByVal dXmax As Double, ByVal dYmax As Double, ByVal dOffs As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetClusterBBoxGlob", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetClusterBBoxGlob_64(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByRef PtMin As Point3d, ByRef PtMax As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateOutRegionRectangle", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateOutRegionRectangle_64(ByVal nParentId As Integer, ByVal dXmin As Double, ByVal dYmin As Double, ByVal dXmax As Double, ByVal dYmax As Double, ByVal dZ As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateOutRegion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateOutRegion_64(ByVal nParentId As Integer, ByVal nOutCrvId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateReferenceRegion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateReferenceRegion_64(ByVal nParentId As Integer, ByVal nOutCrvId As Integer, ByVal bBottomUp As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorCreateDamagedRegion", CallingConvention:=C_nCallConv)>
+    Private Function OblanorCreateDamagedRegion_64(ByVal nParentId As Integer, ByVal nDmgCrvId As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorVerifyPartCluster", CallingConvention:=C_nCallConv)>
+    Private Function OblanorVerifyPartCluster_64(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal bReducedCut As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorPackPartClusterInRectangle", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPackPartClusterInRectangle_64(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal bReducedCut As Boolean, ByVal bBottomUp As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorPackPartCluster", CallingConvention:=C_nCallConv)>
+    Private Function OblanorPackPartCluster_64(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal bReducedCut As Boolean, ByVal bBottomUp As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMovePartCluster", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMovePartCluster_64(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal bReducedCut As Boolean, ByRef vtMove As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorRotatePartCluster", CallingConvention:=C_nCallConv)>
+    Private Function OblanorRotatePartCluster_64(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal bReducedCut As Boolean, ByRef ptCen As Point3d, ByRef dRotAngDeg As Double) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTgMovePartClusterOnCollision", CallingConvention:=C_nCallConv)>
+    Private Function OblanorTgMovePartClusterOnCollision_64(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal bReducedCut As Boolean, ByRef vtMove As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAlignPartClusterOnCollision", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAlignPartClusterOnCollision_64(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal bReducedCut As Boolean, ByRef bMoved As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorMoveToSnapPointOnCollision", CallingConvention:=C_nCallConv)>
+    Private Function OblanorMoveToSnapPointOnCollision_64(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByVal bReducedCut As Boolean, ByVal dMaxMove As Double, ByRef bMoved As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSaveCollInfo", CallingConvention:=C_nCallConv)>
+    Private Sub OblanorSaveCollInfo_64()
+    End Sub
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorRestoreCollInfo", CallingConvention:=C_nCallConv)>
+    Private Sub OblanorRestoreCollInfo_64()
+    End Sub
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetPartClusterCenterGlob", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetPartClusterCenterGlob_64(ByVal vId() As Integer, ByVal nVIdCount As Integer, ByRef ptCen As Point3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorAutomaticPackParts", CallingConvention:=C_nCallConv)>
+    Private Function OblanorAutomaticPackParts_64(<[In](), Out()> ByVal MyId() As Integer, ByVal nMyIdCount As Integer, ByVal bMinimizeOnXvsY As Boolean, ByVal bReducedCut As Boolean, ByVal bGuillotineMode As Boolean, ByVal nMaxTime As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorVerifyMachining", CallingConvention:=C_nCallConv)>
+    Private Function OblanorVerifyMachining_64(ByVal nId As Integer, ByRef nResult As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorVerifyCutAsSplitting", CallingConvention:=C_nCallConv)>
+    Private Function OblanorVerifyCutAsSplitting_64(ByVal nId As Integer) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorInitMachMgr", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorInitMachMgr_64(ByVal sMachinesDir As String, ByVal sToolMakersDir As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetLastMachMgrErrorId", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetLastMachMgrErrorId_64() As Integer
+    End Function
+
 End Module

@@ -1026,4 +1026,443 @@ Partial Public Module OblanorInterface
 
 #End Region
 
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 32 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorInit", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorInit_32(ByVal nDebug As Integer, ByVal sLogFile As String, ByVal sLogMsg As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorExit", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExit_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetOnTerminateProcess", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetOnTerminateProcess_32(ByVal Callback As OnTerminateProcessCallback) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetUserLevel", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetUserLevel_32(ByVal nUserLev As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetUserLevel", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetUserLevel_32() As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetKey", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetKey_32(ByVal sKey As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetNestKey", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetNestKey_32(ByVal sNestKey As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetFont", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetFont_32(ByVal sNfeFontDir As String, ByVal sDefaultFont As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetNfeFontDir", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetNfeFontDir_32(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetDefaultFont", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetDefaultFont_32(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetLuaLibs", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetLuaLibs_32(ByVal sLuaLibsDir As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetIniFile", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetIniFile_32(ByVal sIniFile As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetIniFile", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetIniFile_32(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetCommandLogger", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetCommandLogger_32(ByVal sLogFile As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorEnableCommandLogger", CallingConvention:=C_nCallConv)>
+    Private Sub OblanorEnableCommandLogger_32()
+    End Sub
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorDisableCommandLogger", CallingConvention:=C_nCallConv)>
+    Private Sub OblanorDisableCommandLogger_32()
+    End Sub
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetVersionInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetVersionInfo_32(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetKeyInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetKeyInfo_32(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetLockType", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetLockType_32(ByVal nType As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetLockId", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetLockId_32(ByVal sLockId As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetNetHwKey", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetNetHwKey_32(ByVal bNetHwKey As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetKeyLevel", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetKeyLevel_32(ByVal nProd As Integer, ByVal nVer As Integer, ByVal nLev As Integer, ByRef nKLev As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetKeyOptions", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetKeyOptions_32(ByVal nProd As Integer, ByVal nVer As Integer, ByVal nLev As Integer, ByRef nOpt2 As UInteger) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetKeyLeftDays", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetKeyLeftDays_32(ByRef nLeftDays As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetKeyAssLeftDays", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetKeyAssLeftDays_32(ByRef nAssLeftDays As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetKeyOptLeftDays", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetKeyOptLeftDays_32(ByRef nOptLeftDays As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetNetHwKey", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetNetHwKey_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetOsInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetOsInfo_32(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetCpuInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCpuInfo_32(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetMemoryInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetMemoryInfo_32(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorFreeMemory", CallingConvention:=C_nCallConv)>
+    Private Function OblanorFreeMemory_32(ByRef sB As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorOutLog", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorOutLog_32(ByVal sMsg As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetProcessEvents", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetProcessEvents_32(ByVal Callback As ProcessEventsCallback) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetOutText", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetOutText_32(ByVal Callback As OutTextCallback) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetTempDir", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetTempDir_32(ByVal sTempDir As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetTempDir", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetTempDir_32(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetMainWindowHandle", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetMainWindowHandle_32(ByRef hMainWnd As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetStringUtf8FromIni", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetStringUtf8FromIni_32(ByVal sSec As String, ByVal sKey As String, ByVal sDef As String, ByRef pString As IntPtr, ByVal sIniFile As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorWriteStringUtf8toIni", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorWriteStringUtf8toIni_32(ByVal sSec As String, ByVal sKey As String, ByVal sVal As String, ByVal sIniFile As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetUiUnits", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetUiUnits_32(ByVal bMM As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorUiUnitsAreMM", CallingConvention:=C_nCallConv)>
+    Private Function OblanorUiUnitsAreMM_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorFromUiUnits", CallingConvention:=C_nCallConv)>
+    Private Function OblanorFromUiUnits_32(ByVal dVal As Double) As Double
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorToUiUnits", CallingConvention:=C_nCallConv)>
+    Private Function OblanorToUiUnits_32(ByVal dVal As Double) As Double
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorInitContext", CallingConvention:=C_nCallConv)>
+    Private Function OblanorInitContext_32() As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorDeleteContext", CallingConvention:=C_nCallConv)>
+    Private Function OblanorDeleteContext_32(ByVal nCtx As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetCurrentContext", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetCurrentContext_32(ByVal nCtx As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorResetCurrentContext", CallingConvention:=C_nCallConv)>
+    Private Function OblanorResetCurrentContext_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetCurrentContext", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCurrentContext_32() As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetDefaultMaterial", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetDefaultMaterial_32(ByRef DefCol As Color3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetGridFrame", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGridFrame_32(ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetGridFrame", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetGridFrame_32(ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetCurrFilePath", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetCurrFilePath_32(ByVal sFilePath As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetCurrFilePath", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCurrFilePath_32(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorEnableModified", CallingConvention:=C_nCallConv)>
+    Private Function OblanorEnableModified_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorDisableModified", CallingConvention:=C_nCallConv)>
+    Private Function OblanorDisableModified_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetEnableModified", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetEnableModified_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetModified", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetModified_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorResetModified", CallingConvention:=C_nCallConv)>
+    Private Function OblanorResetModified_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetModified", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetModified_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorNewFile", CallingConvention:=C_nCallConv)>
+    Private Function OblanorNewFile_32() As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorOpenFile", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorOpenFile_32(ByVal sFilePath As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorInsertFile", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorInsertFile_32(ByVal sFilePath As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSaveFile", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSaveFile_32(ByVal sFilePath As String, ByVal nFlag As NGE) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSaveObjToFile", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSaveObjToFile_32(ByVal nIdsCount As Integer, ByVal nIds() As Integer, ByVal sFilePath As String, ByVal nFlag As NGE) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSaveMachGroupToFile", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSaveMachGroupToFile_32(ByVal nMGroupId As Integer, ByVal nPlusIdsCount As Integer, ByVal nPlusIds() As Integer, ByVal sFilePath As String, ByVal nFlag As NGE) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorGetFileType", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetFileType_32(ByVal sFilePath As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorSetBtlAuxDir", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetBtlAuxDir_32(ByVal sBtlAuxDir As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorImportBtl", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportBtl_32(ByVal sFilePath As String, ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorImportBtlx", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportBtlx_32(ByVal sFilePath As String, ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorImportCnc", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportCnc_32(ByVal sFilePath As String, ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorImportCsf", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportCsf_32(ByVal sFilePath As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorImportDxf", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportDxf_32(ByVal sFilePath As String, ByVal dScaleFactor As Double) As Boolean
+    End Function
+    '-------------------------------------------------------------------------------
+    ' INTERFACCIA PER CHIAMARE LE FUNZIONI ESTERNE A 64 bit
+    '-------------------------------------------------------------------------------
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorInit", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorInit_64(ByVal nDebug As Integer, ByVal sLogFile As String, ByVal sLogMsg As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorExit", CallingConvention:=C_nCallConv)>
+    Private Function OblanorExit_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetOnTerminateProcess", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetOnTerminateProcess_64(ByVal Callback As OnTerminateProcessCallback) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetUserLevel", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetUserLevel_64(ByVal nUserLev As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetUserLevel", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetUserLevel_64() As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetKey", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetKey_64(ByVal sKey As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetNestKey", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetNestKey_64(ByVal sNestKey As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetFont", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetFont_64(ByVal sNfeFontDir As String, ByVal sDefaultFont As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetNfeFontDir", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetNfeFontDir_64(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetDefaultFont", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetDefaultFont_64(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetLuaLibs", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetLuaLibs_64(ByVal sLuaLibsDir As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetIniFile", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetIniFile_64(ByVal sIniFile As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetIniFile", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetIniFile_64(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetCommandLogger", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetCommandLogger_64(ByVal sLogFile As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorEnableCommandLogger", CallingConvention:=C_nCallConv)>
+    Private Sub OblanorEnableCommandLogger_64()
+    End Sub
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorDisableCommandLogger", CallingConvention:=C_nCallConv)>
+    Private Sub OblanorDisableCommandLogger_64()
+    End Sub
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetVersionInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetVersionInfo_64(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetKeyInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetKeyInfo_64(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetLockType", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetLockType_64(ByVal nType As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetLockId", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetLockId_64(ByVal sLockId As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetNetHwKey", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetNetHwKey_64(ByVal bNetHwKey As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetKeyLevel", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetKeyLevel_64(ByVal nProd As Integer, ByVal nVer As Integer, ByVal nLev As Integer, ByRef nKLev As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetKeyOptions", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetKeyOptions_64(ByVal nProd As Integer, ByVal nVer As Integer, ByVal nLev As Integer, ByRef nOpt2 As UInteger) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetKeyLeftDays", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetKeyLeftDays_64(ByRef nLeftDays As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetKeyAssLeftDays", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetKeyAssLeftDays_64(ByRef nAssLeftDays As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetKeyOptLeftDays", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetKeyOptLeftDays_64(ByRef nOptLeftDays As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetNetHwKey", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetNetHwKey_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetOsInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetOsInfo_64(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetCpuInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCpuInfo_64(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetMemoryInfo", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetMemoryInfo_64(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorFreeMemory", CallingConvention:=C_nCallConv)>
+    Private Function OblanorFreeMemory_64(ByRef sB As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorOutLog", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorOutLog_64(ByVal sMsg As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetProcessEvents", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetProcessEvents_64(ByVal Callback As ProcessEventsCallback) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetOutText", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetOutText_64(ByVal Callback As OutTextCallback) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetTempDir", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetTempDir_64(ByVal sTempDir As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetTempDir", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetTempDir_64(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetMainWindowHandle", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetMainWindowHandle_64(ByRef hMainWnd As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetStringUtf8FromIni", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetStringUtf8FromIni_64(ByVal sSec As String, ByVal sKey As String, ByVal sDef As String, ByRef pString As IntPtr, ByVal sIniFile As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorWriteStringUtf8toIni", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorWriteStringUtf8toIni_64(ByVal sSec As String, ByVal sKey As String, ByVal sVal As String, ByVal sIniFile As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetUiUnits", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetUiUnits_64(ByVal bMM As Boolean) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorUiUnitsAreMM", CallingConvention:=C_nCallConv)>
+    Private Function OblanorUiUnitsAreMM_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorFromUiUnits", CallingConvention:=C_nCallConv)>
+    Private Function OblanorFromUiUnits_64(ByVal dVal As Double) As Double
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorToUiUnits", CallingConvention:=C_nCallConv)>
+    Private Function OblanorToUiUnits_64(ByVal dVal As Double) As Double
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorInitContext", CallingConvention:=C_nCallConv)>
+    Private Function OblanorInitContext_64() As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorDeleteContext", CallingConvention:=C_nCallConv)>
+    Private Function OblanorDeleteContext_64(ByVal nCtx As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetCurrentContext", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetCurrentContext_64(ByVal nCtx As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorResetCurrentContext", CallingConvention:=C_nCallConv)>
+    Private Function OblanorResetCurrentContext_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetCurrentContext", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCurrentContext_64() As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetDefaultMaterial", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetDefaultMaterial_64(ByRef DefCol As Color3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetGridFrame", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetGridFrame_64(ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetGridFrame", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetGridFrame_64(ByRef ptOrig As Point3d, ByRef vtVersX As Vector3d, ByRef vtVersY As Vector3d, ByRef vtVersZ As Vector3d) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetCurrFilePath", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetCurrFilePath_64(ByVal sFilePath As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetCurrFilePath", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetCurrFilePath_64(ByRef pString As IntPtr) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorEnableModified", CallingConvention:=C_nCallConv)>
+    Private Function OblanorEnableModified_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorDisableModified", CallingConvention:=C_nCallConv)>
+    Private Function OblanorDisableModified_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetEnableModified", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetEnableModified_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetModified", CallingConvention:=C_nCallConv)>
+    Private Function OblanorSetModified_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorResetModified", CallingConvention:=C_nCallConv)>
+    Private Function OblanorResetModified_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetModified", CallingConvention:=C_nCallConv)>
+    Private Function OblanorGetModified_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorNewFile", CallingConvention:=C_nCallConv)>
+    Private Function OblanorNewFile_64() As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorOpenFile", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorOpenFile_64(ByVal sFilePath As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorInsertFile", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorInsertFile_64(ByVal sFilePath As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSaveFile", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSaveFile_64(ByVal sFilePath As String, ByVal nFlag As NGE) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSaveObjToFile", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSaveObjToFile_64(ByVal nIdsCount As Integer, ByVal nIds() As Integer, ByVal sFilePath As String, ByVal nFlag As NGE) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSaveMachGroupToFile", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSaveMachGroupToFile_64(ByVal nMGroupId As Integer, ByVal nPlusIdsCount As Integer, ByVal nPlusIds() As Integer, ByVal sFilePath As String, ByVal nFlag As NGE) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetFileType", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorGetFileType_64(ByVal sFilePath As String) As Integer
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetBtlAuxDir", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorSetBtlAuxDir_64(ByVal sBtlAuxDir As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorImportBtl", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportBtl_64(ByVal sFilePath As String, ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorImportBtlx", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportBtlx_64(ByVal sFilePath As String, ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorImportCnc", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportCnc_64(ByVal sFilePath As String, ByVal nFlag As Integer) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorImportCsf", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportCsf_64(ByVal sFilePath As String) As Boolean
+    End Function
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorImportDxf", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
+    Private Function OblanorImportDxf_64(ByVal sFilePath As String, ByVal dScaleFactor As Double) As Boolean
+    End Function
+
 End Module
