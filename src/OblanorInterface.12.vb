@@ -868,7 +868,7 @@ Partial Public Module OblanorInterface
     Private Function OblanorSetMachineLook_32(ByVal nFlag As Integer) As Boolean
     End Function
     <DllImport(C_sDllEgn, EntryPoint:="OblanorInitScene", CallingConvention:=C_nCallConv)>
-    Private Function OblanorInitScene_32(ByRef hWnd As IntPtr, ByVal nDriver As Integer, ByVal b2Buff As Boolean, ByVal nColorBits As Integer, ByVal nDepthBits As Integer) As Boolean
+    Private Function OblanorInitScene_32(ByVal hWnd As IntPtr, ByVal nDriver As Integer, ByVal b2Buff As Boolean, ByVal nColorBits As Integer, ByVal nDepthBits As Integer) As Boolean
     End Function
     <DllImport(C_sDllEgn, EntryPoint:="OblanorGetSceneInfo", CallingConvention:=C_nCallConv)>
     Private Function OblanorGetSceneInfo_32(ByRef pt As IntPtr) As Boolean
@@ -1135,7 +1135,7 @@ Partial Public Module OblanorInterface
     Private Function OblanorSetMachineLook_64(ByVal nFlag As Integer) As Boolean
     End Function
     <DllImport(C_sDllEgn64, EntryPoint:="OblanorInitScene", CallingConvention:=C_nCallConv)>
-    Private Function OblanorInitScene_64(ByRef hWnd As IntPtr, ByVal nDriver As Integer, ByVal b2Buff As Boolean, ByVal nColorBits As Integer, ByVal nDepthBits As Integer) As Boolean
+    Private Function OblanorInitScene_64(ByVal hWnd As IntPtr, ByVal nDriver As Integer, ByVal b2Buff As Boolean, ByVal nColorBits As Integer, ByVal nDepthBits As Integer) As Boolean
     End Function
     <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetSceneInfo", CallingConvention:=C_nCallConv)>
     Private Function OblanorGetSceneInfo_64(ByRef pt As IntPtr) As Boolean

@@ -1120,7 +1120,7 @@ Partial Public Module OblanorInterface
     Private Function OblanorGetMemoryInfo_32(ByRef pString As IntPtr) As Boolean
     End Function
     <DllImport(C_sDllEgn, EntryPoint:="OblanorFreeMemory", CallingConvention:=C_nCallConv)>
-    Private Function OblanorFreeMemory_32(ByRef sB As IntPtr) As Boolean
+    Private Function OblanorFreeMemory_32(ByVal sB As IntPtr) As Boolean
     End Function
     <DllImport(C_sDllEgn, EntryPoint:="OblanorOutLog", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
     Private Function OblanorOutLog_32(ByVal sMsg As String) As Boolean
@@ -1138,7 +1138,7 @@ Partial Public Module OblanorInterface
     Private Function OblanorGetTempDir_32(ByRef pString As IntPtr) As Boolean
     End Function
     <DllImport(C_sDllEgn, EntryPoint:="OblanorSetMainWindowHandle", CallingConvention:=C_nCallConv)>
-    Private Function OblanorSetMainWindowHandle_32(ByRef hMainWnd As IntPtr) As Boolean
+    Private Function OblanorSetMainWindowHandle_32(ByVal hMainWnd As IntPtr) As Boolean
     End Function
     <DllImport(C_sDllEgn, EntryPoint:="OblanorGetStringUtf8FromIni", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
     Private Function OblanorGetStringUtf8FromIni_32(ByVal sSec As String, ByVal sKey As String, ByVal sDef As String, ByRef pString As IntPtr, ByVal sIniFile As String) As Boolean
@@ -1339,7 +1339,7 @@ Partial Public Module OblanorInterface
     Private Function OblanorGetMemoryInfo_64(ByRef pString As IntPtr) As Boolean
     End Function
     <DllImport(C_sDllEgn64, EntryPoint:="OblanorFreeMemory", CallingConvention:=C_nCallConv)>
-    Private Function OblanorFreeMemory_64(ByRef sB As IntPtr) As Boolean
+    Private Function OblanorFreeMemory_64(ByVal sB As IntPtr) As Boolean
     End Function
     <DllImport(C_sDllEgn64, EntryPoint:="OblanorOutLog", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
     Private Function OblanorOutLog_64(ByVal sMsg As String) As Boolean
@@ -1357,7 +1357,7 @@ Partial Public Module OblanorInterface
     Private Function OblanorGetTempDir_64(ByRef pString As IntPtr) As Boolean
     End Function
     <DllImport(C_sDllEgn64, EntryPoint:="OblanorSetMainWindowHandle", CallingConvention:=C_nCallConv)>
-    Private Function OblanorSetMainWindowHandle_64(ByRef hMainWnd As IntPtr) As Boolean
+    Private Function OblanorSetMainWindowHandle_64(ByVal hMainWnd As IntPtr) As Boolean
     End Function
     <DllImport(C_sDllEgn64, EntryPoint:="OblanorGetStringUtf8FromIni", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
     Private Function OblanorGetStringUtf8FromIni_64(ByVal sSec As String, ByVal sKey As String, ByVal sDef As String, ByRef pString As IntPtr, ByVal sIniFile As String) As Boolean
