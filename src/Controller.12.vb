@@ -1,4 +1,4 @@
-Imports EgtInterface
+Imports OblanorInterface
 
 Partial Public Class Controller
 
@@ -12,25 +12,25 @@ Partial Public Class Controller
         If m_nStep = 1 Then
             ' The text being edited is the first object of the drag group; with an empty group
             ' nothing is changed.
-            Dim nIdText As Integer = EgtGetFirstInGroup(m_Scene.GetDragGroup())
-            If nIdText <> GDB_ID.ID_NULL Then
-                EgtModifyText(nIdText, m_sLast)
-                EgtDraw()
+            Dim nIdText As Integer = OblanorGetFirstInGroup(m_Scene.GetDragGroup())
+            If nIdText <> GDB_ID.NULL Then
+                OblanorModifyText(nIdText, m_sLast)
+                OblanorDraw()
             End If
             ' nello step 2 modifica dei parametri testo
         ElseIf m_nStep = 2 Then
-            Dim nIdText As Integer = EgtGetFirstInGroup(m_Scene.GetDragGroup())
-            If nIdText <> GDB_ID.ID_NULL Then
-                EgtChangeTextHeight(nIdText, m_dLast)
-                EgtChangeTextItalic(nIdText, m_bLast)
+            Dim nIdText As Integer = OblanorGetFirstInGroup(m_Scene.GetDragGroup())
+            If nIdText <> GDB_ID.NULL Then
+                OblanorChangeTextHeight(nIdText, m_dLast)
+                OblanorChangeTextItalic(nIdText, m_bLast)
                 Dim sFont As String = String.Empty
                 ' An index outside the font list passes an empty name rather than failing. And
                 ' evaluates both tests here.
                 If (m_nLast >= 0 And m_nLast < m_sFonts.Count) Then
                     sFont = CStr(m_sFonts(m_nLast))
                 End If
-                EgtChangeTextFont(nIdText, sFont)
-                EgtDraw()
+                OblanorChangeTextFont(nIdText, sFont)
+                OblanorDraw()
             End If
         End If
     End Sub
@@ -41,7 +41,7 @@ Partial Public Class Controller
         Select Case (m_nStep)
             ' nello step 0 richiede il punto da modificare
             Case 0
-                Dim nType As Integer = CInt(EgtGetType(EgtGetLastSelectedObj))
+                Dim nType As Integer = CInt(OblanorGetType(OblanorGetLastSelectedObj))
                 ' Only these four type codes are accepted; any other object ends the command at
                 ' step 0. Because Or evaluates both operands, CreateDragGroup runs even when
                 ' GetCurrLayer returns -1.
@@ -71,14 +71,14 @@ Partial Public Class Controller
                 m_sepP1 = m_sepLast
                 m_nIdP1 = m_nIdLast   ' mi salvo il primo punto del modify
                 m_ptCont = m_ptLast
-                Dim nCurve As Integer = EgtGetLastSelectedObj()
+                Dim nCurve As Integer = OblanorGetLastSelectedObj()
                 Dim dSqDist As Double, dParam As Double
-                EgtPointCurveDist(m_ptLast.Loc(nCurve), nCurve, nCurve, dSqDist, dParam)
+                OblanorPointCurveDist(m_ptLast.Loc(nCurve), nCurve, nCurve, dSqDist, dParam)
                 ' CInt rounds to the nearest integer, with halves going to the even value, so 2.2
                 ' and 2.5 both give 2. Within 0.3 of that integer, or on any non-composite curve,
                 ' the joint or end point is dragged; otherwise the whole segment is moved.
                 m_dAux = CInt(dParam)
-                If Math.Abs(dParam - m_dAux) < 0.3 Or EgtGetType(nCurve) <> GDB_TY.CRV_COMPO Then
+                If Math.Abs(dParam - m_dAux) < 0.3 Or OblanorGetType(nCurve) <> GDB_TY.CRV_COMPO Then
                     m_bModifyCurveByMove = False
                 Else
                     m_bModifyCurveByMove = True
@@ -103,7 +103,7 @@ Partial Public Class Controller
                 m_Scene.ResetStatus(False)
 
                 EnableCommandLog()
-                Dim nCurve As Integer = EgtGetLastSelectedObj()
+                Dim nCurve As Integer = OblanorGetLastSelectedObj()
                 If m_bModifyCurveByMove Then
                     Dim vtDistBtw As Vector3d = m_ptLast - m_ptP1
                     vtDistBtw.z = 0
@@ -112,27 +112,27 @@ Partial Public Class Controller
                     ' about Z to give an in-plane normal of the segment. The z of the offset is
                     ' cleared so only XY motion counts. This block must stay identical to the one
                     ' in DragModifyCurve, or the preview and the result will differ.
-                    EgtAtParamVector(nCurve, m_dAux + 0.5, -1, 0, vtTg)
+                    OblanorAtParamVector(nCurve, m_dAux + 0.5, -1, 0, vtTg)
                     Dim vtTgAux As Vector3d = Vector3d.Z_AX
                     vtTg.Rotate(vtTgAux, 90.0)
                     vtTg.Normalize(0.001)
                     Dim vtRes As Vector3d = vtDistBtw * vtTg * vtTg
-                    EgtMoveCurveCompoCurve(nCurve, CInt(m_dAux), vtRes, GDB_RT.GLOB)
+                    OblanorMoveCurveCompoCurve(nCurve, CInt(m_dAux), vtRes, GDB_RT.GLOB)
                 Else
-                    If EgtGetType(nCurve) = GDB_TY.CRV_COMPO Then
-                        EgtModifyCurveCompoJoint(nCurve, CInt(m_dAux), m_ptLast, GDB_RT.GLOB)
+                    If OblanorGetType(nCurve) = GDB_TY.CRV_COMPO Then
+                        OblanorModifyCurveCompoJoint(nCurve, CInt(m_dAux), m_ptLast, GDB_RT.GLOB)
                     Else
                         ' On a plain curve, a value below 0.5 means the pick rounded to the start;
                         ' anything else edits the end point.
                         If m_dAux < 0.5 Then
-                            EgtModifyCurveStartPoint(nCurve, m_ptLast, GDB_RT.GLOB)
+                            OblanorModifyCurveStartPoint(nCurve, m_ptLast, GDB_RT.GLOB)
                         Else
-                            EgtModifyCurveEndPoint(nCurve, m_ptLast, GDB_RT.GLOB)
+                            OblanorModifyCurveEndPoint(nCurve, m_ptLast, GDB_RT.GLOB)
                         End If
                     End If
                 End If
                 DisableCommandLog()
-                EgtDraw()
+                OblanorDraw()
 
                 ' The step is reset before UpdateUI is raised, so the command can restart from
                 ' step 0.
@@ -149,8 +149,8 @@ Partial Public Class Controller
 
     Private Sub DragModifyCurve()
         If m_nStep = 2 Then
-            EgtEmptyGroup(m_Scene.GetDragGroup())
-            Dim nCurve As Integer = EgtGetLastSelectedObj()
+            OblanorEmptyGroup(m_Scene.GetDragGroup())
+            Dim nCurve As Integer = OblanorGetLastSelectedObj()
             Dim nCurveAdded As Integer = m_Scene.AddToDragGroup(nCurve)
 
             If m_bModifyCurveByMove Then
@@ -159,25 +159,25 @@ Partial Public Class Controller
                 Dim vtTg As Vector3d
                 ' This is the same computation as the commit step of ModifyCurve, applied to the
                 ' drag copy; the two must be kept in step.
-                EgtAtParamVector(nCurveAdded, m_dAux + 0.5, -1, 0, vtTg)
+                OblanorAtParamVector(nCurveAdded, m_dAux + 0.5, -1, 0, vtTg)
                 Dim vtTgAux As Vector3d = Vector3d.Z_AX
                 vtTg.Rotate(vtTgAux, 90.0)
                 vtTg.Normalize(0.001)
                 Dim vtRes As Vector3d = vtDistBtw * vtTg * vtTg
-                EgtMoveCurveCompoCurve(nCurveAdded, CInt(m_dAux), vtRes, GDB_RT.GLOB)
+                OblanorMoveCurveCompoCurve(nCurveAdded, CInt(m_dAux), vtRes, GDB_RT.GLOB)
             Else
-                If EgtGetType(nCurveAdded) = GDB_TY.CRV_COMPO Then
-                    EgtModifyCurveCompoJoint(nCurveAdded, CInt(m_dAux), m_ptLast, GDB_RT.GLOB)
+                If OblanorGetType(nCurveAdded) = GDB_TY.CRV_COMPO Then
+                    OblanorModifyCurveCompoJoint(nCurveAdded, CInt(m_dAux), m_ptLast, GDB_RT.GLOB)
                 Else
                     If m_dAux < 0.5 Then
-                        EgtModifyCurveStartPoint(nCurveAdded, m_ptLast, GDB_RT.GLOB)
+                        OblanorModifyCurveStartPoint(nCurveAdded, m_ptLast, GDB_RT.GLOB)
                     Else
-                        EgtModifyCurveEndPoint(nCurveAdded, m_ptLast, GDB_RT.GLOB)
+                        OblanorModifyCurveEndPoint(nCurveAdded, m_ptLast, GDB_RT.GLOB)
                     End If
                 End If
             End If
 
-            EgtDraw()
+            OblanorDraw()
         End If
     End Sub
 #End Region
@@ -187,7 +187,7 @@ Partial Public Class Controller
         Select Case (m_nStep)
             ' nello step 0 richiede il punto da modificare
             Case 0
-                Dim nType As Integer = CInt(EgtGetType(EgtGetLastSelectedObj))
+                Dim nType As Integer = CInt(OblanorGetType(OblanorGetLastSelectedObj))
                 If nType <> 256 AndAlso nType <> 257 AndAlso _
                    nType <> 258 AndAlso nType <> 259 Then
                     ' restituisce false perchè non è una curva
@@ -214,9 +214,9 @@ Partial Public Class Controller
                 m_sepP1 = m_sepLast
                 m_nIdP1 = m_nIdLast   ' mi salvo il primo punto dell'add points curve
                 m_ptCont = m_ptLast
-                Dim nIdCurve As Integer = EgtGetLastSelectedObj()
+                Dim nIdCurve As Integer = OblanorGetLastSelectedObj()
                 Dim dSqDist As Double, dParam As Double
-                If Not EgtPointCurveDist(m_ptP1.Loc(nIdCurve), nIdCurve, nIdCurve, dSqDist, dParam) Then
+                If Not OblanorPointCurveDist(m_ptP1.Loc(nIdCurve), nIdCurve, nIdCurve, dSqDist, dParam) Then
                     Return False
                 End If
                 m_dPrev = dParam
@@ -225,12 +225,12 @@ Partial Public Class Controller
                 m_dAux = CInt(Math.Ceiling(dParam))
                 ' aggiusto per i punti all'estremità
                 Dim dStart As Double, dEnd As Double
-                EgtCurveDomain(nIdCurve, dStart, dEnd)
+                OblanorCurveDomain(nIdCurve, dStart, dEnd)
                 ' On an open curve, a pick within 0.1 of the domain end appends a line, so the
                 ' dragged joint is one past the old last one. For example, dEnd 3 and dParam 2.95
                 ' give 3 + 1 = 4. The same 0.1 end limit is used in step 2 and in
                 ' DragAddPointCurve and must match.
-                If (m_dPrev > dEnd - 0.1 AndAlso EgtCurveIsClosed(nIdCurve) = False) Then
+                If (m_dPrev > dEnd - 0.1 AndAlso OblanorCurveIsClosed(nIdCurve) = False) Then
                     m_dAux += 1
                 End If
 
@@ -248,30 +248,30 @@ Partial Public Class Controller
             Case 2
                 m_Scene.ResetStatus(False)
                 EnableCommandLog()
-                Dim nIdCurve As Integer = EgtGetLastSelectedObj()
+                Dim nIdCurve As Integer = OblanorGetLastSelectedObj()
                 ' se non è una curva composita devo convertire
-                If EgtGetType(nIdCurve) <> GDB_TY.CRV_COMPO Then
+                If OblanorGetType(nIdCurve) <> GDB_TY.CRV_COMPO Then
                     ' The composite built from the plain curve takes over the original id, so
                     ' nIdCurve addresses the composite from here on.
-                    EgtChangeId(EgtCreateCurveCompo(EgtGetParent(nIdCurve), nIdCurve, True), nIdCurve)
+                    OblanorChangeId(OblanorCreateCurveCompo(OblanorGetParent(nIdCurve), nIdCurve, True), nIdCurve)
                 End If
                 ' verifico se è la curva aperta o chiusa
                 Dim dStart As Double, dEnd As Double
-                EgtCurveDomain(nIdCurve, dStart, dEnd)
-                If (m_dPrev < 0.1 AndAlso EgtCurveIsClosed(nIdCurve) = False) Then
+                OblanorCurveDomain(nIdCurve, dStart, dEnd)
+                If (m_dPrev < 0.1 AndAlso OblanorCurveIsClosed(nIdCurve) = False) Then
                     ' aggiungo la punto all'inizio della curva
-                    EgtAddCurveCompoLine(nIdCurve, m_ptLast.Loc(nIdCurve), False, GDB_RT.LOC)
-                ElseIf (m_dPrev > dEnd - 0.1 AndAlso EgtCurveIsClosed(nIdCurve) = False) Then
+                    OblanorAddCurveCompoLine(nIdCurve, m_ptLast.Loc(nIdCurve), False, GDB_RT.LOC)
+                ElseIf (m_dPrev > dEnd - 0.1 AndAlso OblanorCurveIsClosed(nIdCurve) = False) Then
                     ' aggiungo la punto alla fine della curva
-                    EgtAddCurveCompoLine(nIdCurve, m_ptLast.Loc(nIdCurve), True, GDB_RT.LOC)
+                    OblanorAddCurveCompoLine(nIdCurve, m_ptLast.Loc(nIdCurve), True, GDB_RT.LOC)
                 Else
                     ' aggiungo la punto alla curva
-                    EgtAddCurveCompoJoint(nIdCurve, m_dPrev)
+                    OblanorAddCurveCompoJoint(nIdCurve, m_dPrev)
                     ' la modifico alla posizione data dall'utente
-                    EgtModifyCurveCompoJoint(nIdCurve, CInt(m_dAux), m_ptLast, GDB_RT.GLOB)
+                    OblanorModifyCurveCompoJoint(nIdCurve, CInt(m_dAux), m_ptLast, GDB_RT.GLOB)
                 End If
                 DisableCommandLog()
-                EgtDraw()
+                OblanorDraw()
 
                 m_nStep = 0
                 RaiseEvent UpdateUI(Me, True)
@@ -286,45 +286,45 @@ Partial Public Class Controller
 
     Private Sub DragAddPointCurve()
         If m_nStep = 2 Then
-            EgtEmptyGroup(m_Scene.GetDragGroup())
-            Dim nCurve As Integer = EgtGetLastSelectedObj()
+            OblanorEmptyGroup(m_Scene.GetDragGroup())
+            Dim nCurve As Integer = OblanorGetLastSelectedObj()
             ' verifico se esiste già la curva composita
             Dim nCurveCompoAdded As Integer
-            If EgtGetType(nCurve) = GDB_TY.CRV_COMPO Then
+            If OblanorGetType(nCurve) = GDB_TY.CRV_COMPO Then
                 nCurveCompoAdded = m_Scene.AddToDragGroup(nCurve)
             Else
                 ' The preview composite is built straight into the drag group with modification
                 ' tracking switched off around the call.
-                EgtDisableModified()
-                nCurveCompoAdded = EgtCreateCurveCompo(m_Scene.GetDragGroup(), nCurve, False)
-                EgtEnableModified()
+                OblanorDisableModified()
+                nCurveCompoAdded = OblanorCreateCurveCompo(m_Scene.GetDragGroup(), nCurve, False)
+                OblanorEnableModified()
             End If
             Dim dStart As Double, dEnd As Double
-            EgtCurveDomain(nCurveCompoAdded, dStart, dEnd)
-            If (m_dPrev < 0.1 AndAlso EgtCurveIsClosed(nCurveCompoAdded) = False) Then
+            OblanorCurveDomain(nCurveCompoAdded, dStart, dEnd)
+            If (m_dPrev < 0.1 AndAlso OblanorCurveIsClosed(nCurveCompoAdded) = False) Then
                 ' aggiungo la punto all'inizio della curva
                 Dim ptS As Point3d
-                EgtStartPoint(nCurveCompoAdded, ptS)
+                OblanorStartPoint(nCurveCompoAdded, ptS)
                 Dim vtS As Vector3d
-                EgtStartVector(nCurveCompoAdded, vtS)
+                OblanorStartVector(nCurveCompoAdded, vtS)
                 ' A stub of unit length is prepended against the start tangent, so the preview has
                 ' a new joint to drag before the cursor position is applied.
-                EgtAddCurveCompoLine(nCurveCompoAdded, ptS - vtS * 1.0, False, GDB_RT.LOC)
-            ElseIf (m_dPrev > dEnd - 0.1 AndAlso EgtCurveIsClosed(nCurveCompoAdded) = False) Then
+                OblanorAddCurveCompoLine(nCurveCompoAdded, ptS - vtS * 1.0, False, GDB_RT.LOC)
+            ElseIf (m_dPrev > dEnd - 0.1 AndAlso OblanorCurveIsClosed(nCurveCompoAdded) = False) Then
                 ' aggiungo la punto alla fine della curva
                 Dim ptE As Point3d
-                EgtEndPoint(nCurveCompoAdded, ptE)
+                OblanorEndPoint(nCurveCompoAdded, ptE)
                 Dim vtE As Vector3d
-                EgtEndVector(nCurveCompoAdded, vtE)
-                EgtAddCurveCompoLine(nCurveCompoAdded, ptE + vtE * 1.0, True, GDB_RT.LOC)
+                OblanorEndVector(nCurveCompoAdded, vtE)
+                OblanorAddCurveCompoLine(nCurveCompoAdded, ptE + vtE * 1.0, True, GDB_RT.LOC)
             Else
                 ' aggiungo la punto alla curva
-                EgtAddCurveCompoJoint(nCurveCompoAdded, m_dPrev)
+                OblanorAddCurveCompoJoint(nCurveCompoAdded, m_dPrev)
             End If
             ' This runs after all three branches, so the preview always pulls joint m_dAux to the
             ' cursor, including the free end of a new stub line.
-            EgtModifyCurveCompoJoint(nCurveCompoAdded, CInt(m_dAux), m_ptLast, GDB_RT.GLOB)
-            EgtDraw()
+            OblanorModifyCurveCompoJoint(nCurveCompoAdded, CInt(m_dAux), m_ptLast, GDB_RT.GLOB)
+            OblanorDraw()
         End If
     End Sub
 #End Region
@@ -334,7 +334,7 @@ Partial Public Class Controller
         Select Case (m_nStep)
             ' nello step 0 richiede il punto da modificare
             Case 0
-                If (EgtGetType(EgtGetLastSelectedObj) <> GDB_TY.CRV_COMPO) Then
+                If (OblanorGetType(OblanorGetLastSelectedObj) <> GDB_TY.CRV_COMPO) Then
                     ' restituisce false perchè non è una curva composita
                     Return False
                 End If
@@ -355,21 +355,21 @@ Partial Public Class Controller
                 m_sepP1 = m_sepLast
                 m_nIdP1 = m_nIdLast   ' mi salvo il punto scelto
                 m_ptCont = m_ptLast
-                Dim nIdCurve As Integer = EgtGetLastSelectedObj()
+                Dim nIdCurve As Integer = OblanorGetLastSelectedObj()
                 Dim JointToRemove As Integer
                 Dim dSqDist As Double, dParam As Double
-                If EgtPointCurveDist(m_ptLast.Loc(nIdCurve), nIdCurve, nIdCurve, dSqDist, dParam) Then
+                If OblanorPointCurveDist(m_ptLast.Loc(nIdCurve), nIdCurve, nIdCurve, dSqDist, dParam) Then
                     ' This rounds to the nearest joint, with halves going to even: 2.4 removes
                     ' joint 2, 2.6 joint 3, and 2.5 joint 2. If the distance query fails, nothing
                     ' is removed but the command still ends and redraws.
                     JointToRemove = CInt(dParam)
                     m_Scene.ResetStatus(False)
                     EnableCommandLog()
-                    EgtRemoveCurveCompoJoint(nIdCurve, JointToRemove)
+                    OblanorRemoveCurveCompoJoint(nIdCurve, JointToRemove)
                     DisableCommandLog()
                 End If
 
-                EgtDraw()
+                OblanorDraw()
                 m_nStep = 0
                 RaiseEvent UpdateUI(Me, False)
 
@@ -387,7 +387,7 @@ Partial Public Class Controller
         Select Case (m_nStep)
             ' nello step 0 richiede la curva da modificare
             Case 0
-                Dim nType As Integer = CInt(EgtGetType(EgtGetLastSelectedObj))
+                Dim nType As Integer = CInt(OblanorGetType(OblanorGetLastSelectedObj))
                 If nType <> 256 AndAlso nType <> 257 AndAlso _
                    nType <> 258 AndAlso nType <> 259 Then
                     ' restituisce false perchè non è una curva
@@ -414,9 +414,9 @@ Partial Public Class Controller
                 m_sepP1 = m_sepLast
                 m_nIdP1 = m_nIdLast   ' mi salvo il primo punto dell'arco
                 m_ptCont = m_ptLast
-                Dim nIdCurve As Integer = EgtGetLastSelectedObj()
+                Dim nIdCurve As Integer = OblanorGetLastSelectedObj()
                 Dim dSqDist As Double, dParam As Double
-                EgtPointCurveDist(m_ptLast.Loc(nIdCurve), nIdCurve, nIdCurve, dSqDist, dParam)
+                OblanorPointCurveDist(m_ptLast.Loc(nIdCurve), nIdCurve, nIdCurve, dSqDist, dParam)
                 ' Floor gives the index of the segment holding the pick; for example, 1.7 selects
                 ' segment 1.
                 m_dAux = CInt(Math.Floor(dParam))
@@ -436,25 +436,25 @@ Partial Public Class Controller
                 m_Scene.ResetStatus(False)
 
                 EnableCommandLog()
-                Dim nIdCurve As Integer = EgtGetLastSelectedObj()
+                Dim nIdCurve As Integer = OblanorGetLastSelectedObj()
                 Dim ptStart As Point3d, ptEnd As Point3d
                 ' se è una curva composita lo faccio lì 
-                If EgtGetType(nIdCurve) = GDB_TY.CRV_COMPO Then
-                    EgtModifyCurveCompoCurveToArc(nIdCurve, CInt(m_dAux), m_ptLast, GDB_RT.GLOB)
-                ElseIf EgtStartPoint(nIdCurve, 0, ptStart) AndAlso EgtEndPoint(nIdCurve, 0, ptEnd) Then
+                If OblanorGetType(nIdCurve) = GDB_TY.CRV_COMPO Then
+                    OblanorModifyCurveCompoCurveToArc(nIdCurve, CInt(m_dAux), m_ptLast, GDB_RT.GLOB)
+                ElseIf OblanorStartPoint(nIdCurve, 0, ptStart) AndAlso OblanorEndPoint(nIdCurve, 0, ptEnd) Then
                     ' cancello la vecchia curva e la sostituisco con l'arco
-                    Dim nNewCurveId As Integer = EgtCreateArc3P(EgtGetParent(nIdCurve), _
+                    Dim nNewCurveId As Integer = OblanorCreateArc3P(OblanorGetParent(nIdCurve), _
                                                                  ptStart, m_ptLast, ptEnd, GDB_RT.GLOB)
                     ' If the arc cannot be built, the original curve is kept. Otherwise the
                     ' original is erased and the arc takes over its id.
-                    If nNewCurveId <> GDB_ID.ID_NULL Then
-                        EgtErase(nIdCurve)
-                        EgtChangeId(nNewCurveId, nIdCurve)
+                    If nNewCurveId <> GDB_ID.NULL Then
+                        OblanorErase(nIdCurve)
+                        OblanorChangeId(nNewCurveId, nIdCurve)
                     End If
                 End If
 
                 DisableCommandLog()
-                EgtDraw()
+                OblanorDraw()
                 m_nStep = 0
                 RaiseEvent UpdateUI(Me, False)
 
@@ -468,17 +468,17 @@ Partial Public Class Controller
 
     Private Sub DragCurveToArc()
         If m_nStep = 2 Then
-            EgtEmptyGroup(m_Scene.GetDragGroup())
-            Dim nIdCurve As Integer = EgtGetLastSelectedObj()
+            OblanorEmptyGroup(m_Scene.GetDragGroup())
+            Dim nIdCurve As Integer = OblanorGetLastSelectedObj()
             Dim ptStart As Point3d, ptEnd As Point3d
             ' se è una curva composita lo faccio lì 
-            If EgtGetType(nIdCurve) = GDB_TY.CRV_COMPO Then
-                EgtModifyCurveCompoCurveToArc(m_Scene.AddToDragGroup(nIdCurve), CInt(m_dAux), m_ptLast, GDB_RT.GLOB)
-            ElseIf EgtStartPoint(nIdCurve, 0, ptStart) AndAlso EgtEndPoint(nIdCurve, 0, ptEnd) Then
+            If OblanorGetType(nIdCurve) = GDB_TY.CRV_COMPO Then
+                OblanorModifyCurveCompoCurveToArc(m_Scene.AddToDragGroup(nIdCurve), CInt(m_dAux), m_ptLast, GDB_RT.GLOB)
+            ElseIf OblanorStartPoint(nIdCurve, 0, ptStart) AndAlso OblanorEndPoint(nIdCurve, 0, ptEnd) Then
                 ' creo l'arco nel gruppo di trascinamento
-                EgtCreateArc3P(m_Scene.GetDragGroup(), ptStart, m_ptLast, ptEnd, GDB_RT.GLOB)
+                OblanorCreateArc3P(m_Scene.GetDragGroup(), ptStart, m_ptLast, ptEnd, GDB_RT.GLOB)
             End If
-            EgtDraw()
+            OblanorDraw()
         End If
     End Sub
 #End Region
@@ -490,7 +490,7 @@ Partial Public Class Controller
             Case 0
                 ' This command commits in step 1 with no drag step, so step 0 does not require a
                 ' current layer or a drag group.
-                Dim nType As Integer = CInt(EgtGetType(EgtGetLastSelectedObj))
+                Dim nType As Integer = CInt(OblanorGetType(OblanorGetLastSelectedObj))
                 If nType <> 256 AndAlso nType <> 257 AndAlso _
                    nType <> 258 AndAlso nType <> 259 Then
                     ' restituisce false perchè non è una curva
@@ -516,28 +516,28 @@ Partial Public Class Controller
                 m_Scene.ResetStatus(False)
 
                 EnableCommandLog()
-                Dim nIdCurve As Integer = EgtGetLastSelectedObj()
+                Dim nIdCurve As Integer = OblanorGetLastSelectedObj()
                 Dim ptStart As Point3d, ptEnd As Point3d
                 ' se è una curva composita deve trovare la parte che dire con il punto dato
-                If EgtGetType(nIdCurve) = GDB_TY.CRV_COMPO Then
+                If OblanorGetType(nIdCurve) = GDB_TY.CRV_COMPO Then
                     Dim dSqDist As Double, dParamAtMinDist As Double
-                    If EgtPointCurveDist(m_ptLast.Loc(nIdCurve), nIdCurve, nIdCurve, dSqDist, dParamAtMinDist) Then
+                    If OblanorPointCurveDist(m_ptLast.Loc(nIdCurve), nIdCurve, nIdCurve, dSqDist, dParamAtMinDist) Then
                         ' Floor selects the segment containing the point, as in CurveToArc.
                         Dim nLineToMod As Integer = CInt(Math.Floor(dParamAtMinDist))
-                        EgtModifyCurveCompoCurveToLine(nIdCurve, nLineToMod)
+                        OblanorModifyCurveCompoCurveToLine(nIdCurve, nLineToMod)
                     End If
-                ElseIf EgtStartPoint(nIdCurve, 0, ptStart) AndAlso EgtEndPoint(nIdCurve, 0, ptEnd) Then
+                ElseIf OblanorStartPoint(nIdCurve, 0, ptStart) AndAlso OblanorEndPoint(nIdCurve, 0, ptEnd) Then
                     ' cancello la vecchia curva e la sostituisco con la linea
-                    Dim nNewCurveId As Integer = EgtCreateLine(EgtGetParent(nIdCurve), _
+                    Dim nNewCurveId As Integer = OblanorCreateLine(OblanorGetParent(nIdCurve), _
                                                                  ptStart, ptEnd, GDB_RT.GLOB)
-                    If nNewCurveId <> GDB_ID.ID_NULL Then
-                        EgtErase(nIdCurve)
-                        EgtChangeId(nNewCurveId, nIdCurve)
+                    If nNewCurveId <> GDB_ID.NULL Then
+                        OblanorErase(nIdCurve)
+                        OblanorChangeId(nNewCurveId, nIdCurve)
                     End If
                 End If
 
                 DisableCommandLog()
-                EgtDraw()
+                OblanorDraw()
                 m_nStep = 0
                 RaiseEvent UpdateUI(Me, False)
 
@@ -556,16 +556,16 @@ Partial Public Class Controller
             Return False
         End If
 
-        Dim nId As Integer = EgtGetLastSelectedObj()
-        If nId = GDB_ID.ID_NULL Then
+        Dim nId As Integer = OblanorGetLastSelectedObj()
+        If nId = GDB_ID.NULL Then
             ' With no selection this returns True and changes nothing; a non-composite or already
             ' closed curve returns False.
             Return True
-        ElseIf EgtGetType(nId) <> GDB_TY.CRV_COMPO OrElse EgtCurveIsClosed(nId) Then
+        ElseIf OblanorGetType(nId) <> GDB_TY.CRV_COMPO OrElse OblanorCurveIsClosed(nId) Then
             Return False
         End If
         EnableCommandLog()
-        EgtCloseCurveCompo(nId)
+        OblanorCloseCurveCompo(nId)
         DisableCommandLog()
         m_Scene.ResetStatus(True)
         m_nStep = 0
@@ -581,12 +581,12 @@ Partial Public Class Controller
         End If
 
         Dim nId As Integer, nParam As Integer, ptBound As Point3d
-        EgtGetLastSelInfo(nId, nParam, ptBound)
+        OblanorGetLastSelInfo(nId, nParam, ptBound)
         ' With no selection this returns True and changes nothing; a non-composite or already open
         ' curve returns False.
-        If nId = GDB_ID.ID_NULL Then
+        If nId = GDB_ID.NULL Then
             Return True
-        ElseIf EgtGetType(nId) <> GDB_TY.CRV_COMPO OrElse Not EgtCurveIsClosed(nId) Then
+        ElseIf OblanorGetType(nId) <> GDB_TY.CRV_COMPO OrElse Not OblanorCurveIsClosed(nId) Then
             Return False
         End If
         EnableCommandLog()
@@ -594,9 +594,9 @@ Partial Public Class Controller
         ' Moving the start of the closed loop to the end of segment nParam makes the picked
         ' segment the last one before the removal below. If that point cannot be evaluated, the
         ' curve is left unchanged.
-        If EgtAtParamPoint(nId, nParam + 1, ptStart) Then
-            EgtChangeClosedCurveStartPoint(nId, ptStart, GDB_RT.LOC)
-            EgtRemoveCurveCompoCurve(nId, True)
+        If OblanorAtParamPoint(nId, nParam + 1, ptStart) Then
+            OblanorChangeClosedCurveStartPoint(nId, ptStart, GDB_RT.LOC)
+            OblanorRemoveCurveCompoCurve(nId, True)
         End If
         DisableCommandLog()
         m_Scene.ResetStatus(True)
@@ -611,7 +611,7 @@ Partial Public Class Controller
         Select Case (m_nStep)
             ' nello step 0 richiede curva da modificare
             Case 0
-                Dim nType As Integer = CInt(EgtGetType(EgtGetLastSelectedObj))
+                Dim nType As Integer = CInt(OblanorGetType(OblanorGetLastSelectedObj))
                 If nType <> 256 AndAlso nType <> 257 AndAlso _
                    nType <> 258 AndAlso nType <> 259 Then
                     ' restituisce false perchè non è una curva
@@ -629,23 +629,23 @@ Partial Public Class Controller
                 ' chiede epsilon per poter modificare la curva
                 RaiseEvent PrepareInputBox(If(bArcAndLines, "APPROX CURVE", "APPROX CURVE WITH LINES"), _
                                            "Insert Tolerance", _
-                                           EgtMsg(2001), _
+                                           OblanorMsg(2001), _
                                            False, True)
                 m_nInpType = IBT.TY_DOUBLE
                 Me.SetInputBoxDouble(m_dStmEps, False)
 
                 ' nello step 1 richiede valore epsilon 
             Case 1
-                Dim nIdCurve As Integer = EgtGetLastSelectedObj()
+                Dim nIdCurve As Integer = OblanorGetLastSelectedObj()
                 EnableCommandLog()
                 If m_bLast Then
                     ' With the check set, the approximation works on a copy placed right after the
                     ' original, which is left untouched.
-                    nIdCurve = EgtCopy(nIdCurve, nIdCurve, GDB_POS.AFTER)
+                    nIdCurve = OblanorCopy(nIdCurve, nIdCurve, GDB_POS.AFTER)
                 End If
                 ' The mode argument depends only on bArcAndLines; m_dLast is the tolerance entered
                 ' at the prompt opened in step 0.
-                EgtApproxCurve(nIdCurve, If(bArcAndLines, 3, 0), m_dLast)
+                OblanorApproxCurve(nIdCurve, If(bArcAndLines, 3, 0), m_dLast)
                 DisableCommandLog()
                 m_Scene.ResetStatus(True)
                 m_nStep = 0
@@ -662,11 +662,11 @@ Partial Public Class Controller
     ' Processo la richiesta di approssimazione della curva
     Private Function DragApproxCurve(ByVal bArcAndLines As Boolean) As Boolean
         If m_nStep = 1 Then
-            EgtEmptyGroup(m_Scene.GetDragGroup())
-            Dim nIdCurve As Integer = EgtGetLastSelectedObj()
+            OblanorEmptyGroup(m_Scene.GetDragGroup())
+            Dim nIdCurve As Integer = OblanorGetLastSelectedObj()
             Dim nIdResult As Integer = m_Scene.AddToDragGroup(nIdCurve)
-            EgtApproxCurve(nIdResult, If(bArcAndLines, 3, 0), m_dLast)
-            EgtDraw()
+            OblanorApproxCurve(nIdResult, If(bArcAndLines, 3, 0), m_dLast)
+            OblanorDraw()
         End If
         ' This always returns False, whatever the step.
         Return False
@@ -683,7 +683,7 @@ Partial Public Class Controller
 
                 m_Scene.SetStatusSelPoint(False)
                 m_nStep = 1
-                RaiseEvent PrepareInputBox(EgtMsg(2402), EgtMsg(2403), EgtMsg(2001), False, False)
+                RaiseEvent PrepareInputBox(OblanorMsg(2402), OblanorMsg(2403), OblanorMsg(2001), False, False)
                 m_nInpType = IBT.TY_POINT3D
                 RaiseEvent SetInputBoxCheck(m_bLastTransfCheck)
 
@@ -694,7 +694,7 @@ Partial Public Class Controller
 
                 ' attivo movimento dell'ombra
                 m_Scene.EnableDrag()
-                RaiseEvent PrepareInputBox(EgtMsg(2402), EgtMsg(2404), EgtMsg(2001), False, True)
+                RaiseEvent PrepareInputBox(OblanorMsg(2402), OblanorMsg(2404), OblanorMsg(2001), False, True)
                 SetInputBoxPoint3d(m_ptLast)
                 m_nInpType = IBT.TY_POINT3D
 
@@ -707,20 +707,20 @@ Partial Public Class Controller
                 ' se abilitata copia
                 If m_bLast Then
                     Dim nIdSel As Integer
-                    nIdSel = EgtGetFirstSelectedObj()
-                    Do While (nIdSel <> GDB_ID.ID_NULL)
+                    nIdSel = OblanorGetFirstSelectedObj()
+                    Do While (nIdSel <> GDB_ID.NULL)
                         ' With copy enabled, each selected object is copied and only the copy is
                         ' moved; the originals stay in place.
                         Dim nIdCopy As Integer = DoCopyPartLayerObj(nIdSel, True)
-                        EgtMove(nIdCopy, (m_ptLast - m_ptP1).Loc(-3), GDB_RT.GRID)
-                        nIdSel = EgtGetNextSelectedObj()
+                        OblanorMove(nIdCopy, (m_ptLast - m_ptP1).Loc(-3), GDB_RT.GRID)
+                        nIdSel = OblanorGetNextSelectedObj()
                     Loop
                 Else
-                    EgtMove(-2, (m_ptLast - m_ptP1).Loc(-3), GDB_RT.GRID)
+                    OblanorMove(-2, (m_ptLast - m_ptP1).Loc(-3), GDB_RT.GRID)
                 End If
                 DisableCommandLog()
 
-                EgtDraw()
+                OblanorDraw()
                 ' This remembers the check so the next Move opens with the same state.
                 m_bLastTransfCheck = m_bLast
 
@@ -743,16 +743,16 @@ Partial Public Class Controller
             Dim nIdDrag As Integer = m_Scene.GetDragGroup()
 
             ' imposto riferimento locale dell'oggetto uguale a root
-            EgtChangeGroupFrame(nIdDrag, Frame3d.GLOB, GDB_RT.LOC)
+            OblanorChangeGroupFrame(nIdDrag, Frame3d.GLOB, GDB_RT.LOC)
 
             ' sposto
-            EgtMove(m_Scene.GetDragGroup(), m_ptLast - m_ptP1, GDB_RT.GLOB)
+            OblanorMove(m_Scene.GetDragGroup(), m_ptLast - m_ptP1, GDB_RT.GLOB)
 
             ' imposto disegno
-            EgtSetGeoLine(m_ptP1, m_ptLast, True)
+            OblanorSetGeoLine(m_ptP1, m_ptLast, True)
 
             ' aggiorno disegno
-            EgtDraw()
+            OblanorDraw()
         End If
     End Sub
 #End Region

@@ -6,52 +6,6 @@ Imports System.Windows.Forms
 
 Partial Public Class Controller
 
-#Region "Members"
-
-      ' Events
-      Private Event PrepareInputBox As PrepareInputBoxEventHandler
-
-      Private Event SetInputBoxCheck As SetInputBoxCheckEventHandler
-
-      Private Event UpdateUI As UpdateUIEventHandler
-
-      Private Event OutputInfo As OutputInfoEventHandler
-
-      Private m_Scene As Scene
-
-      ' Step variable
-      Private m_nStep As Integer
-
-      ' Point Variables
-      Private m_ptP1 As Point3d
-      Private m_ptP2 As Point3d
-      Private m_ptP3 As Point3d
-
-      ' Last insert point value
-      Private m_ptLast As Point3d
-
-      ' Last insert double value
-      Private m_dPrev As Double
-      Private m_dLast As Double
-
-      ' Last insert double value
-      Private m_d3Last() As Double
-      Private m_d3Prev() As Double
-
-      ' Last Rotate Radio State
-      Private m_bLast As Boolean
-      Private m_bLastTransfCheck As Boolean
-
-      ' Rotate 3D Inputs mode
-      Private m_bPnt3dVsDbl As Boolean
-
-      ''' <summary>
-      ''' The kind of input the box accepts at the current step.
-      ''' </summary>
-      Private m_nInpType As IBT
-
-#End Region
-
 #Region "Transform Process"
 
 #Region "Until Rotate"
@@ -137,7 +91,7 @@ OblanorInterface.OblanorMsg(2001), False, True)
                         If m_bLast Then
                               ' Rotate each selected object.
                               Dim nObj As Integer = OblanorInterface.OblanorGetFirstSelectedObj()
-                              Do While nObj <> GDB_ID.ID_NULL
+                              Do While nObj <> GDB_ID.NULL
                                     ' In copy mode, each selected object is copied and the
                                     ' copy is transformed, so the originals stay in place.
                                     Dim nRotId As Integer = DoCopyPartLayerObj(nObj, True)
@@ -145,13 +99,13 @@ OblanorInterface.OblanorMsg(2001), False, True)
                                     ' standard Z axis, so it rotates about grid Z like the
                                     ' preview, which used the grid Z direction in global
                                     ' coordinates.
-                                    OblanorInterface.OblanorRotate(nRotId, m_ptP1.Loc(OblanorInterface.GDB_ID.ROOT_PARENT), _
+                                    OblanorInterface.OblanorRotate(nRotId, m_ptP1.Loc(OblanorInterface.GDB_ID.GRID), _
 OblanorInterface.Vector3d.Z_AX(), m_dLast, GDB_RT.GRID)
                                     nObj = OblanorInterface.OblanorGetNextSelectedObj()
                               Loop
                         Else
                               ' Rotate the selected group.
-                              OblanorInterface.OblanorRotate(OblanorInterface.GDB_ID.CURR_GROUP, m_ptP1.Loc(OblanorInterface.GDB_ID.ROOT_PARENT), _
+                              OblanorInterface.OblanorRotate(OblanorInterface.GDB_ID.SEL, m_ptP1.Loc(OblanorInterface.GDB_ID.GRID), _
 OblanorInterface.Vector3d.Z_AX(), m_dLast, GDB_RT.GRID)
                         End If
 
@@ -331,19 +285,19 @@ OblanorInterface.OblanorMsg(2001), False, True)
                         If m_bLast Then
                               ' Rotate each selected object.
                               Dim nObj As Integer = OblanorInterface.OblanorGetFirstSelectedObj()
-                              Do While nObj <> GDB_ID.ID_NULL
+                              Do While nObj <> GDB_ID.NULL
                                     Dim nRotId As Integer = DoCopyPartLayerObj(nObj, True)
                                     ' The point and axis are converted to the root parent
                                     ' reference because the call works in grid reference,
                                     ' while the points were collected globally.
-                                    OblanorInterface.OblanorRotate(nRotId, m_ptP1.Loc(OblanorInterface.GDB_ID.ROOT_PARENT), _
-RotAx.Loc(OblanorInterface.GDB_ID.ROOT_PARENT), m_dLast, GDB_RT.GRID)
+                                    OblanorInterface.OblanorRotate(nRotId, m_ptP1.Loc(OblanorInterface.GDB_ID.GRID), _
+RotAx.Loc(OblanorInterface.GDB_ID.GRID), m_dLast, GDB_RT.GRID)
                                     nObj = OblanorInterface.OblanorGetNextSelectedObj()
                               Loop
                         Else
                               ' Rotate the selected group.
-                              OblanorInterface.OblanorRotate(OblanorInterface.GDB_ID.CURR_GROUP, m_ptP1.Loc(OblanorInterface.GDB_ID.ROOT_PARENT), _
-        RotAx.Loc(OblanorInterface.GDB_ID.ROOT_PARENT), m_dLast, GDB_RT.GRID)
+                              OblanorInterface.OblanorRotate(OblanorInterface.GDB_ID.SEL, m_ptP1.Loc(OblanorInterface.GDB_ID.GRID), _
+        RotAx.Loc(OblanorInterface.GDB_ID.GRID), m_dLast, GDB_RT.GRID)
                         End If
 
                         DisableCommandLog()
@@ -479,19 +433,19 @@ OblanorInterface.OblanorMsg(2001), False, True)
                               If m_bLast Then
                                     ' Mirror each selected object.
                                     Dim nObj As Integer = OblanorInterface.OblanorGetFirstSelectedObj()
-                                    Do While nObj <> GDB_ID.ID_NULL
+                                    Do While nObj <> GDB_ID.NULL
                                           OblanorInterface.OblanorMirror(DoCopyPartLayerObj(nObj, True),
-                                 m_ptP1.Loc(OblanorInterface.GDB_ID.ROOT_PARENT),
-                                 vtMir.Loc(OblanorInterface.GDB_ID.ROOT_PARENT),
+                                 m_ptP1.Loc(OblanorInterface.GDB_ID.GRID),
+                                 vtMir.Loc(OblanorInterface.GDB_ID.GRID),
                                  OblanorInterface.GDB_RT.GRID)
 
                                           nObj = OblanorInterface.OblanorGetNextSelectedObj()
                                     Loop
                               Else
                                     ' Mirror the selected group.
-                                    OblanorInterface.OblanorMirror(OblanorInterface.GDB_ID.CURR_GROUP,
-                                m_ptP1.Loc(OblanorInterface.GDB_ID.ROOT_PARENT),
-                                vtMir.Loc(OblanorInterface.GDB_ID.ROOT_PARENT),
+                                    OblanorInterface.OblanorMirror(OblanorInterface.GDB_ID.SEL,
+                                m_ptP1.Loc(OblanorInterface.GDB_ID.GRID),
+                                vtMir.Loc(OblanorInterface.GDB_ID.GRID),
                                 OblanorInterface.GDB_RT.GRID)
                               End If
                               DisableCommandLog()
@@ -623,18 +577,18 @@ OblanorInterface.OblanorMsg(2001), False, True)
                               If m_bLast Then
                                     ' Mirror each selected object.
                                     Dim nObj As Integer = OblanorInterface.OblanorGetFirstSelectedObj()
-                                    Do While nObj <> GDB_ID.ID_NULL
+                                    Do While nObj <> GDB_ID.NULL
                                           OblanorInterface.OblanorMirror(DoCopyPartLayerObj(nObj, True),
-m_ptP1.Loc(OblanorInterface.GDB_ID.ROOT_PARENT),
-vtMir.Loc(OblanorInterface.GDB_ID.ROOT_PARENT), OblanorInterface.GDB_RT.GRID)
+m_ptP1.Loc(OblanorInterface.GDB_ID.GRID),
+vtMir.Loc(OblanorInterface.GDB_ID.GRID), OblanorInterface.GDB_RT.GRID)
 
                                           nObj = OblanorInterface.OblanorGetNextSelectedObj()
                                     Loop
                               Else
                                     ' Mirror the selected group.
-                                    OblanorInterface.OblanorMirror(OblanorInterface.GDB_ID.CURR_GROUP,
-m_ptP1.Loc(OblanorInterface.GDB_ID.ROOT_PARENT),
-vtMir.Loc(OblanorInterface.GDB_ID.ROOT_PARENT), OblanorInterface.GDB_RT.GRID)
+                                    OblanorInterface.OblanorMirror(OblanorInterface.GDB_ID.SEL,
+m_ptP1.Loc(OblanorInterface.GDB_ID.GRID),
+vtMir.Loc(OblanorInterface.GDB_ID.GRID), OblanorInterface.GDB_RT.GRID)
                               End If
                               DisableCommandLog()
                         End If
@@ -748,19 +702,19 @@ OblanorInterface.OblanorMsg(2001), False, True)
 
                         If m_bLast Then
                               Dim nObj As Integer = OblanorInterface.OblanorGetFirstSelectedObj()
-                              Do While nObj <> GDB_ID.ID_NULL
+                              Do While nObj <> GDB_ID.NULL
                                     ' Each copy is scaled about P1 by the same factor on all
                                     ' three axes.
                                     OblanorInterface.OblanorScale(DoCopyPartLayerObj(nObj, True),
-                                                  New Frame3d(m_ptP1.Loc(OblanorInterface.GDB_ID.ROOT_PARENT)),
+                                                  New Frame3d(m_ptP1.Loc(OblanorInterface.GDB_ID.GRID)),
                     m_dLast, m_dLast, m_dLast, OblanorInterface.GDB_RT.GRID)
 
                                     nObj = OblanorInterface.OblanorGetNextSelectedObj()
                               Loop
                         Else
                               ' Scale the selected group.
-                              OblanorInterface.OblanorScale(OblanorInterface.GDB_ID.CURR_GROUP,
-                     New Frame3d(m_ptP1.Loc(OblanorInterface.GDB_ID.ROOT_PARENT)),
+                              OblanorInterface.OblanorScale(OblanorInterface.GDB_ID.SEL,
+                     New Frame3d(m_ptP1.Loc(OblanorInterface.GDB_ID.GRID)),
                      m_dLast, m_dLast, m_dLast, OblanorInterface.GDB_RT.GRID)
                         End If
 
@@ -878,17 +832,17 @@ OblanorInterface.OblanorMsg(2001), False, True)
 
                         If m_bLast Then
                               Dim nObj As Integer = OblanorInterface.OblanorGetFirstSelectedObj()
-                              Do While nObj <> GDB_ID.ID_NULL
+                              Do While nObj <> GDB_ID.NULL
                                     OblanorInterface.OblanorScale(DoCopyPartLayerObj(nObj, True),
-                                                New Frame3d(m_ptP1.Loc(OblanorInterface.GDB_ID.ROOT_PARENT)),
+                                                New Frame3d(m_ptP1.Loc(OblanorInterface.GDB_ID.GRID)),
                     m_d3Last(0), m_d3Last(1), m_d3Last(2), OblanorInterface.GDB_RT.GRID)
 
                                     nObj = OblanorInterface.OblanorGetNextSelectedObj()
                               Loop
                         Else
                               ' Scale the selected group.
-                              If Not OblanorInterface.OblanorScale(OblanorInterface.GDB_ID.CURR_GROUP,
-                     New Frame3d(m_ptP1.Loc(OblanorInterface.GDB_ID.ROOT_PARENT)),
+                              If Not OblanorInterface.OblanorScale(OblanorInterface.GDB_ID.SEL,
+                     New Frame3d(m_ptP1.Loc(OblanorInterface.GDB_ID.GRID)),
                      m_d3Last(0), m_d3Last(1), m_d3Last(2), OblanorInterface.GDB_RT.GRID) Then
                                     MessageBox.Show(OblanorInterface.OblanorMsg(2055),
                                           OblanorInterface.OblanorMsg(2003), MessageBoxButtons.OK, MessageBoxIcon.Exclamation)

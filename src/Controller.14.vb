@@ -1,4 +1,4 @@
-Imports EgtInterface
+Imports OblanorInterface
 Imports BelriZo.Utilities
 Imports System.Windows.Forms
 
@@ -44,16 +44,16 @@ Partial Class Controller
                 ' Scena in attesa selezione punto
                 m_Scene.SetStatusSelPoint(False)
                 ' Chiedo input valore offset
-                RaiseEvent PrepareInputBox(EgtMsg(2436), EgtMsg(2437), EgtMsg(2001), True, True)
+                RaiseEvent PrepareInputBox(OblanorMsg(2436), OblanorMsg(2437), OblanorMsg(2001), True, True)
                 m_nInpType = IBT.TY_SPECIALDOUBLE
                 SetInputBoxDouble(m_dLast, True)
                 ' Preparo combo offset, predefinito con close
                 RaiseEvent SetInputBoxCheck(m_bLastOffsetCheck)
-                RaiseEvent AddInputBoxCombo(EgtMsg(2438), True)
-                RaiseEvent AddInputBoxCombo(EgtMsg(2439), False)
-                RaiseEvent AddInputBoxCombo(EgtMsg(2440), False)
+                RaiseEvent AddInputBoxCombo(OblanorMsg(2438), True)
+                RaiseEvent AddInputBoxCombo(OblanorMsg(2439), False)
+                RaiseEvent AddInputBoxCombo(OblanorMsg(2440), False)
                 ' aggiorno la visualizzazione
-                EgtDraw()
+                OblanorDraw()
                 ' Step 1 - esecuzione offset di ultimo elemento selezionato
             Case 1
                 ' Modifico lo status della pagina
@@ -68,24 +68,24 @@ Partial Class Controller
                 ' below to seed the next run.
                 If m_bLast Then
                     ' Si lavora in place
-                    EgtOffsetCurveAdv(EgtGetLastSelectedObj(), m_dLast, m_nLast, nErr)
+                    OblanorOffsetCurveAdv(OblanorGetLastSelectedObj(), m_dLast, m_nLast, nErr)
                 Else
-                    Dim nId As Integer = EgtGetLastSelectedObj()
-                    nNewId = EgtOffsetCurveAdv(nId, m_dLast, m_nLast, nErr)
+                    Dim nId As Integer = OblanorGetLastSelectedObj()
+                    nNewId = OblanorOffsetCurveAdv(nId, m_dLast, m_nLast, nErr)
                     ' nErr > 0 means new curves were created, so the source curve is removed.
                     ' With exactly one result, the new curve takes over the old id, so
                     ' anything holding that id still finds it. With several results, they keep
                     ' their new ids.
                     If nErr > 0 Then
-                        EgtErase(nId)
+                        OblanorErase(nId)
                         If nErr = 1 Then
-                            EgtChangeId(nNewId, nId)
+                            OblanorChangeId(nNewId, nId)
                         End If
                     End If
                 End If
                 DisableCommandLog()
                 ' redisegno
-                EgtDraw()
+                OblanorDraw()
                 ' ultimi valori
                 m_bLastOffsetCheck = m_bLast
                 m_dLastOffset = m_dLast
@@ -107,35 +107,35 @@ Partial Class Controller
         ' The preview only runs while the offset value is being asked for.
         If m_nStep = 1 Then
             ' Linea dal punto base al punto corrente
-            EgtSetGeoLine(m_ptP1, m_ptLast, True)
+            OblanorSetGeoLine(m_ptP1, m_ptLast, True)
             ' Cancello oggetti di temporanei
             m_Scene.EraseDragGroup()
             ' Caricamento oggetti da trattare
             PrepareTransform(False, True)
             ' Processo curve
-            Dim nLastId As Integer = EgtGetLastSelectedObj()
+            Dim nLastId As Integer = OblanorGetLastSelectedObj()
             Dim nNewId As Integer, nErr As Integer
-            nNewId = EgtOffsetCurveAdv(nLastId, m_dLast, m_nLast, nErr)
+            nNewId = OblanorOffsetCurveAdv(nLastId, m_dLast, m_nLast, nErr)
             ' nErr <= 0 means the offset failed. The message depends on whether the curve is
             ' flat.
             If nErr <= 0 Then
                 ' Segnalo
                 Dim vtNorm As Vector3d, dAngTol As Double
-                If EgtCurveIsFlat(nLastId, vtNorm, dAngTol) Then
-                    RaiseEvent OutputInfo(Me, EgtMsg(2056))
+                If OblanorCurveIsFlat(nLastId, vtNorm, dAngTol) Then
+                    RaiseEvent OutputInfo(Me, OblanorMsg(2056))
                 Else
-                    RaiseEvent OutputInfo(Me, EgtMsg(2057))
+                    RaiseEvent OutputInfo(Me, OblanorMsg(2057))
                 End If
             Else
                 ' Sposto le nErr nuove curve nel gruppo di Drag
                 For i As Integer = 0 To nErr - 1
                     ' The nErr result curves are taken as consecutive ids starting at nNewId.
-                    EgtRelocateGlob(nNewId + i, m_Scene.GetDragGroup(), GDB_POS.LAST_SON)
+                    OblanorRelocateGlob(nNewId + i, m_Scene.GetDragGroup(), GDB_POS.LAST_SON)
                 Next
                 RaiseEvent OutputInfo(Me, "")
             End If
             ' Aggiorno vista
-            EgtDraw()
+            OblanorDraw()
         End If
     End Sub
     '----------------------------------------------------------------------------
@@ -143,7 +143,7 @@ Partial Class Controller
         ' se primo passo
         If m_nStep = 1 Then
             ' nome curva
-            Dim nCurveId As Integer = EgtGetLastSelectedObj()
+            Dim nCurveId As Integer = OblanorGetLastSelectedObj()
             ' punto globale dell'ultimo punto in locale
             Dim ptTarget As Point3d
             ' The distance and side are computed in the curve's own frame. The cursor point
@@ -152,11 +152,11 @@ Partial Class Controller
             ptTarget = m_ptLast.Loc(nCurveId)
             ' calcola se il punto è a sinistra o a destra della curva
             Dim vtUp As Vector3d
-            vtUp = EgtGetGridVersZ().Loc(nCurveId)
+            vtUp = OblanorGetGridVersZ().Loc(nCurveId)
             Dim bOk As Boolean
             Dim dDist As Double, nSide As Integer
             Dim ptNear As Point3d
-            bOk = EgtPointCurveDistSide(ptTarget, nCurveId, vtUp, nCurveId, dDist, ptNear, nSide)
+            bOk = OblanorPointCurveDistSide(ptTarget, nCurveId, vtUp, nCurveId, dDist, ptNear, nSide)
             If bOk Then
                 ' set punto base
                 m_ptP1 = ptNear.Glob(nCurveId)
@@ -166,7 +166,7 @@ Partial Class Controller
                 ' Subtracting the dot product along grid Z removes the out-of-plane part, so
                 ' only the distance within the grid plane counts. For example, (3,4,5) with
                 ' Z=(0,0,1) becomes (3,4,0), length 5.
-                vtOffs = vtOffs - (vtOffs * EgtGetGridVersZ() * EgtGetGridVersZ())
+                vtOffs = vtOffs - (vtOffs * OblanorGetGridVersZ() * OblanorGetGridVersZ())
                 Dim dLen As Double
                 dLen = vtOffs.Len()
                 ' The offset magnitude comes from the cursor distance, and the sign of nSide
@@ -174,8 +174,8 @@ Partial Class Controller
                 m_dLast = dLen * nSide
                 ' verifico se è una curva di estrusione
                 Dim vtExtr As Vector3d
-                If EgtCurveExtrusion(nCurveId, vtExtr) And Not vtExtr.IsSmall() Then
-                    vtUp = EgtGetGridVersZ()
+                If OblanorCurveExtrusion(nCurveId, vtExtr) And Not vtExtr.IsSmall() Then
+                    vtUp = OblanorGetGridVersZ()
                     ' If the extrusion points against grid Z (dot product below -0.001), left
                     ' and right are seen from the opposite side, so the sign computed in the
                     ' grid frame has to be flipped.
@@ -199,7 +199,7 @@ Partial Class Controller
     Private Function PrepareTransform(Optional ByVal bAllSelected As Boolean = True, Optional ByVal bOnlyPrepare As Boolean = False) As Boolean
 
         'Se nessun oggetto selezionato -> uscita
-        If EgtGetFirstSelectedObj() = -1 Then Return False
+        If OblanorGetFirstSelectedObj() = -1 Then Return False
 
         'se non era ancora stato creato un gruppo di DRAG
         If m_Scene.GetDragGroup() = -1 Then 'se la creazione non va a buon fine -> uscita
@@ -214,7 +214,7 @@ Partial Class Controller
         If Not bAllSelected Then
             'la metto come riferimento
             Dim nLastId As Integer
-            nLastId = EgtGetLastSelectedObj()
+            nLastId = OblanorGetLastSelectedObj()
 
             'se fallisce va svuotato il gruppo e ritorno False
             If nLastId = -1 Or m_Scene.AddToDragGroup(nLastId) = -1 Then
@@ -225,14 +225,14 @@ Partial Class Controller
             End If
         Else
             'altrimenti sposto tutte le selezionate
-            Dim nEntId As Integer = EgtGetFirstSelectedObj()
+            Dim nEntId As Integer = OblanorGetFirstSelectedObj()
             While nEntId <> -1
                 'se fallisce va svuotato il gruppo e ritorno False
                 If m_Scene.AddToDragGroup(nEntId) = -1 Then
                     m_Scene.EraseDragGroup()
                     Return False
                 End If
-                nEntId = EgtGetNextSelectedObj()
+                nEntId = OblanorGetNextSelectedObj()
             End While
         End If
 
@@ -241,7 +241,7 @@ Partial Class Controller
     End Function
     '----------------------------------------------------------------------------
     Private Function GridLenFromGlobLen(ByVal vtLen As Vector3d) As Double
-        Dim fGrid As Frame3d = EgtGetGridFrame()
+        Dim fGrid As Frame3d = OblanorGetGridFrame()
         vtLen.ToLoc(fGrid)
         ' Grid Z is ignored, so a vector of (3,4,12) in the grid frame gives 5.
         Return Math.Sqrt(vtLen.x * vtLen.x + vtLen.y * vtLen.y)
@@ -249,7 +249,7 @@ Partial Class Controller
     '----------------------------------------------------------------------------
     Private Function GridAngFromGlobDir(ByVal vtDir As Vector3d) As Double
         Dim dDist As Double, dTheta As Double, dPhi As Double
-        Dim fGrid As Frame3d = EgtGetGridFrame()
+        Dim fGrid As Frame3d = OblanorGetGridFrame()
         vtDir.ToLoc(fGrid)
         vtDir.ToSpherical(dDist, dTheta, dPhi)
         ' The result is folded into [-180, 180], so 270 becomes -90.
@@ -266,7 +266,7 @@ Partial Class Controller
         vtDir = Vector3d.X_AX
         vtAx = Vector3d.Z_AX
         vtDir.Rotate(vtAx, dGridAngDeg)
-        Dim fGrid As Frame3d = EgtGetGridFrame()
+        Dim fGrid As Frame3d = OblanorGetGridFrame()
         vtDir.ToGlob(fGrid)
         Return vtDir
     End Function
@@ -449,20 +449,20 @@ Partial Class Controller
     ' Gestione dei file correnti
     '----------------------------------------------------------------------------
     Public Function GetCurrPart() As Integer
-        Return EgtGetCurrPart()
+        Return OblanorGetCurrPart()
     End Function
     '----------------------------------------------------------------------------
     Public Function GetCurrLayer() As Integer
-        Return EgtGetCurrLayer()
+        Return OblanorGetCurrLayer()
     End Function
     '----------------------------------------------------------------------------
     Public Function SetCurrFile(ByVal sFile As String) As Boolean
-        Return EgtSetCurrFilePath(sFile)
+        Return OblanorSetCurrFilePath(sFile)
     End Function
     '----------------------------------------------------------------------------
     Public Function ResetCurrFile() As Boolean
         ' An empty path leaves the controller with no current file.
-        Return EgtSetCurrFilePath("")
+        Return OblanorSetCurrFilePath("")
     End Function
     '----------------------------------------------------------------------------
     Public Function GetCurrFile() As String
@@ -470,22 +470,22 @@ Partial Class Controller
         sTmp = String.Empty
         ' The buffer is filled by reference, so an empty string comes back when no file is
         ' set.
-        EgtGetCurrFilePath(sTmp)
+        OblanorGetCurrFilePath(sTmp)
         Return sTmp
     End Function
     '----------------------------------------------------------------------------
     Public Sub SetModified(Optional ByVal bReloadUI As Boolean = True)
-        EgtSetModified()
+        OblanorSetModified()
         RaiseEvent UpdateUI(Me, bReloadUI)
     End Sub
     '----------------------------------------------------------------------------
     Public Sub ResetModified(Optional ByVal bReloadUI As Boolean = True)
-        EgtResetModified()
+        OblanorResetModified()
         RaiseEvent UpdateUI(Me, bReloadUI)
     End Sub
     '----------------------------------------------------------------------------
     Public Function GetModified() As Boolean
-        Return EgtGetModified()
+        Return OblanorGetModified()
     End Function
     '----------------------------------------------------------------------------
     Public Function ManageModified() As Boolean
@@ -517,7 +517,7 @@ Partial Class Controller
         ' carico tutti i file ".nfe" presenti nella directory CAM\fonts 
         Dim sFCamDir As String
         sFCamDir = String.Empty
-        EgtGetNfeFontDir(sFCamDir)
+        OblanorGetNfeFontDir(sFCamDir)
         ' With no font directory, only the system families are listed.
         If Not String.IsNullOrWhiteSpace(sFCamDir) Then
             Dim aFiles As String() = System.IO.Directory.GetFiles(sFCamDir, "*.nfe")
@@ -547,12 +547,12 @@ Partial Class Controller
     '-------------------------------------------------------------------------------
     Private Function SelectColor(ByVal Col As Color3d, ByRef NewCol As Color3d) As Boolean
         Dim sIniFile As String = ""
-        EgtGetIniFile(sIniFile)
+        OblanorGetIniFile(sIniFile)
         Dim lCustColors As New List(Of Integer)
         If m_bCustomColors Then
             'Ricavo dall'ini eventuali colori personalizzati
             Dim sNums As String = ""
-            GenInterface.GetPrivateProfileString(m_sCustColSect, m_sCustColKey, "", sNums, sIniFile)
+            OblanorGetStringUtf8FromIni(m_sCustColSect, m_sCustColKey, "", sNums, sIniFile)
             ' The ini value is a comma-separated list of integers, such as "255,65280" for two
             ' colours. Entries that do not parse are skipped, and an empty value gives no
             ' custom colours.
@@ -579,7 +579,7 @@ Partial Class Controller
             Next
             ' This removes the trailing comma, so "1,2," is stored as "1,2".
             sNums = sNums.Trim(New Char() {" "c, ","c})
-            GenInterface.WritePrivateProfileString(m_sCustColSect, m_sCustColKey, sNums, sIniFile)
+            OblanorWriteStringUtf8toIni(m_sCustColSect, m_sCustColKey, sNums, sIniFile)
         End If
         Return True
     End Function
@@ -606,7 +606,7 @@ Partial Class Controller
             End If
             ' The logger is bound to a file only when logging is turned on. Turning it off
             ' changes only the flag.
-            EgtSetCommandLogger(sFullCmdLogFile)
+            OblanorSetCommandLogger(sFullCmdLogFile)
         End If
         Return True
     End Function
@@ -618,13 +618,13 @@ Partial Class Controller
     Private Sub EnableCommandLog()
         ' The logger runs only when command logging was requested through SetCommandLog.
         If m_bCommandLog Then
-            EgtEnableCommandLogger()
+            OblanorEnableCommandLogger()
         End If
     End Sub
     '-------------------------------------------------------------------------------
     Private Sub DisableCommandLog()
         ' This is called unconditionally, so it also runs when logging was never enabled.
-        EgtDisableCommandLogger()
+        OblanorDisableCommandLogger()
     End Sub
 
 End Class

@@ -103,23 +103,23 @@ Partial Public Class Controller
         Cursor.Current = Cursors.WaitCursor
         EnableCommandLog()
         Select Case nType
-            Case FILE_TYPE.DXF
+            Case FT.DXF
                 bOk = OblanorImportDxf(sFile, m_dDxfScale)
-            Case FILE_TYPE.STL
+            Case FT.STL
                 bOk = OblanorImportStl(sFile, m_dStlScale)
-            Case FILE_TYPE.OFF
+            Case FT.OFF
                 bOk = OblanorImportOff(sFile, m_dOffScale)
-            Case FILE_TYPE.PLY
+            Case FT.PLY
                 bOk = OblanorImportPly(sFile, m_dPlyScale)
-            Case FILE_TYPE.JPG
+            Case FT.IMG
                 bOk = ImportPicture(sFile, m_dImgScale)
-            Case FILE_TYPE.F3MF
+            Case FT._3MF
                 ' Insertion always passes 0 to the 3MF import, while ImportProject passes the
                 ' value set through the event.
                 bOk = OblanorImport3MF(sFile, 0)
-            Case FILE_TYPE.F3DM
+            Case FT._3DM
                 bOk = OblanorImport3dm(sFile)
-            Case FILE_TYPE.IGES, FILE_TYPE.STEP, FILE_TYPE.BREP, FILE_TYPE.ACIS, FILE_TYPE.PARASOLID, FILE_TYPE.JT, FILE_TYPE.FOBJ, FILE_TYPE.VRML
+            Case FT.IGES, FT.STEP_, FT.ACIS, FT.PARASOLID, FT.JT, FT.OBJ, FT.VRML
                 ' When advanced import is not enabled, these types are not imported and bOk stays
                 ' False.
                 If OblanorAdvancedImportIsEnabled() Then
@@ -145,7 +145,7 @@ Partial Public Class Controller
         ' recupero il nome corrente
         Dim sFile As String = GetCurrFile()
         ' se file non valido allora salvataggio con dialogo
-        If (String.IsNullOrWhiteSpace(sFile) Or OblanorGetFileType(sFile) <> FILE_TYPE.NGE) Then
+        If (String.IsNullOrWhiteSpace(sFile) Or OblanorGetFileType(sFile) <> FT.NGE) Then
             Return SaveAsProject(sFile, nType)
         End If
         ' altrimenti salvataggio diretto
@@ -218,7 +218,7 @@ Partial Public Class Controller
                     Else
                         sName = "Group" & nId.ToString()
                     End If
-                Case GDB_TY.UNKNOWN
+                Case GDB_TY.NONE
                     sName = "Unknown" & nId.ToString()
                 Case Else
                     Dim sTitle As String = String.Empty
@@ -308,32 +308,31 @@ Partial Public Class Controller
         End If
         ' se sconosciuto file vuoto
         Dim nType As Integer = OblanorGetFileType(sFile)
-        Dim bFormatOk As Boolean = nType = FILE_TYPE.BTL _
-                                 Or nType = FILE_TYPE.BTLX _
-                                 Or nType = FILE_TYPE.CNC _
-                                 Or nType = FILE_TYPE.CSF _
-                                 Or nType = FILE_TYPE.DXF _
-                                 Or nType = FILE_TYPE.JPG _
-                                 Or nType = FILE_TYPE.PNT _
-                                 Or nType = FILE_TYPE.STL _
-                                 Or nType = FILE_TYPE.OFF _
-                                 Or nType = FILE_TYPE.PLY _
-                                 Or nType = FILE_TYPE.F3MF _
-                                 Or nType = FILE_TYPE.F3DM _
-                                 Or nType = FILE_TYPE.IGES _
-                                 Or nType = FILE_TYPE.STEP _
-                                 Or nType = FILE_TYPE.BREP _
-                                 Or nType = FILE_TYPE.ACIS _
-                                 Or nType = FILE_TYPE.PARASOLID _
-                                 Or nType = FILE_TYPE.JT _
-                                 Or nType = FILE_TYPE.FOBJ _
-                                 Or nType = FILE_TYPE.VRML
+        Dim bFormatOk As Boolean = nType = FT.BTL _
+                                 Or nType = FT.BTLX _
+                                 Or nType = FT.CNC _
+                                 Or nType = FT.CSF _
+                                 Or nType = FT.DXF _
+                                 Or nType = FT.IMG _
+                                 Or nType = FT.PNT _
+                                 Or nType = FT.STL _
+                                 Or nType = FT.OFF _
+                                 Or nType = FT.PLY _
+                                 Or nType = FT._3MF _
+                                 Or nType = FT._3DM _
+                                 Or nType = FT.IGES _
+                                 Or nType = FT.STEP_ _
+                                 Or nType = FT.ACIS _
+                                 Or nType = FT.PARASOLID _
+                                 Or nType = FT.JT _
+                                 Or nType = FT.OBJ _
+                                 Or nType = FT.VRML
         If Not bFormatOk Then
-            nType = FILE_TYPE.NONE
+            nType = FT.NULL
         End If
         Dim nExportType As Integer = 0
         RaiseEvent OnImportingProject(Me, nType, nExportType)
-        ' An unsupported type is still reported to OnImportingProject as FILE_TYPE.NONE. The
+        ' An unsupported type is still reported to OnImportingProject as FT.NULL. The
         ' method then returns before OblanorNewFile, so the current project is left as it was.
         If Not bFormatOk Then
             Return False
@@ -344,31 +343,31 @@ Partial Public Class Controller
         ' skipped when creating the new file fails.
         Dim bOk As Boolean = OblanorNewFile()
         Select Case nType
-            Case FILE_TYPE.BTL
+            Case FT.BTL
                 bOk = bOk AndAlso OblanorImportBtl(sFile, nExportType)
-            Case FILE_TYPE.BTLX
+            Case FT.BTLX
                 bOk = bOk AndAlso OblanorImportBtlx(sFile, nExportType)
-            Case FILE_TYPE.CNC
+            Case FT.CNC
                 bOk = bOk AndAlso OblanorImportCnc(sFile, nExportType)
-            Case FILE_TYPE.CSF
+            Case FT.CSF
                 bOk = bOk AndAlso OblanorImportCsf(sFile)
-            Case FILE_TYPE.DXF
+            Case FT.DXF
                 bOk = bOk AndAlso OblanorImportDxf(sFile, m_dDxfScale)
-            Case FILE_TYPE.JPG
+            Case FT.IMG
                 bOk = bOk AndAlso ImportPicture(sFile, m_dImgScale)
-            Case FILE_TYPE.PNT
+            Case FT.PNT
                 bOk = bOk AndAlso OblanorImportPnt(sFile, nExportType)
-            Case FILE_TYPE.STL
+            Case FT.STL
                 bOk = bOk AndAlso OblanorImportStl(sFile, m_dStlScale)
-            Case FILE_TYPE.OFF
+            Case FT.OFF
                 bOk = bOk AndAlso OblanorImportOff(sFile, m_dOffScale)
-            Case FILE_TYPE.PLY
+            Case FT.PLY
                 bOk = bOk AndAlso OblanorImportPly(sFile, m_dPlyScale)
-            Case FILE_TYPE.F3MF
+            Case FT._3MF
                 bOk = bOk AndAlso OblanorImport3MF(sFile, nExportType)
-            Case FILE_TYPE.F3DM
+            Case FT._3DM
                 bOk = bOk AndAlso OblanorImport3dm(sFile)
-            Case FILE_TYPE.IGES, FILE_TYPE.STEP, FILE_TYPE.BREP, FILE_TYPE.ACIS, FILE_TYPE.PARASOLID, FILE_TYPE.JT, FILE_TYPE.FOBJ, FILE_TYPE.VRML
+            Case FT.IGES, FT.STEP_, FT.ACIS, FT.PARASOLID, FT.JT, FT.OBJ, FT.VRML
                 bOk = bOk AndAlso OblanorAdvancedImport(sFile, m_dAdvImpEps, nExportType)
         End Select
         ' The current part and layer are always reset after an import, whether it succeeded or
@@ -472,7 +471,7 @@ Partial Public Class Controller
         Dim nType As Integer = OblanorGetFileType(sName)
         ' THREEJS is accepted here although no dialog filter offers it. It is reached through a
         ' direct call with bWithDlg False or through "All Files".
-        If nType <> FILE_TYPE.DXF And nType <> FILE_TYPE.F3MF And nType <> FILE_TYPE.F3DM And nType <> FILE_TYPE.STL And nType <> FILE_TYPE.JPG And nType <> FILE_TYPE.SVG And nType <> FILE_TYPE.THREEJS Then
+        If nType <> FT.DXF And nType <> FT._3MF And nType <> FT._3DM And nType <> FT.STL And nType <> FT.IMG And nType <> FT.SVG And nType <> FT.HTML Then
             MessageBox.Show("File type unknown", "Error", MessageBoxButtons.OK, MessageBoxIcon.[Error])
             Return False
         End If
@@ -480,24 +479,24 @@ Partial Public Class Controller
         Cursor.Current = Cursors.WaitCursor
         EnableCommandLog()
         Dim bOk As Boolean = False
-        If nType = FILE_TYPE.DXF Then
+        If nType = FT.DXF Then
             bOk = OblanorExportDxf(nId, sName, m_nExportDxfFlag, m_nExportFilter)
-        ElseIf nType = FILE_TYPE.STL Then
+        ElseIf nType = FT.STL Then
             bOk = OblanorExportStl(nId, sName, m_nExportFilter)
-        ElseIf nType = FILE_TYPE.F3MF Then
+        ElseIf nType = FT._3MF Then
             bOk = OblanorExport3MF(nId, sName, m_nExportFilter)
-        ElseIf nType = FILE_TYPE.F3DM Then
+        ElseIf nType = FT._3DM Then
             bOk = OblanorExport3dm(nId, sName, m_nExportFilter)
-        ElseIf nType = FILE_TYPE.JPG Then
+        ElseIf nType = FT.IMG Then
             ' Image export does not use nId or the export filter. It renders the current show mode
             ' at m_nImgWidth x m_nImgHeight.
             Dim nScene As Integer = OblanorGetShowMode()
             Dim color1 As New Color3d(255, 255, 255, 100)
             Dim color2 As New Color3d(255, 255, 255, 100)
             bOk = OblanorGetImage(nScene, color1, color2, m_nImgWidth, m_nImgHeight, sName)
-        ElseIf nType = FILE_TYPE.SVG Then
+        ElseIf nType = FT.SVG Then
             bOk = OblanorExportSvg(nId, sName, m_nExportFilter)
-        ElseIf nType = FILE_TYPE.THREEJS Then
+        ElseIf nType = FT.HTML Then
             bOk = OblanorExportThreeJS(nId, sName, m_nExportFilter)
         End If
         DisableCommandLog()

@@ -80,9 +80,9 @@ Partial Public Class Controller
         ' them.
         EnableCommandLog()
 
-        ' Final geometry takes points converted with Loc(GDB_RF.GLOB) together with GDB_RT.GRID.
+        ' Final geometry takes points converted with Loc(GDB_ID.GRID) together with GDB_RT.GRID.
         ' Keep each point conversion matched with its reference argument.
-        Dim nNewId As Integer = OblanorCreateLinePVL(GetCurrLayer(), m_ptP1.Loc(GDB_RF.GLOB), m_vtLast.Loc(GDB_RF.GLOB), m_dLast, GDB_RT.GRID)
+        Dim nNewId As Integer = OblanorCreateLinePVL(GetCurrLayer(), m_ptP1.Loc(GDB_ID.GRID), m_vtLast.Loc(GDB_ID.GRID), m_dLast, GDB_RT.GRID)
 
         DisableCommandLog()
 
@@ -182,7 +182,7 @@ Partial Public Class Controller
 
         EnableCommandLog()
 
-        OblanorCreateCircleCPEx(GetCurrLayer(), m_ptP1.Loc(GDB_RF.GLOB), m_ptLast.Loc(GDB_RF.GLOB), m_sepLast, m_nIdLast, GDB_RT.GRID)
+        OblanorCreateCircleCPEx(GetCurrLayer(), m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), m_sepLast, m_nIdLast, GDB_RT.GRID)
 
         DisableCommandLog()
 
@@ -210,9 +210,9 @@ Partial Public Class Controller
       '--------------------------------
       Dim nTemp As Integer = OblanorGetFirstInGroup(m_Scene.GetDragGroup())
       If nTemp = -1 Then
-        OblanorCreateCircleCP(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_RF.GLOB), m_ptLast.Loc(GDB_RF.GLOB), GDB_RT.GRID)
+        OblanorCreateCircleCP(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
       Else
-        OblanorModifyCircleCP(nTemp, m_ptLast.Loc(GDB_RF.GLOB), GDB_RT.GRID)
+        OblanorModifyCircleCP(nTemp, m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
       End If
       OblanorDraw()
     End If
@@ -262,7 +262,7 @@ Partial Public Class Controller
 
         EnableCommandLog()
 
-        OblanorCreateCircle(GetCurrLayer(), m_ptP1.Loc(GDB_RF.GLOB), 0.5 * m_dLast, GDB_RT.GRID)
+        OblanorCreateCircle(GetCurrLayer(), m_ptP1.Loc(GDB_ID.GRID), 0.5 * m_dLast, GDB_RT.GRID)
 
         DisableCommandLog()
 
@@ -293,7 +293,7 @@ Partial Public Class Controller
       '--------------------------------
       Dim nTemp As Integer = OblanorGetFirstInGroup(m_Scene.GetDragGroup())
       If nTemp = -1 Then
-        OblanorCreateCircle(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_RF.GLOB), 0.5 * m_dLast, GDB_RT.GRID)
+        OblanorCreateCircle(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), 0.5 * m_dLast, GDB_RT.GRID)
       Else
         OblanorModifyArcRadius(nTemp, 0.5 * m_dLast, True)
       End If
@@ -352,13 +352,13 @@ Partial Public Class Controller
         ' from the distinct pair. Keep this branch order identical to DragCircle3P so the preview
         ' and the result agree.
         If AreSamePointApprox(m_ptP1, m_ptP2) Then
-          nNewId = OblanorCreateCircle2P(GetCurrLayer(), m_ptP1.Loc(GDB_RF.GLOB), m_ptLast.Loc(GDB_RF.GLOB), GDB_RT.GRID)
+          nNewId = OblanorCreateCircle2P(GetCurrLayer(), m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
         ElseIf AreSamePointApprox(m_ptP1, m_ptLast) Then
-          nNewId = OblanorCreateCircle2P(GetCurrLayer(), m_ptP1.Loc(GDB_RF.GLOB), m_ptP2.Loc(GDB_RF.GLOB), GDB_RT.GRID)
+          nNewId = OblanorCreateCircle2P(GetCurrLayer(), m_ptP1.Loc(GDB_ID.GRID), m_ptP2.Loc(GDB_ID.GRID), GDB_RT.GRID)
         ElseIf AreSamePointApprox(m_ptLast, m_ptP2) Then
-          nNewId = OblanorCreateCircle2P(GetCurrLayer(), m_ptLast.Loc(GDB_RF.GLOB), m_ptP1.Loc(GDB_RF.GLOB), GDB_RT.GRID)
+          nNewId = OblanorCreateCircle2P(GetCurrLayer(), m_ptLast.Loc(GDB_ID.GRID), m_ptP1.Loc(GDB_ID.GRID), GDB_RT.GRID)
         Else
-          nNewId = OblanorCreateCircle3P(GetCurrLayer(), m_ptP1.Loc(GDB_RF.GLOB), m_ptLast.Loc(GDB_RF.GLOB), m_ptP2.Loc(GDB_RF.GLOB), GDB_RT.GRID)
+          nNewId = OblanorCreateCircle3P(GetCurrLayer(), m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), m_ptP2.Loc(GDB_ID.GRID), GDB_RT.GRID)
         End If
 
         DisableCommandLog()
@@ -472,7 +472,7 @@ Partial Public Class Controller
 
         EnableCommandLog()
 
-        Dim nNewId As Integer = OblanorCreateArcC2PEx(GetCurrLayer(), m_ptP1.Loc(GDB_RF.GLOB), m_ptP2.Loc(GDB_RF.GLOB), m_sepP2, m_nIdP2, m_ptLast.Loc(GDB_RF.GLOB), GDB_RT.GRID)
+        Dim nNewId As Integer = OblanorCreateArcC2PEx(GetCurrLayer(), m_ptP1.Loc(GDB_ID.GRID), m_ptP2.Loc(GDB_ID.GRID), m_sepP2, m_nIdP2, m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
 
         DisableCommandLog()
 
@@ -520,9 +520,9 @@ Partial Public Class Controller
         nTemp = -1
       End If
       If nTemp = -1 Then
-        OblanorCreateArcC2PEx(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_RF.GLOB), m_ptP2.Loc(GDB_RF.GLOB), m_sepP2, m_nIdP2, m_ptLast.Loc(GDB_RF.GLOB), GDB_RT.GRID)
+        OblanorCreateArcC2PEx(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), m_ptP2.Loc(GDB_ID.GRID), m_sepP2, m_nIdP2, m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
       Else
-        OblanorModifyArcC2P(nTemp, m_ptLast.Loc(GDB_RF.GLOB), GDB_RT.GRID)
+        OblanorModifyArcC2P(nTemp, m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
       End If
       OblanorDraw()
 
@@ -576,7 +576,7 @@ Partial Public Class Controller
 
         ' m_ptLast is the mid point (entered last) and m_ptP2 the end point, so the arguments are
         ' start, mid, end.
-        Dim nNewId As Integer = OblanorCreateArc3P(GetCurrLayer(), m_ptP1.Loc(GDB_RF.GLOB), m_ptLast.Loc(GDB_RF.GLOB), m_ptP2.Loc(GDB_RF.GLOB), GDB_RT.GRID)
+        Dim nNewId As Integer = OblanorCreateArc3P(GetCurrLayer(), m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), m_ptP2.Loc(GDB_ID.GRID), GDB_RT.GRID)
 
         DisableCommandLog()
 
@@ -690,7 +690,7 @@ Partial Public Class Controller
 
         EnableCommandLog()
 
-        Dim nNewId As Integer = OblanorCreateArc2PR(GetCurrLayer(), m_ptP1.Loc(GDB_RF.GLOB), m_ptP2.Loc(GDB_RF.GLOB), m_dLast, m_bLast, GDB_RT.GRID)
+        Dim nNewId As Integer = OblanorCreateArc2PR(GetCurrLayer(), m_ptP1.Loc(GDB_ID.GRID), m_ptP2.Loc(GDB_ID.GRID), m_dLast, m_bLast, GDB_RT.GRID)
 
         DisableCommandLog()
 
@@ -815,7 +815,7 @@ Partial Public Class Controller
 
         EnableCommandLog()
 
-        Dim nNewId As Integer = OblanorCreateArc2PDEx(GetCurrLayer(), m_ptP1.Loc(GDB_RF.GLOB), m_ptLast.Loc(GDB_RF.GLOB), m_sepLast, m_nIdLast, m_dLast, GDB_RT.GRID)
+        Dim nNewId As Integer = OblanorCreateArc2PDEx(GetCurrLayer(), m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), m_sepLast, m_nIdLast, m_dLast, GDB_RT.GRID)
         ' eventuale inserimento nella curva composita
         If m_bContinue And nNewId <> -1 Then
           If m_nContinueId = -1 Then

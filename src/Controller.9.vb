@@ -263,7 +263,7 @@ Partial Public Class Controller
         While nObjId <> -1
             Dim nType As Gdb_ty = OblanorGetType(nObjId)
             If nType = Gdb_ty.CRV_LINE OrElse nType = Gdb_ty.CRV_ARC OrElse
-                    nType = Gdb_ty.CRV_BIARC OrElse nType = Gdb_ty.CRV_COMPO Then
+                    nType = Gdb_ty.CRV_BEZ OrElse nType = Gdb_ty.CRV_COMPO Then
                 nIds(nN) = nObjId
                 nN = nN + 1
             End If
@@ -292,7 +292,7 @@ Partial Public Class Controller
             While nObjId <> -1
                 Dim nType As Gdb_ty = OblanorGetType(nObjId)
                 If nType = Gdb_ty.CRV_LINE OrElse nType = Gdb_ty.CRV_ARC OrElse
-                        nType = Gdb_ty.CRV_BIARC OrElse nType = Gdb_ty.CRV_COMPO Then
+                        nType = Gdb_ty.CRV_BEZ OrElse nType = Gdb_ty.CRV_COMPO Then
                     nIds(nN) = nObjId
                     nN = nN + 1
                 End If
@@ -343,7 +343,7 @@ Partial Public Class Controller
                 While nObjId <> -1
                     Dim nType As Gdb_ty = OblanorGetType(nObjId)
                     If nType = Gdb_ty.CRV_LINE OrElse nType = Gdb_ty.CRV_ARC OrElse
-                        nType = Gdb_ty.CRV_BIARC OrElse nType = Gdb_ty.CRV_COMPO Then
+                        nType = Gdb_ty.CRV_BEZ OrElse nType = Gdb_ty.CRV_COMPO Then
                         nIds(nN) = nObjId
                         nN = nN + 1
                     End If
@@ -380,7 +380,7 @@ Partial Public Class Controller
             While nObjId <> -1
                 Dim nType As Gdb_ty = OblanorGetType(nObjId)
                 If nType = Gdb_ty.CRV_LINE OrElse nType = Gdb_ty.CRV_ARC OrElse
-                        nType = Gdb_ty.CRV_BIARC OrElse nType = Gdb_ty.CRV_COMPO Then
+                        nType = Gdb_ty.CRV_BEZ OrElse nType = Gdb_ty.CRV_COMPO Then
                     nIds(nN) = nObjId
                     nN = nN + 1
                 End If

@@ -2180,7 +2180,7 @@ Partial Public Class Scene
         If bOk Then
 
             ' set level
-            OblanorSetLevel(m_nDragGroup, GDB_LV.ALL)
+            OblanorSetLevel(m_nDragGroup, GDB_LV.TEMP)
             ' set mark
             OblanorSetMark(m_nDragGroup)
 
@@ -2281,7 +2281,7 @@ Partial Public Class Scene
     ''' <summary> Zoom for a selected object </summary>
     Public Sub ZoomSel()
         If m_bEnabled Then _
-            OblanorZoomObject(GDB_ID.SELECTED, True)
+            OblanorZoomObject(GDB_ID.SEL, True)
     End Sub
 
     ''' <summary> Wireframe mode </summary>
