@@ -94,7 +94,10 @@ Public Class MainForm
     End Sub
 
     Private Sub Command_Chosen(sender As Object, e As EventArgs)
-        m_Controller.ExecuteCommand(CType([Enum].Parse(GetType(Controller.CMD), CStr(m_cboCommand.SelectedItem)), Controller.CMD))
+        Dim nCmd As Controller.CMD = CType([Enum].Parse(GetType(Controller.CMD), CStr(m_cboCommand.SelectedItem)), Controller.CMD)
+        ' DELETE erases what the host names: here, the selection
+        If nCmd = Controller.CMD.DELETE Then m_Controller.SetLastInteger(GDB_ID.SEL)
+        m_Controller.ExecuteCommand(nCmd)
         m_txtInput.Focus()
     End Sub
 

@@ -233,7 +233,7 @@ OblanorInterface.OblanorMsg(2001), False, True)
                                                    OblanorInterface.OblanorMsg(2414), _
 OblanorInterface.OblanorMsg(2001), False, True)
 
-                        m_nInpType = IBT.TY_DOUBLE
+                        m_nInpType = IBT.TY_POINT3D
 
                   Case 3 ' Rotate
 

@@ -253,8 +253,8 @@ Partial Public Class Controller
     End Sub
 
     Public Sub Done(ByVal sText As String)
-        ' verifico il testo in input rispetto al tipo di dato richiesto
-        InputTextToLast(sText)
+        ' verifico il testo in input rispetto al tipo di dato richiesto: se non valido resto al passo
+        If Not InputTextToLast(sText) AndAlso m_nInpType <> IBT.TY_NULL Then Return
         ' procedo
         ProcessStatus()
     End Sub

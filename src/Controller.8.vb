@@ -547,7 +547,7 @@ Partial Public Class Controller
                 ' prepara InputBox
                 RaiseEvent PrepareInputBox("ANGULAR DIMENSION", "Insert Start Point", "", False, False)
                 m_nInpType = IBT.TY_POINT3D
-                SetInputBoxPoint3d(m_ptP1 + New Vector3d(10, 0, 0))
+                SetInputBoxPoint3d(m_ptV + New Vector3d(10, 0, 0))
 
             Case 2
                 m_ptP1 = m_ptLast
