@@ -32,10 +32,8 @@ Public Class MainForm
         m_gbLookFrom.Width = 160
         m_gbLookFrom.Text = "Look from"
 
-        Dim pnlTools As New ToolStripPanel With {.Dock = DockStyle.Top}
-        For Each ts As ToolStrip In {m_tsZoom, m_tsRendering, m_tsLookFrom, m_tsInfo, m_tsExec, m_tsMain}
-            pnlTools.Join(ts)
-        Next
+        Dim pnlTools As New FlowLayoutPanel With {.Dock = DockStyle.Top, .AutoSize = True}
+        pnlTools.Controls.AddRange({m_tsMain, m_tsExec, m_tsZoom, m_tsRendering, m_tsLookFrom, m_tsInfo})
 
         m_cboCommand.DropDownStyle = ComboBoxStyle.DropDownList
         m_cboCommand.Items.AddRange([Enum].GetNames(GetType(Controller.CMD)))
