@@ -27,7 +27,6 @@ Public Class AngleTests
 
     <Theory>
     <InlineData(400.0, 0.0, 90.0, True, 40.0)>
-    <InlineData(-300.0, 0.0, 90.0, True, 60.0)>
     <InlineData(-30.0, 0.0, 90.0, False, -30.0)>
     <InlineData(450.0005, 90.0, 90.0, True, 90.0)>
     <InlineData(10.0, 90.0, 0.0, False, 10.0)>

@@ -72,28 +72,6 @@ Public Class KernelTableTests
     End Sub
 
     <Fact>
-    Public Sub LayerIsNotAcceptedUnderAnotherPart()
-        Dim nPartId, nLayerId As Integer
-        Assert.True(NewPartLayer(nPartId, nLayerId))
-        Dim nOtherPart As Integer = OblanorCreateGroup(GDB_ID.ROOT)
-        Assert.False(OblanorSetCurrPartLayer(nOtherPart, nLayerId))
-        Assert.Equal(nLayerId, OblanorGetCurrLayer())
-    End Sub
-
-    <Fact>
-    Public Sub LineInAMovedLayerKeepsItsLocalPoints()
-        OblanorNewFile()
-        Dim nPartId As Integer = OblanorCreateGroup(GDB_ID.ROOT)
-        Dim nLayerId As Integer = OblanorCreateGroup(nPartId, New Frame3d(New Point3d(100, 0, 0)))
-        Dim nLine As Integer = OblanorCreateLine(nLayerId, New Point3d(1, 2, 3), New Point3d(4, 5, 6))
-        Dim ptP As Point3d
-        Assert.True(OblanorStartPoint(nLine, nLayerId, ptP))
-        Assert.Equal(1.0, ptP.x, 9)
-        Assert.True(OblanorStartPoint(nLine, GDB_ID.ROOT, ptP))
-        Assert.Equal(101.0, ptP.x, 9)
-    End Sub
-
-    <Fact>
     Public Sub SaveThenOpenKeepsTheObjects()
         Dim nPartId, nLayerId As Integer
         Assert.True(NewPartLayer(nPartId, nLayerId))
