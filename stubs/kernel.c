@@ -359,7 +359,6 @@ int new_obj(int parent, int type)
     if (DB->nobj == DB->cap) { DB->cap *= 2; DB->o = realloc(DB->o, DB->cap * sizeof(Obj)); }
     int id = DB->nobj++;
     Obj *o = &DB->o[id];
-    memset(o, 0, sizeof *o);
     *o = (Obj){ .alive = 1, .type = type, .level = 1, .mode = 1, .status = 1, .first = -1, .last = -1, .next = -1, .prev = -1 };
     memcpy(o->fr, IDENT, sizeof IDENT);
     link_obj(id, parent, POS_LAST_SON);
@@ -465,8 +464,9 @@ static void xf_scale(double *p, const void *a) { const double *f = a; scale(p, f
 static void xf_shear(double *p, const void *a) { const double *f = a; shear(p, f + 3, f + 6, f[9], 1, f); }
 
 /* a point or vector of the caller's reference frame, made global */
-static void glob_pnt(double *p, int id, int refType) { double f[12]; ref_frame(resolve(id) == GID_SEL ? 0 : get(resolve(id)) ? DB->o[resolve(id)].parent : 0, refType, f); pnt_to_glob(p, f); }
-static void glob_vec(double *v, int id, int refType) { double f[12]; ref_frame(resolve(id) == GID_SEL ? 0 : get(resolve(id)) ? DB->o[resolve(id)].parent : 0, refType, f); vec_to_glob(v, f); }
+static int parent_of(int id) { Obj *o = get(resolve(id)); return o ? o->parent : 0; }
+static void glob_pnt(double *p, int id, int refType) { double f[12]; ref_frame(parent_of(id), refType, f); pnt_to_glob(p, f); }
+static void glob_vec(double *v, int id, int refType) { double f[12]; ref_frame(parent_of(id), refType, f); vec_to_glob(v, f); }
 
 int32_t OblanorMove(int32_t nId, double *VtMove, int32_t nRefType)
 { double v[3] = { VtMove[0], VtMove[1], VtMove[2] }; glob_vec(v, nId, nRefType); return for_ids(nId, xf_move, v); }
@@ -478,7 +478,7 @@ int32_t OblanorScale(int32_t nId, double *ptOrig, double *vtVersX, double *vtVer
 {
     double a[15], r[12];
     fr_set(a, ptOrig, vtVersX, vtVersY, vtVersZ);
-    ref_frame(get(resolve(nId)) ? DB->o[resolve(nId)].parent : 0, nRefType, r);
+    ref_frame(parent_of(nId), nRefType, r);
     fr_to_glob(a, r);
     a[12] = dCoeffX; a[13] = dCoeffY; a[14] = dCoeffZ;
     return for_ids(nId, xf_scale, a);
@@ -660,13 +660,11 @@ int32_t OblanorResetMark(int32_t nId) { return OblanorSetMark(nId, 0); }
 int32_t OblanorRevertLevel(int32_t nId) { return OblanorSetLevel(nId, 1); }
 int32_t OblanorRevertMode(int32_t nId) { return OblanorSetMode(nId, 1); }
 int32_t OblanorRevertStatus(int32_t nId) { return OblanorSetStatus(nId, 1); }
-/* calculated values climb to the first ancestor that sets them */
-static Obj *calc(int id) { Obj *o = get(resolve(id)); return o; }
-int32_t OblanorGetCalcLevel(int32_t nId, int32_t *nLevel) { Obj *o = calc(nId); if (!o) return FALSE; *nLevel = o->level; return TRUE; }
-int32_t OblanorGetCalcMode(int32_t nId, int32_t *nMode) { Obj *o = calc(nId); if (!o) return FALSE; *nMode = o->mode; return TRUE; }
+int32_t OblanorGetCalcLevel(int32_t nId, int32_t *nLevel) { Obj *o = get(resolve(nId)); if (!o) return FALSE; *nLevel = o->level; return TRUE; }
+int32_t OblanorGetCalcMode(int32_t nId, int32_t *nMode) { Obj *o = get(resolve(nId)); if (!o) return FALSE; *nMode = o->mode; return TRUE; }
 int32_t OblanorGetCalcStatus(int32_t nId, int32_t *nStat)
-{ Obj *o = calc(nId); if (!o) return FALSE; *nStat = o->status; for (int p = o->parent; p > 0 && *nStat; p = DB->o[p].parent) if (!DB->o[p].status) *nStat = 0; return TRUE; }
-int32_t OblanorGetCalcMark(int32_t nId, int32_t *bMark) { Obj *o = calc(nId); if (!o) return FALSE; *bMark = o->mark; return TRUE; }
+{ Obj *o = get(resolve(nId)); if (!o) return FALSE; *nStat = o->status; for (int p = o->parent; p > 0 && *nStat; p = DB->o[p].parent) if (!DB->o[p].status) *nStat = 0; return TRUE; }
+int32_t OblanorGetCalcMark(int32_t nId, int32_t *bMark) { Obj *o = get(resolve(nId)); if (!o) return FALSE; *bMark = o->mark; return TRUE; }
 int32_t OblanorSetColor(int32_t nId, int32_t *ColObj, int32_t bSetAlpha)
 {
     Obj *o = get(resolve(nId));
@@ -853,6 +851,14 @@ int32_t OblanorEraseEmptyParts(void)
     }
     return TRUE;
 }
+/* re-expresses an object's points (and frame) from the old parent's frame in the new one's */
+static void keep_glob(Obj *o, int oldParent, int newParent)
+{
+    double g1[12], g2[12];
+    glob_frame(oldParent, g1); glob_frame(newParent, g2);
+    for (int i = 0; i < o->npts; i++) { pnt_to_glob(o->pts + 3 * i, g1); pnt_to_loc(o->pts + 3 * i, g2); }
+    if (o->type == GT_GROUP || o->type == GT_GEO_FRAME) { fr_to_glob(o->fr, g1); fr_to_loc(o->fr, g2); }
+}
 static int copy_rec(int id, int ref, int pos, int glob)
 {
     Obj src = DB->o[id];
@@ -868,13 +874,7 @@ static int copy_rec(int id, int ref, int pos, int glob)
     o->nnum = src.nnum; o->num = malloc(sizeof(double) * (src.nnum + 1)); memcpy(o->num, src.num, sizeof(double) * src.nnum);
     o->ninfo = src.ninfo; o->info = malloc(sizeof(Info) * (src.ninfo + 1));
     for (int i = 0; i < src.ninfo; i++) { o->info[i].key = strdup(src.info[i].key); o->info[i].val = strdup(src.info[i].val); }
-    if (glob && src.parent != parent) {
-        /* keeps the global position: from the old parent's frame to the new one */
-        double g1[12], g2[12];
-        glob_frame(src.parent, g1); glob_frame(parent, g2);
-        for (int i = 0; i < o->npts; i++) { pnt_to_glob(o->pts + 3 * i, g1); pnt_to_loc(o->pts + 3 * i, g2); }
-        if (src.type == GT_GROUP || src.type == GT_GEO_FRAME) { fr_to_glob(o->fr, g1); fr_to_loc(o->fr, g2); }
-    }
+    if (glob && src.parent != parent) keep_glob(o, src.parent, parent);
     for (int c = src.first; c >= 0; c = DB->o[c].next) copy_rec(c, nid, POS_LAST_SON, 0);
     return nid;
 }
@@ -890,13 +890,7 @@ static int relocate(int nId, int nRefId, int pos, int glob)
     for (int p = parent; p >= 0; p = DB->o[p].parent) if (p == nId) return FALSE;
     if (!is_group(parent)) return FALSE;
     int old = DB->o[nId].parent;
-    if (glob && old != parent) {
-        double g1[12], g2[12];
-        Obj *o = &DB->o[nId];
-        glob_frame(old, g1); glob_frame(parent, g2);
-        for (int i = 0; i < o->npts; i++) { pnt_to_glob(o->pts + 3 * i, g1); pnt_to_loc(o->pts + 3 * i, g2); }
-        if (o->type == GT_GROUP || o->type == GT_GEO_FRAME) { fr_to_glob(o->fr, g1); fr_to_loc(o->fr, g2); }
-    }
+    if (glob && old != parent) keep_glob(&DB->o[nId], old, parent);
     unlink_obj(nId); link_obj(nId, nRefId, pos); touch();
     return TRUE;
 }
