@@ -3,8 +3,9 @@
  * module calls by P/Invoke. The real kernel is a CAD system and renderer and is not rebuilt here:
  * this plain stand-in keeps the object table, the selection and the settings, does the small
  * geometry maths, runs Lua through Debian's liblua5.4, saves and opens projects as plain text and
- * reads and writes ini files. Everything else is answered plainly in plain.c (False, -1 for an
- * id, 0 for a count, empty text). The licence entry points always refuse.
+ * reads and writes ini files, and keeps a plain orthographic view so that picking, snapping and
+ * zooming compute from the pixel (nothing is drawn). Everything else is answered plainly in plain.c
+ * (False, -1 for an id, 0 for a count, empty text). The licence entry points always refuse.
  */
 #include "kernel.h"
 #include <lua.h>
@@ -946,9 +947,7 @@ static double genView[2] = { 0, 0 };
 static char *tempDir, *iniFile, *fontDir, *defFont;
 int32_t OblanorSetShowMode(int32_t nShowMode, int32_t bRedraw) { if (nShowMode < 0 || nShowMode > 2) return FALSE; showMode = nShowMode; return TRUE; }
 int32_t OblanorGetShowMode(void) { return showMode; }
-int32_t OblanorSetView(int32_t nView, int32_t bRedraw) { view = nView; return TRUE; }
 int32_t OblanorGetView(int32_t *nDir) { *nDir = view; return TRUE; }
-int32_t OblanorSetGenericView(double dAngVertDeg, double dAngHorizDeg, int32_t bRedraw) { genView[0] = dAngVertDeg; genView[1] = dAngHorizDeg; return TRUE; }
 int32_t OblanorGetGenericView(double *dAngVertDeg, double *dAngHorizDeg) { *dAngVertDeg = genView[0]; *dAngHorizDeg = genView[1]; return TRUE; }
 int32_t OblanorSetShowCurveDirection(int32_t bShow, int32_t bRedraw) { showCrvDir = bShow; return TRUE; }
 int32_t OblanorGetShowCurveDirection(void) { return showCrvDir; }
@@ -969,6 +968,253 @@ int32_t OblanorGetIniFile(void **pString) { return put_str(pString, iniFile); }
 int32_t OblanorSetFont(const uint16_t *sNfeFontDir, const uint16_t *sDefaultFont) { free(fontDir); free(defFont); fontDir = u8(sNfeFontDir); defFont = u8(sDefaultFont); return TRUE; }
 int32_t OblanorGetNfeFontDir(void **pString) { return put_str(pString, fontDir); }
 int32_t OblanorGetDefaultFont(void **pString) { return put_str(pString, defFont); }
+
+/* ------------------------------------------------------------------ view and picking */
+/* A plain orthographic view, per process, so that the Scene's mouse jobs compute from the pixel
+ * that was clicked: the window size, a centre, a scale (mm per pixel) and the view axes (right,
+ * up, towards the viewer). Nothing is drawn. */
+static int winW, winH, lastSnapId = -1, filt[5] = { 1, 1, 1, 1, 1 }, *unsel, nunsel, *hits, nhits, hitIt;
+static double vwC[3], vwScale = 0.1, vwAx[9] = { 1, 0, 0, 0, 1, 0, 0, 0, 1 }, gridStep = 1;
+enum { SP_SKETCH = 1, SP_GRID = 2, SP_END = 3, SP_MID = 4, SP_CENTER = 5, SP_CENTROID = 6, SP_NEAR = 7 };
+
+static void set_axes(const double *r, const double *u)
+{
+    memcpy(vwAx, r, 24); memcpy(vwAx + 3, u, 24); cross(r, u, vwAx + 6);
+    double *z = vwAx + 6;
+    genView[0] = acos(fmax(-1, fmin(1, z[2]))) * 180 / M_PI;
+    genView[1] = fabs(z[0]) < 1e-9 && fabs(z[1]) < 1e-9 ? 0 : fmod(atan2(z[1], z[0]) * 180 / M_PI + 360, 360);
+}
+/* the view from its angles: towards the viewer from them, up as near to Z as it goes */
+static void view_from_angles(double vert, double horiz)
+{
+    double a = vert * M_PI / 180, b = horiz * M_PI / 180, z[3] = { sin(a) * cos(b), sin(a) * sin(b), cos(a) };
+    double u[3] = { 0, fabs(z[2]) > 0.999 ? 1 : 0, fabs(z[2]) > 0.999 ? 0 : 1 }, r[3], d = dot(u, z);
+    for (int i = 0; i < 3; i++) u[i] -= d * z[i];
+    normalize(u, 1e-12); cross(u, z, r);
+    set_axes(r, u);
+    genView[0] = vert; genView[1] = horiz;
+}
+int32_t OblanorSetView(int32_t nView, int32_t bRedraw)
+{
+    /* right and up of TOP, FRONT, RIGHT, BACK, LEFT, BOTTOM; the horizontal angle of ISO SW, SE, NE, NW */
+    static const double T[6][6] = { { 1, 0, 0, 0, 1, 0 }, { 1, 0, 0, 0, 0, 1 }, { 0, 1, 0, 0, 0, 1 },
+                                    { -1, 0, 0, 0, 0, 1 }, { 0, -1, 0, 0, 0, 1 }, { 1, 0, 0, 0, -1, 0 } };
+    static const double ISO[4] = { 225, 315, 45, 135 };
+    if (nView >= 1 && nView <= 6) set_axes(T[nView - 1], T[nView - 1] + 3);
+    else if (nView >= 7 && nView <= 10) view_from_angles(acos(1 / sqrt(3)) * 180 / M_PI, ISO[nView - 7]);
+    else if (nView == 11) set_axes(gridFr + 3, gridFr + 6);
+    else return FALSE;
+    view = nView;
+    return TRUE;
+}
+int32_t OblanorSetGenericView(double dAngVertDeg, double dAngHorizDeg, int32_t bRedraw) { view_from_angles(dAngVertDeg, dAngHorizDeg); view = 0; return TRUE; }
+int32_t OblanorRotateView(int32_t nX, int32_t nY, int32_t nX2, int32_t nY2, int32_t bRedraw)
+{ return OblanorSetGenericView(fmax(0, fmin(180, genView[0] - 0.5 * (nY2 - nY))), genView[1] - 0.5 * (nX2 - nX), bRedraw); }
+int32_t OblanorResize(int32_t nW, int32_t nH) { winW = nW; winH = nH; return nW > 0 && nH > 0; }
+
+/* the point of the view plane under a pixel, and a point's pixel (and depth) */
+static void pix_to_plane(double x, double y, double *p)
+{
+    double dx = (x - winW / 2.0) * vwScale, dy = (winH / 2.0 - y) * vwScale;
+    for (int i = 0; i < 3; i++) p[i] = vwC[i] + dx * vwAx[i] + dy * vwAx[3 + i];
+}
+static void project(const double *p, double *w)
+{
+    double v[3] = { p[0] - vwC[0], p[1] - vwC[1], p[2] - vwC[2] };
+    w[0] = winW / 2.0 + dot(v, vwAx) / vwScale; w[1] = winH / 2.0 - dot(v, vwAx + 3) / vwScale; w[2] = dot(v, vwAx + 6);
+}
+/* the point under a pixel on the grid plane, or on the view plane where the view looks along the grid */
+static int unproject(int x, int y, double *p)
+{
+    if (winW <= 0 || winH <= 0) return FALSE;
+    pix_to_plane(x, y, p);
+    double d = dot(vwAx + 6, gridFr + 9), o[3] = { gridFr[0] - p[0], gridFr[1] - p[1], gridFr[2] - p[2] };
+    if (fabs(d) > 1e-9) { double t = dot(o, gridFr + 9) / d; for (int i = 0; i < 3; i++) p[i] += t * vwAx[6 + i]; }
+    return TRUE;
+}
+int32_t OblanorUnProjectPoint(int32_t nX, int32_t nY, double *ptP) { return unproject(nX, nY, ptP); }
+int32_t OblanorProjectPoint(double *ptP, double *ptWin) { project(ptP, ptWin); return winW > 0 && winH > 0; }
+
+/* zoom by f about a pixel, whose point stays under it */
+static int zoom_at(double x, double y, double f)
+{
+    double p[3];
+    if (winW <= 0 || winH <= 0 || f <= 0) return FALSE;
+    pix_to_plane(x, y, p);
+    vwScale *= f;
+    for (int i = 0; i < 3; i++) vwC[i] = p[i] - (x - winW / 2.0) * vwScale * vwAx[i] - (winH / 2.0 - y) * vwScale * vwAx[3 + i];
+    return TRUE;
+}
+/* centre the view on a global box and fit it in the window with a margin */
+static int fit(const double *mn, const double *mx)
+{
+    double e[2] = { 0, 0 };
+    if (winW <= 0 || winH <= 0 || mn[0] > mx[0]) return FALSE;
+    for (int c = 0; c < 8; c++) {
+        double v[3] = { (c & 1 ? mx[0] : mn[0]) - mx[0], (c & 2 ? mx[1] : mn[1]) - mx[1], (c & 4 ? mx[2] : mn[2]) - mx[2] };
+        for (int k = 0; k < 2; k++) e[k] = fmax(e[k], fabs(dot(v, vwAx + 3 * k)));
+    }
+    for (int i = 0; i < 3; i++) vwC[i] = (mn[i] + mx[i]) / 2;
+    if (fmax(e[0] / winW, e[1] / winH) > 1e-9) vwScale = 1.1 * fmax(e[0] / winW, e[1] / winH);
+    return TRUE;
+}
+int32_t OblanorZoom(int32_t nZoom, int32_t bRedraw)
+{
+    static const double DEF_MIN[3] = { -50, -50, 0 }, DEF_MAX[3] = { 50, 50, 0 };
+    double mn[3], mx[3];
+    if (nZoom == 2 || nZoom == 3) return zoom_at(winW / 2.0, winH / 2.0, nZoom == 2 ? 0.8 : 1 / 0.8);
+    if (nZoom != 1) return FALSE;
+    bbox(0, IDENT, mn, mx);
+    return mn[0] > mx[0] ? fit(DEF_MIN, DEF_MAX) : fit(mn, mx);
+}
+int32_t OblanorZoomObject(int32_t nId, int32_t bRedraw) { double mn[3], mx[3]; return bbox(nId, IDENT, mn, mx) && fit(mn, mx); }
+int32_t OblanorZoomOnPoint(int32_t nX, int32_t nY, double dCoeff, int32_t bRedraw) { return zoom_at(nX, nY, dCoeff); }
+int32_t OblanorZoomWin(int32_t nX, int32_t nY, int32_t nX2, int32_t nY2, int32_t bRedraw)
+{
+    double f = fmax(abs(nX2 - nX) / (double)winW, abs(nY2 - nY) / (double)winH);
+    if (winW <= 0 || winH <= 0 || f <= 0) return FALSE;
+    pix_to_plane((nX + nX2) / 2.0, (nY + nY2) / 2.0, vwC);
+    vwScale *= f;
+    return TRUE;
+}
+int32_t OblanorPanView(int32_t nX, int32_t nY, int32_t nX2, int32_t nY2, int32_t bRedraw)
+{
+    for (int i = 0; i < 3; i++) vwC[i] += ((nX - nX2) * vwAx[i] + (nY2 - nY) * vwAx[3 + i]) * vwScale;
+    return TRUE;
+}
+int32_t OblanorSetGridGeo(double dSnapStep, int32_t nMinLineSstep, int32_t nMajLineSstep, int32_t nExtSstep) { if (dSnapStep <= 0) return FALSE; gridStep = dSnapStep; return TRUE; }
+int32_t OblanorSetGridGeoAdv(double dSnapStep, int32_t nMinLineSstep, int32_t nMajLineSstep, double dXmin, double dXmax, double dYmin, double dYmax)
+{ return OblanorSetGridGeo(dSnapStep, nMinLineSstep, nMajLineSstep, 0); }
+
+/* the filter of zero-dimensional objects, curves, surfaces, volumes and extras (both calls set it) */
+int32_t OblanorSetObjFilterForSelWin(int32_t bZeroDim, int32_t bCurve, int32_t bSurf, int32_t bVolume, int32_t bExtra)
+{ int f[5] = { bZeroDim, bCurve, bSurf, bVolume, bExtra }; memcpy(filt, f, sizeof f); return TRUE; }
+int32_t OblanorSetObjFilterForSelect(int32_t bZeroDim, int32_t bCurve, int32_t bSurf, int32_t bVolume, int32_t bExtra)
+{ return OblanorSetObjFilterForSelWin(bZeroDim, bCurve, bSurf, bVolume, bExtra); }
+int32_t OblanorUnselectableRemove(int32_t nId)
+{
+    for (int i = 0; i < nunsel; i++) if (unsel[i] == nId) { unsel[i] = unsel[--nunsel]; return TRUE; }
+    return FALSE;
+}
+int32_t OblanorUnselectableAdd(int32_t nId)
+{
+    if (!get(nId)) return FALSE;
+    OblanorUnselectableRemove(nId);
+    unsel = realloc(unsel, (nunsel + 1) * sizeof(int)); unsel[nunsel++] = nId;
+    return TRUE;
+}
+int32_t OblanorUnselectableClearAll(void) { nunsel = 0; return TRUE; }
+
+/* the i-th stored point of an object, global, and its pixel */
+static void obj_pt(Obj *o, const double *g, int i, double *p, double *w) { memcpy(p, o->pts + 3 * i, 24); pnt_to_glob(p, g); project(p, w); }
+/* Liang-Barsky: does the pixel segment a-b (a point where a = b) touch the box (xmin, ymin, xmax, ymax)? */
+static int seg_in_box(const double *a, const double *b, const double *bx)
+{
+    double t0 = 0, t1 = 1;
+    for (int k = 0; k < 4; k++) {
+        int ax = k & 1;
+        double p = k < 2 ? a[ax] - b[ax] : b[ax] - a[ax], q = k < 2 ? a[ax] - bx[ax] : bx[2 + ax] - a[ax];
+        if (fabs(p) < 1e-12) { if (q < 0) return FALSE; continue; }
+        if (p < 0) t0 = fmax(t0, q / p); else t1 = fmin(t1, q / p);
+        if (t0 > t1) return FALSE;
+    }
+    return TRUE;
+}
+/* the pixel distance of an object's points and segments from (x, y), and the global point nearest to it */
+static double pix_dist(int id, double x, double y, double *near)
+{
+    Obj *o = &DB->o[id];
+    double g[12], best = 1e300, a[3], b[3], wa[3], wb[3];
+    glob_frame(o->parent, g);
+    for (int i = 0; i < o->npts; i++) {
+        obj_pt(o, g, i, b, wb);
+        if (i == 0) { memcpy(a, b, 24); memcpy(wa, wb, 24); }
+        double d[2] = { wb[0] - wa[0], wb[1] - wa[1] }, l = d[0] * d[0] + d[1] * d[1];
+        double t = l > 1e-12 ? fmax(0, fmin(1, ((x - wa[0]) * d[0] + (y - wa[1]) * d[1]) / l)) : 0;
+        double dist = hypot(wa[0] + t * d[0] - x, wa[1] + t * d[1] - y);
+        if (dist < best) { best = dist; for (int k = 0; near && k < 3; k++) near[k] = a[k] + t * (b[k] - a[k]); }
+        memcpy(a, b, 24); memcpy(wa, wb, 24);
+    }
+    return best;
+}
+/* the visible, selectable, non-group objects under id that pass the filter and touch the box */
+static void hit_walk(int id, const double *bx)
+{
+    for (int c = DB->o[id].first; c >= 0; c = DB->o[c].next) {
+        Obj *o = &DB->o[c];
+        int fam = o->type >= 0x800 ? 4 : o->type >= 0x400 ? 3 : o->type >= 0x200 ? 2 : o->type >= 0x100 ? 1 : o->type >= 0x80 ? 0 : -1, in = 0, u = 0;
+        for (int i = 0; i < nunsel; i++) u |= unsel[i] == c;
+        if (o->status == 0 || u) continue;
+        if (o->type == GT_GROUP) { hit_walk(c, bx); continue; }
+        if (fam < 0 || !filt[fam]) continue;
+        double g[12], p[3], wa[3], wb[3];
+        glob_frame(o->parent, g);
+        for (int i = 0; i < o->npts && !in; i++) { obj_pt(o, g, i, p, wb); in = seg_in_box(i ? wa : wb, wb, bx); memcpy(wa, wb, 24); }
+        if (in) { hits = realloc(hits, (nhits + 1) * sizeof(int)); hits[nhits++] = c; }
+    }
+}
+static int select_box(int x, int y, int w, int h)
+{
+    double bx[4] = { x - w / 2.0, y - h / 2.0, x + w / 2.0, y + h / 2.0 };
+    ensure_db();
+    nhits = hitIt = 0;
+    if (winW > 0 && winH > 0) hit_walk(0, bx);
+    return nhits;
+}
+int32_t OblanorSelect(int32_t nX, int32_t nY, int32_t nSelW, int32_t nSelH, int32_t *nSel) { *nSel = select_box(nX, nY, nSelW, nSelH); return TRUE; }
+int32_t OblanorGetFirstObjInSelWin(void) { hitIt = 0; return nhits ? hits[0] : -1; }
+int32_t OblanorGetNextObjInSelWin(void) { return hitIt + 1 < nhits ? hits[++hitIt] : -1; }
+int32_t OblanorGetPointFromSelect(int32_t nSelId, int32_t nX, int32_t nY, double *ptP, int32_t *nAux)
+{
+    Obj *o = get(nSelId);
+    double g[12], p[3], w[3], best = 1e300;
+    if (!o || o->npts == 0 || o->type == GT_GROUP) return FALSE;
+    glob_frame(o->parent, g);
+    for (int i = 0; i < o->npts; i++) {
+        obj_pt(o, g, i, p, w);
+        double d = hypot(w[0] - nX, w[1] - nY);
+        if (d < best) { best = d; memcpy(ptP, p, 24); }
+    }
+    return TRUE;
+}
+/* sketch: the point under the pixel; grid: that point rounded to the grid step; end, mid, centre,
+ * centroid and near: from the stored points of the nearest object inside the box */
+int32_t OblanorGetGraphicSnapPoint(int32_t nSnap, int32_t nX, int32_t nY, int32_t nSelW, int32_t nSelH, double *ptP)
+{
+    lastSnapId = -1;
+    if (nSnap == SP_SKETCH || nSnap == SP_GRID) {
+        if (!unproject(nX, nY, ptP)) return FALSE;
+        if (nSnap == SP_GRID) { pnt_to_loc(ptP, gridFr); for (int k = 0; k < 2; k++) ptP[k] = round(ptP[k] / gridStep) * gridStep; pnt_to_glob(ptP, gridFr); }
+        return TRUE;
+    }
+    if (nSnap < SP_END || nSnap > SP_NEAR || select_box(nX, nY, nSelW, nSelH) == 0) return FALSE;
+    double best = 1e300, near[3], g[12], p[3], q[3], w[3], wq[3];
+    for (int i = 0; i < nhits; i++) { double d = pix_dist(hits[i], nX, nY, NULL); if (d < best) { best = d; lastSnapId = hits[i]; } }
+    Obj *o = &DB->o[lastSnapId];
+    glob_frame(o->parent, g);
+    obj_pt(o, g, 0, p, w); obj_pt(o, g, o->npts - 1, q, wq);
+    if (nSnap == SP_END) memcpy(ptP, hypot(w[0] - nX, w[1] - nY) <= hypot(wq[0] - nX, wq[1] - nY) ? p : q, 24);
+    else if (nSnap == SP_MID) for (int k = 0; k < 3; k++) ptP[k] = (p[k] + q[k]) / 2;
+    else if (nSnap == SP_NEAR) { pix_dist(lastSnapId, nX, nY, near); memcpy(ptP, near, 24); }
+    else if (nSnap == SP_CENTER && o->type == GT_CRV_ARC) memcpy(ptP, p, 24);   /* the centre-based arcs store it first */
+    else {
+        memset(ptP, 0, 24);
+        for (int i = 0; i < o->npts; i++) { obj_pt(o, g, i, p, w); for (int k = 0; k < 3; k++) ptP[k] += p[k] / o->npts; }
+    }
+    return TRUE;
+}
+int32_t OblanorGetLastSnapId(void) { return lastSnapId; }
+/* the point above or below ptGrid, along the grid's Z, nearest to the pixel (rounded to the grid step) */
+int32_t OblanorGetGridSnapPointZ(int32_t bSketch, int32_t nX, int32_t nY, double *ptGrid, double *ptP)
+{
+    double w[3], n2[2] = { dot(gridFr + 9, vwAx), dot(gridFr + 9, vwAx + 3) }, l = n2[0] * n2[0] + n2[1] * n2[1];
+    if (winW <= 0 || winH <= 0 || l < 1e-6) return FALSE;
+    project(ptGrid, w);
+    double t = ((nX - w[0]) * n2[0] + (w[1] - nY) * n2[1]) * vwScale / l;
+    if (!bSketch) t = round(t / gridStep) * gridStep;
+    for (int k = 0; k < 3; k++) ptP[k] = ptGrid[k] + t * gridFr[9 + k];
+    return TRUE;
+}
 
 /* the scene settings are kept, nothing is drawn */
 static int defMat[4];

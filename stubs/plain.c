@@ -199,12 +199,9 @@ int32_t OblanorGetFirstActiveOperation(int32_t bNeedMachNotEmpty) { return -1; }
 int32_t OblanorGetFirstFixture(void) { return -1; }
 int32_t OblanorGetFirstGhostPart(void) { return -1; }
 int32_t OblanorGetFirstMachGroup(void) { return -1; }
-int32_t OblanorGetFirstObjInSelWin(void) { return -1; }
 int32_t OblanorGetFirstOperation(void) { return -1; }
 int32_t OblanorGetFirstPartInRawPart(int32_t nRawId) { return -1; }
 int32_t OblanorGetFirstRawPart(void) { return -1; }
-int32_t OblanorGetGraphicSnapPoint(int32_t nSnap, int32_t nX, int32_t nY, int32_t nSelW, int32_t nSelH, double *ptP) { return FALSE; }
-int32_t OblanorGetGridSnapPointZ(int32_t bSketch, int32_t nX, int32_t nY, double *ptGrid, double *ptP) { return FALSE; }
 int32_t OblanorGetHeadExitCount(const uint16_t *sHead) { return 0; }
 int32_t OblanorGetHeadId(const uint16_t *sHead) { return -1; }
 int32_t OblanorGetImage(int32_t nShowMode, int32_t *colTop, int32_t *colBottom, int32_t nWidth, int32_t nHeight, const uint16_t *sName) { return FALSE; }
@@ -216,7 +213,6 @@ int32_t OblanorGetLastMachMgrErrorId(void) { return -1; }
 void *OblanorGetLastMachMgrErrorString(void) { return NULL; }
 int32_t OblanorGetLastOperation(void) { return -1; }
 int32_t OblanorGetLastSnapDir(double *VtDir) { return FALSE; }
-int32_t OblanorGetLastSnapId(void) { return -1; }
 int32_t OblanorGetMachGroupCount(void) { return 0; }
 int32_t OblanorGetMachGroupId(const uint16_t *sMachGrpName) { return -1; }
 int32_t OblanorGetMachGroupMachineName(int32_t nMGroupId, void **nPtr) { *nPtr = NULL; return FALSE; }
@@ -237,7 +233,6 @@ int32_t OblanorGetNextActiveOperation(int32_t nId, int32_t bNeedMachNotEmpty) { 
 int32_t OblanorGetNextFixture(int32_t nFixtId) { return -1; }
 int32_t OblanorGetNextGhostPart(int32_t nGhostId) { return -1; }
 int32_t OblanorGetNextMachGroup(int32_t nPrevMGroupId) { return -1; }
-int32_t OblanorGetNextObjInSelWin(void) { return -1; }
 int32_t OblanorGetNextOperation(int32_t nId) { return -1; }
 int32_t OblanorGetNextPartInRawPart(int32_t nPartId) { return -1; }
 int32_t OblanorGetNextRawPart(int32_t nPrevRawPartId) { return -1; }
@@ -261,7 +256,6 @@ int32_t OblanorGetPhotoOrigin(int32_t nId, double *ptOri) { return FALSE; }
 int32_t OblanorGetPhotoPath(int32_t nId, void **pt) { *pt = NULL; return FALSE; }
 int32_t OblanorGetPhotoPixels(int32_t nId, int32_t *nPixelX, int32_t *nPixelY) { return FALSE; }
 int32_t OblanorGetPlaneSnapPoint(int32_t nX, int32_t nY, double *VtN, double dDist, double *ptP) { return FALSE; }
-int32_t OblanorGetPointFromSelect(int32_t nSelId, int32_t nX, int32_t nY, double *ptP, int32_t *nAux) { return FALSE; }
 int32_t OblanorGetPrevActiveOperation(int32_t nId, int32_t bNeedMachNotEmpty) { return -1; }
 int32_t OblanorGetPrevMachGroup(int32_t nNextMGroupId) { return -1; }
 int32_t OblanorGetPrevOperation(int32_t nId) { return -1; }
@@ -390,7 +384,6 @@ int32_t OblanorOffsetCurveAdv(int32_t nId, double dDist, int32_t nType, int32_t 
 int32_t OblanorPackBoxCluster(int32_t *vId, int32_t nVIdCount, double dXmin, double dYmin, double dXmax, double dYmax, double dOffs, int32_t bBottomUp) { return FALSE; }
 int32_t OblanorPackPartCluster(int32_t *vId, int32_t nVIdCount, int32_t bReducedCut, int32_t bBottomUp) { return FALSE; }
 int32_t OblanorPackPartClusterInRectangle(int32_t *vId, int32_t nVIdCount, int32_t bReducedCut, int32_t bBottomUp) { return FALSE; }
-int32_t OblanorPanView(int32_t nX, int32_t nY, int32_t nX2, int32_t nY2, int32_t bRedraw) { return FALSE; }
 int32_t OblanorPlaneSurfTmInters(double *ptOn, double *vtN, int32_t nId, int32_t nDestGrpId, int32_t nRefId, double dToler, int32_t *nPntCount, int32_t *nCrvCount, int32_t *nSrfCount) { return -1; }
 int32_t OblanorPointCurveDist(double *ptP, int32_t nId, int32_t nRefId, double *dDist, double *dU) { return FALSE; }
 int32_t OblanorPointCurveDistSide(double *ptP, int32_t nId, double *vtN, int32_t nRefId, double *dDist, double *ptMin, int32_t *nSide) { return FALSE; }
@@ -399,7 +392,6 @@ int32_t OblanorPreparePreviewMachiningTool(void) { return FALSE; }
 int32_t OblanorPreviewMachining(int32_t bRecalc) { return FALSE; }
 int32_t OblanorPreviewMachiningTool(int32_t nEntId, int32_t nStep) { return -1; }
 int32_t OblanorProjectCurveOnPlane(int32_t nId, double *PtOn, double *VtN, int32_t nRefType) { return FALSE; }
-int32_t OblanorProjectPoint(double *ptP, double *ptWin) { return FALSE; }
 int32_t OblanorRedraw(void) { return FALSE; }
 int32_t OblanorRemoveAllOperations(void) { return FALSE; }
 int32_t OblanorRemoveAllPhaseOperations(int32_t nPhase) { return FALSE; }
@@ -423,17 +415,14 @@ int32_t OblanorResetGeoLine(int32_t bRedraw) { return FALSE; }
 int32_t OblanorResetGeoTria(int32_t bRedraw) { return FALSE; }
 int32_t OblanorResetHeadSet(const uint16_t *sHead) { return FALSE; }
 int32_t OblanorResetWinRect(int32_t bRedraw) { return FALSE; }
-int32_t OblanorResize(int32_t nW, int32_t nH) { return FALSE; }
 void OblanorRestoreCollInfo(void) {}
 int32_t OblanorRotateFixture(int32_t nFixtId, double dDeltaAngDeg) { return FALSE; }
 int32_t OblanorRotatePartCluster(int32_t *vId, int32_t nVIdCount, int32_t bReducedCut, double *ptCen, double *dRotAngDeg) { return FALSE; }
 int32_t OblanorRotatePartInRawPart(int32_t nRawId, double *vtAx, double dAngDeg) { return FALSE; }
 int32_t OblanorRotatePhoto(int32_t nId, double *PtAx, double *VtAx, double dAngDeg) { return FALSE; }
 int32_t OblanorRotateRawPart(int32_t nRawId, double *vtAx, double dAngDeg) { return FALSE; }
-int32_t OblanorRotateView(int32_t nX, int32_t nY, int32_t nX2, int32_t nY2, int32_t bRedraw) { return FALSE; }
 void OblanorSaveCollInfo(void) {}
 int32_t OblanorSaveMachGroupToFile(int32_t nMGroupId, int32_t nPlusIdsCount, int32_t *nPlusIds, const uint16_t *sFilePath, int32_t nFlag) { return FALSE; }
-int32_t OblanorSelect(int32_t nX, int32_t nY, int32_t nSelW, int32_t nSelH, int32_t *nSel) { return FALSE; }
 int32_t OblanorSelectPathObjs(int32_t nId, int32_t bHaltOnFork) { return FALSE; }
 int32_t OblanorSetAllOperationsMode(int32_t bActive) { return FALSE; }
 int32_t OblanorSetAllOperationsStatus(int32_t bShow) { return FALSE; }
@@ -457,8 +446,6 @@ int32_t OblanorSetGeoTria(double *ptP1, double *ptP2, double *ptP3, int32_t bRed
 int32_t OblanorSetGeoTriaAttribs(int32_t *colGt) { return FALSE; }
 int32_t OblanorSetGlobFrameShow(int32_t bShow) { return FALSE; }
 int32_t OblanorSetGridColor(int32_t *colMinLine, int32_t *colMajLine) { return FALSE; }
-int32_t OblanorSetGridGeo(double dSnapStep, int32_t nMinLineSstep, int32_t nMajLineSstep, int32_t nExtSstep) { return FALSE; }
-int32_t OblanorSetGridGeoAdv(double dSnapStep, int32_t nMinLineSstep, int32_t nMajLineSstep, double dXmin, double dXmax, double dYmin, double dYmax) { return FALSE; }
 int32_t OblanorSetGridShow(int32_t bShowGrid, int32_t bShowFrame) { return FALSE; }
 int32_t OblanorSetLineAttribs(int32_t nWidth) { return FALSE; }
 int32_t OblanorSetMachineLook(int32_t nFlag) { return FALSE; }
@@ -469,8 +456,6 @@ int32_t OblanorSetMachiningParamInt(int32_t nType, int32_t nVal) { return FALSE;
 int32_t OblanorSetMachiningParamString(int32_t nType, const uint16_t *sVal) { return FALSE; }
 int32_t OblanorSetMainWindowHandle(void *hMainWnd) { return FALSE; }
 int32_t OblanorSetMarkAttribs(int32_t *colMark, int32_t *colMark2) { return FALSE; }
-int32_t OblanorSetObjFilterForSelWin(int32_t bZeroDim, int32_t bCurve, int32_t bSurf, int32_t bVolume, int32_t bExtra) { return FALSE; }
-int32_t OblanorSetObjFilterForSelect(int32_t bZeroDim, int32_t bCurve, int32_t bSurf, int32_t bVolume, int32_t bExtra) { return FALSE; }
 int32_t OblanorSetOnTerminateProcess(void *Callback) { return FALSE; }
 int32_t OblanorSetOperationMode(int32_t nId, int32_t bActive) { return FALSE; }
 int32_t OblanorSetOperationName(int32_t nId, const uint16_t *sName) { return FALSE; }
@@ -595,11 +580,7 @@ int32_t OblanorTrimCurveWithRegion(int32_t nCrvId, int32_t nRegId, int32_t bInVs
 int32_t OblanorTrimExtendCurveByLen(int32_t nId, double dLen, double *PtNear, int32_t nRefType) { return FALSE; }
 int32_t OblanorTscExecFile(const uint16_t *sFilePath) { return FALSE; }
 int32_t OblanorTscExecLine(const uint16_t *sLine) { return FALSE; }
-int32_t OblanorUnProjectPoint(int32_t nX, int32_t nY, double *ptP) { return FALSE; }
 int32_t OblanorUnloadTexture(const uint16_t *sName) { return FALSE; }
-int32_t OblanorUnselectableAdd(int32_t nId) { return FALSE; }
-int32_t OblanorUnselectableClearAll(void) { return FALSE; }
-int32_t OblanorUnselectableRemove(int32_t nId) { return FALSE; }
 int32_t OblanorUpdateAllMachinings(int32_t bStopOnFirstErr, void **ptr) { *ptr = NULL; return FALSE; }
 int32_t OblanorUpdateCurrSetup(void) { return FALSE; }
 int32_t OblanorUpdateMachining(void) { return FALSE; }
@@ -610,8 +591,4 @@ int32_t OblanorVerifyOutstroke(double dX, double dY, double dZ, double dAngA, do
 int32_t OblanorVerifyPartCluster(int32_t *vId, int32_t nVIdCount, int32_t bReducedCut) { return FALSE; }
 int32_t OblanorVerifyRawPartCurrPhase(int32_t nRawId) { return FALSE; }
 int32_t OblanorVerifyRawPartPhase(int32_t nRawId, int32_t nPhase) { return FALSE; }
-int32_t OblanorZoom(int32_t nZoom, int32_t bRedraw) { return FALSE; }
-int32_t OblanorZoomObject(int32_t nId, int32_t bRedraw) { return FALSE; }
-int32_t OblanorZoomOnPoint(int32_t nX, int32_t nY, double dCoeff, int32_t bRedraw) { return FALSE; }
 int32_t OblanorZoomRadius(double dRad, int32_t bRedraw) { return FALSE; }
-int32_t OblanorZoomWin(int32_t nX, int32_t nY, int32_t nX2, int32_t nY2, int32_t bRedraw) { return FALSE; }
