@@ -1129,7 +1129,7 @@ Partial Public Module OblanorInterface
     <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyRawPart", CallingConvention:=C_nCallConv)>
     Private Function OblanorModifyRawPart_32(ByVal nRawId As Integer, ByRef ptOrig As Point3d, ByVal dLength As Double, ByVal dWidth As Double, ByVal dHeight As Double, ByRef Color As Color3d) As Boolean
     End Function
-    <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyRawPart", CallingConvention:=C_nCallConv)>
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyRawPart2", CallingConvention:=C_nCallConv)>
     Private Function OblanorModifyRawPart2_32(ByVal nRawId As Integer, ByVal nCrvId As Integer, ByVal dOverMat As Double, ByVal dHeight As Double, ByRef Color As Color3d) As Boolean
     End Function
     <DllImport(C_sDllEgn, EntryPoint:="OblanorModifyRawPartSize", CallingConvention:=C_nCallConv)>
@@ -1401,7 +1401,7 @@ Partial Public Module OblanorInterface
     <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyRawPart", CallingConvention:=C_nCallConv)>
     Private Function OblanorModifyRawPart_64(ByVal nRawId As Integer, ByRef ptOrig As Point3d, ByVal dLength As Double, ByVal dWidth As Double, ByVal dHeight As Double, ByRef Color As Color3d) As Boolean
     End Function
-    <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyRawPart", CallingConvention:=C_nCallConv)>
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyRawPart2", CallingConvention:=C_nCallConv)>
     Private Function OblanorModifyRawPart2_64(ByVal nRawId As Integer, ByVal nCrvId As Integer, ByVal dOverMat As Double, ByVal dHeight As Double, ByRef Color As Color3d) As Boolean
     End Function
     <DllImport(C_sDllEgn64, EntryPoint:="OblanorModifyRawPartSize", CallingConvention:=C_nCallConv)>

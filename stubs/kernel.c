@@ -89,6 +89,22 @@ static void rot_pnt(double *p, const double *o, const double *ax, double angDeg)
     for (int i = 0; i < 3; i++) p[i] = o[i] + v[i];
 }
 
+/* the angle from VtS to VtE about VtAx (their common normal, given back, where VtAx is null); bDet
+ * tells whether it is determined, that is whether neither vector lies along the axis */
+int32_t OblanorGetVectorRotation(double *VtS, double *VtE, double *VtAx, double *dAngRotDeg, int32_t *bDet)
+{
+    double s[3] = { VtS[0], VtS[1], VtS[2] }, e[3] = { VtE[0], VtE[1], VtE[2] }, k[3] = { VtAx[0], VtAx[1], VtAx[2] }, c[3], ds, de;
+    *bDet = FALSE;
+    if (!normalize(k, 1e-9)) { cross(s, e, k); if (!normalize(k, 1e-9)) return FALSE; memcpy(VtAx, k, 24); }
+    ds = dot(s, k); de = dot(e, k);
+    for (int i = 0; i < 3; i++) { s[i] -= ds * k[i]; e[i] -= de * k[i]; }
+    if (!normalize(s, 1e-9) || !normalize(e, 1e-9)) return FALSE;
+    cross(s, e, c);
+    *dAngRotDeg = atan2(dot(c, k), dot(s, e)) * 180 / M_PI;
+    *bDet = TRUE;
+    return TRUE;
+}
+
 /* a frame is 12 doubles: origin, X, Y, Z */
 static const double IDENT[12] = { 0, 0, 0, 1, 0, 0, 0, 1, 0, 0, 0, 1 };
 static void fr_set(double *f, const double *o, const double *x, const double *y, const double *z)
@@ -284,14 +300,16 @@ static int cur = 0;
 #define DB (&ctx[cur])
 static double gridFr[12] = { 0, 0, 0, 1, 0, 0, 0, 1, 0, 0, 0, 1 };
 
+static void obj_free(Obj *o)
+{
+    free(o->name); free(o->text); free(o->pts); free(o->num);
+    for (int k = 0; k < o->ninfo; k++) { free(o->info[k].key); free(o->info[k].val); }
+    free(o->info);
+    memset(o, 0, sizeof *o);
+}
 static void db_reset(Db *d)
 {
-    for (int i = 0; i < d->nobj; i++) {
-        Obj *o = &d->o[i];
-        free(o->name); free(o->text); free(o->pts); free(o->num);
-        for (int k = 0; k < o->ninfo; k++) { free(o->info[k].key); free(o->info[k].val); }
-        free(o->info);
-    }
+    for (int i = 0; i < d->nobj; i++) obj_free(&d->o[i]);
     free(d->o); free(d->sel); free(d->path);
     memset(d, 0, sizeof *d);
     d->used = 1; d->cap = 64; d->o = calloc(d->cap, sizeof(Obj)); d->nobj = 1;
@@ -648,7 +666,9 @@ int32_t OblanorRemoveName(int32_t nId) { Obj *o = get(resolve(nId)); if (!o) ret
 
 /* attributes */
 #define ATTR_GET(fn, field) int32_t fn(int32_t nId, int32_t *pv) { Obj *o = get(resolve(nId)); if (!o) return FALSE; *pv = o->field; return TRUE; }
-#define ATTR_SET(fn, field) int32_t fn(int32_t nId, int32_t v) { Obj *o = get(resolve(nId)); if (!o) return FALSE; o->field = v; touch(); return TRUE; }
+/* GDB_ID.SEL names each selected object */
+#define FOR_SEL(call) if (resolve(nId) == GID_SEL) { for (int i = 0; i < DB->nsel; i++) { int nId = DB->sel[i]; call; } return TRUE; }
+#define ATTR_SET(fn, field) int32_t fn(int32_t nId, int32_t v) { FOR_SEL(fn(nId, v)) Obj *o = get(resolve(nId)); if (!o) return FALSE; o->field = v; touch(); return TRUE; }
 ATTR_GET(OblanorGetLevel, level)
 ATTR_GET(OblanorGetMode, mode)
 ATTR_GET(OblanorGetStatus, status)
@@ -668,6 +688,7 @@ int32_t OblanorGetCalcStatus(int32_t nId, int32_t *nStat)
 int32_t OblanorGetCalcMark(int32_t nId, int32_t *bMark) { Obj *o = get(resolve(nId)); if (!o) return FALSE; *bMark = o->mark; return TRUE; }
 int32_t OblanorSetColor(int32_t nId, int32_t *ColObj, int32_t bSetAlpha)
 {
+    FOR_SEL(OblanorSetColor(nId, ColObj, bSetAlpha))
     Obj *o = get(resolve(nId));
     if (!o) return FALSE;
     int a = o->hasCol ? o->col[3] : 100;
@@ -677,7 +698,7 @@ int32_t OblanorSetColor(int32_t nId, int32_t *ColObj, int32_t bSetAlpha)
     return TRUE;
 }
 int32_t OblanorGetColor(int32_t nId, int32_t *ColObj) { Obj *o = get(resolve(nId)); if (!o || !o->hasCol) return FALSE; memcpy(ColObj, o->col, 16); return TRUE; }
-int32_t OblanorResetColor(int32_t nId) { Obj *o = get(resolve(nId)); if (!o) return FALSE; o->hasCol = 0; return TRUE; }
+int32_t OblanorResetColor(int32_t nId) { FOR_SEL(OblanorResetColor(nId)) Obj *o = get(resolve(nId)); if (!o) return FALSE; o->hasCol = 0; touch(); return TRUE; }
 int32_t OblanorGetCalcColor(int32_t nId, int32_t *ColObj)
 {
     for (int id = resolve(nId); id >= 0 && get(id); id = DB->o[id].parent)
@@ -902,9 +923,9 @@ int32_t OblanorChangeId(int32_t nId, int32_t nNewId)
     nId = resolve(nId);
     if (!get(nId) || nId == 0 || nNewId <= 0 || get(nNewId)) return FALSE;
     while (nNewId >= DB->cap) { DB->cap *= 2; DB->o = realloc(DB->o, DB->cap * sizeof(Obj)); }
-    for (int i = DB->nobj; i <= nNewId; i++) DB->o[i].alive = 0;
-    if (nNewId >= DB->nobj) DB->nobj = nNewId + 1;
+    if (nNewId >= DB->nobj) { memset(DB->o + DB->nobj, 0, (nNewId + 1 - DB->nobj) * sizeof(Obj)); DB->nobj = nNewId + 1; }
     Obj *o = &DB->o[nId];
+    obj_free(&DB->o[nNewId]);
     DB->o[nNewId] = *o;
     if (o->prev >= 0) DB->o[o->prev].next = nNewId; else DB->o[o->parent].first = nNewId;
     if (o->next >= 0) DB->o[o->next].prev = nNewId; else DB->o[o->parent].last = nNewId;
@@ -912,7 +933,7 @@ int32_t OblanorChangeId(int32_t nId, int32_t nNewId)
     for (int i = 0; i < DB->nsel; i++) if (DB->sel[i] == nId) DB->sel[i] = nNewId;
     if (DB->currPart == nId) DB->currPart = nNewId;
     if (DB->currLayer == nId) DB->currLayer = nNewId;
-    o->alive = 0;
+    memset(o, 0, sizeof *o);   /* its memory moved with it */
     return TRUE;
 }
 
@@ -1219,6 +1240,16 @@ int32_t OblanorGetGridSnapPointZ(int32_t bSketch, int32_t nX, int32_t nY, double
 /* the scene settings are kept, nothing is drawn */
 static int defMat[4];
 int32_t OblanorSetDefaultMaterial(int32_t *DefColor) { memcpy(defMat, DefColor, sizeof defMat); return TRUE; }
+/* the alpha of the object's colour: its own, else the one it shows (its group's or the default material) */
+int32_t OblanorSetAlpha(int32_t nId, int32_t nAlpha)
+{
+    FOR_SEL(OblanorSetAlpha(nId, nAlpha))
+    int col[4];
+    if (!get(resolve(nId))) return FALSE;
+    if (!OblanorGetCalcColor(nId, col)) memcpy(col, defMat, sizeof col);
+    col[3] = nAlpha;
+    return OblanorSetColor(nId, col, TRUE);
+}
 int32_t OblanorInitScene(void *hWnd, int32_t nDriver, int32_t b2Buff, int32_t nColorBits, int32_t nDepthBits) { return hWnd != NULL; }
 
 /* ------------------------------------------------------------------ start, stop, messages */
@@ -1304,7 +1335,26 @@ int32_t OblanorGetFileType(const uint16_t *sFilePath)
 
 /* The project file is plain text: a header line, then one line an object, parents first:
  * id parent type level mode status mark hasCol R G B A npts nnum ninfo, the 12 frame numbers, the
- * points, the numbers, then "name", "text" and the info lines, each as  tag=value  on its own line. */
+ * points, the numbers, then "name", "text" and the info lines, each as  tag=value  on its own line
+ * (a backslash, line feed or carriage return in the value written as \\, \n or \r). */
+static void put_tag(FILE *f, const char *tag, const char *v)
+{
+    fprintf(f, "%s=", tag);
+    for (; v && *v; v++)
+        if (*v == '\\' || *v == '\n' || *v == '\r') fprintf(f, "\\%c", *v == '\n' ? 'n' : *v == '\r' ? 'r' : '\\');
+        else fputc(*v, f);
+    fputc('\n', f);
+}
+static char *unescape(char *s)
+{
+    char *o = s;
+    for (char *i = s; *i; i++) {
+        if (*i == '\\' && i[1]) { i++; *o++ = *i == 'n' ? '\n' : *i == 'r' ? '\r' : *i; }
+        else *o++ = *i;
+    }
+    *o = 0;
+    return s;
+}
 static void write_obj(FILE *f, int id)
 {
     Obj *o = &DB->o[id];
@@ -1313,8 +1363,8 @@ static void write_obj(FILE *f, int id)
     for (int i = 0; i < 12; i++) fprintf(f, "%.17g%c", o->fr[i], i == 11 ? '\n' : ' ');
     for (int i = 0; i < 3 * o->npts; i++) fprintf(f, "%.17g\n", o->pts[i]);
     for (int i = 0; i < o->nnum; i++) fprintf(f, "%.17g\n", o->num[i]);
-    fprintf(f, "name=%s\ntext=%s\n", o->name ? o->name : "", o->text ? o->text : "");
-    for (int i = 0; i < o->ninfo; i++) fprintf(f, "%s=%s\n", o->info[i].key, o->info[i].val);
+    put_tag(f, "name", o->name); put_tag(f, "text", o->text);
+    for (int i = 0; i < o->ninfo; i++) put_tag(f, o->info[i].key, o->info[i].val);
     for (int c = o->first; c >= 0; c = DB->o[c].next) write_obj(f, c);
 }
 static int write_file(const uint16_t *sFilePath, int n, const int *ids)
@@ -1334,8 +1384,9 @@ static char *read_tag(FILE *f, const char *tag, char *buf, size_t n)
     size_t l = strlen(tag);
     return strncmp(buf, tag, l) == 0 && buf[l] == '=' ? buf + l + 1 : NULL;
 }
-/* reads objects into the current table: ids are kept where free, parents are mapped */
-static int read_file(const uint16_t *sFilePath, int under)
+/* reads objects into the current table: ids are kept where free, parents are mapped; inserted,
+ * the file's root leaves the open root as it is */
+static int read_file(const uint16_t *sFilePath, int insert)
 {
     char *p = u8(sFilePath), line[8192];
     FILE *f = fopen(p, "r");
@@ -1350,13 +1401,13 @@ static int read_file(const uint16_t *sFilePath, int under)
         while (id >= cap) { map = realloc(map, 2 * cap * sizeof(int)); memset(map + cap, 0, cap * sizeof(int)); cap *= 2; }
         if (id == 0) { map[0] = 0; parent = -1; }
         else {
-            parent = a[1] == 0 ? under : (a[1] < cap ? map[a[1]] : -1);
+            parent = a[1] == 0 ? 0 : (a[1] < cap ? map[a[1]] : -1);
             int nid = new_obj(parent, a[2]);
             if (nid < 0) { ok = FALSE; break; }
-            if (id != nid && !get(id) && under == 0) { OblanorChangeId(nid, id); nid = id; }
+            if (id != nid && !get(id)) { OblanorChangeId(nid, id); nid = id; }
             map[id] = nid;
         }
-        Obj *o = &DB->o[map[id]];
+        Obj scratch = { 0 }, *o = id == 0 && insert ? &scratch : &DB->o[map[id]];
         o->level = a[3]; o->mode = a[4]; o->status = a[5]; o->mark = a[6]; o->hasCol = a[7];
         for (int i = 0; i < 4; i++) o->col[i] = a[8 + i];
         double fr[12];
@@ -1368,16 +1419,17 @@ static int read_file(const uint16_t *sFilePath, int under)
         for (int i = 0; i < a[13]; i++) ok = ok && fscanf(f, "%lf", &o->num[i]) == 1;
         fgets(line, sizeof line, f);
         char *v;
-        if ((v = read_tag(f, "name", line, sizeof line)) && *v) set_str(&o->name, v);
-        if ((v = read_tag(f, "text", line, sizeof line)) && *v) set_str(&o->text, v);
+        if ((v = read_tag(f, "name", line, sizeof line)) && *v) set_str(&o->name, unescape(v));
+        if ((v = read_tag(f, "text", line, sizeof line)) && *v) set_str(&o->text, unescape(v));
         for (int i = 0; i < a[14] && fgets(line, sizeof line, f); i++) {
             line[strcspn(line, "\r\n")] = 0;
             char *eq = strchr(line, '=');
             if (!eq) continue;
             *eq = 0;
             o->info = realloc(o->info, (o->ninfo + 1) * sizeof(Info));
-            o->info[o->ninfo].key = strdup(line); o->info[o->ninfo++].val = strdup(eq + 1);
+            o->info[o->ninfo].key = strdup(line); o->info[o->ninfo++].val = strdup(unescape(eq + 1));
         }
+        obj_free(&scratch);
     }
     fclose(f); free(map);
     return ok;
@@ -1388,7 +1440,7 @@ int32_t OblanorOpenFile(const uint16_t *sFilePath)
     OblanorNewFile();
     int m = DB->modEnabled;
     DB->modEnabled = 0;
-    int ok = read_file(sFilePath, 0);
+    int ok = read_file(sFilePath, FALSE);
     DB->modEnabled = m;
     if (!ok) { OblanorNewFile(); return FALSE; }
     int p = OblanorGetFirstPart(0);
@@ -1397,7 +1449,7 @@ int32_t OblanorOpenFile(const uint16_t *sFilePath)
     DB->modified = 0;
     return TRUE;
 }
-int32_t OblanorInsertFile(const uint16_t *sFilePath) { ensure_db(); int ok = read_file(sFilePath, 0); if (ok) touch(); return ok; }
+int32_t OblanorInsertFile(const uint16_t *sFilePath) { ensure_db(); int ok = read_file(sFilePath, TRUE); if (ok) touch(); return ok; }
 int32_t OblanorSaveFile(const uint16_t *sFilePath, int32_t nFlag)
 {
     ensure_db();
@@ -1419,9 +1471,9 @@ int32_t OblanorSaveObjToFile(int32_t nIdsCount, int32_t *nIds, const uint16_t *s
     fprintf(f, "BelriZo-stand-in project 1\n");
     fprintf(f, "obj 0 -1 %d 1 1 1 0 0 0 0 0 0 0 0 0\n0 0 0 1 0 0 0 1 0 0 0 1\nname=\ntext=\n", GT_GROUP);
     fclose(f);
-    int tmp = new_obj(0, GT_GROUP), ok = TRUE;
     int m = DB->modEnabled;
     DB->modEnabled = 0;
+    int tmp = new_obj(0, GT_GROUP), ok = TRUE;
     for (int i = 0; i < nIdsCount; i++) copy_rec(nIds[i], tmp, POS_LAST_SON, 1);
     p = u8(sFilePath); f = fopen(p, "a"); free(p);
     for (int c = DB->o[tmp].first; f && c >= 0; c = DB->o[c].next) { DB->o[c].parent = 0; write_obj(f, c); DB->o[c].parent = tmp; }
@@ -1645,8 +1697,39 @@ int32_t OblanorCreateCurveBezier(int32_t nParentId, int32_t nNumCtrlPts, double 
 {
     if (nNumCtrlPts < 1) return -1;
     int id = new_obj(nParentId, GT_CRV_BEZ);
-    for (int i = 0; id >= 0 && i <= nNumCtrlPts; i++) add_pnt(id, dData + 4 * i, nRefType), add_num(id, dData[4 * i + 3]);
+    for (int i = 0; id >= 0 && i <= nNumCtrlPts; i++) add_pnt(id, dData + 3 * i, nRefType);
     return id;
+}
+/* a composite curve holds its curves' points, global where they are read, in order */
+static int is_curve(int id) { Obj *o = get(resolve(id)); return o && o->type >= GT_CRV_LINE && o->type < GT_SRF_MESH; }
+static void compo_add(int id, int c, int atEnd)
+{
+    int n0 = DB->o[id].npts, k = DB->o[c].npts;
+    double g[12], p[3];
+    glob_frame(DB->o[c].parent, g);
+    for (int i = 0; i < k; i++) { memcpy(p, DB->o[c].pts + 3 * i, 24); pnt_to_glob(p, g); add_pnt(id, p, RT_GLOB); }
+    if (!atEnd) {   /* the new points go before the old ones */
+        double *t = malloc(24 * (n0 + k) + 24), *q = DB->o[id].pts;
+        memcpy(t, q + 3 * n0, 24 * k); memcpy(t + 3 * k, q, 24 * n0);
+        free(q); DB->o[id].pts = t;
+    }
+}
+int32_t OblanorCreateCurveCompo(int32_t nParentId, int32_t nCrvIdCount, int32_t *nCrvId, int32_t bCrvErase)
+{
+    for (int i = 0; i < nCrvIdCount; i++) if (!is_curve(nCrvId[i])) return -1;
+    int id = nCrvIdCount > 0 ? new_obj(nParentId, GT_CRV_COMPO) : -1;
+    for (int i = 0; id >= 0 && i < nCrvIdCount; i++) compo_add(id, resolve(nCrvId[i]), TRUE);
+    for (int i = 0; id >= 0 && bCrvErase && i < nCrvIdCount; i++) OblanorErase(nCrvId[i]);
+    return id;
+}
+int32_t OblanorAddCurveCompoCurve(int32_t nId, int32_t nAddCrvId, int32_t bEraseOrig, int32_t bEndVsStart)
+{
+    Obj *o = get(resolve(nId));
+    if (!o || o->type != GT_CRV_COMPO || !is_curve(nAddCrvId) || resolve(nAddCrvId) == resolve(nId)) return FALSE;
+    compo_add(resolve(nId), resolve(nAddCrvId), bEndVsStart);
+    if (bEraseOrig) OblanorErase(nAddCrvId);
+    touch();
+    return TRUE;
 }
 static int text_obj(int nParentId, double *ptP, const uint16_t *sText, double dH, int nRefType)
 {
@@ -1660,6 +1743,7 @@ int32_t OblanorCreateTextEx(int32_t nParentId, double *ptP, double dAngRotDeg, c
 int32_t OblanorCreateTextAdv(int32_t nParentId, double *ptP, double dAngRotDeg, const uint16_t *sText, const uint16_t *sFont, int32_t nW, int32_t bItalic, double dH, double dRat, double dAddAdv, int32_t nInsPos, int32_t nRefType)
 { return text_obj(nParentId, ptP, sText, dH, nRefType); }
 int32_t OblanorTextGetContent(int32_t nId, void **pString) { Obj *o = get(resolve(nId)); if (pString) *pString = NULL; return o && o->type == GT_EXT_TEXT && put_str(pString, o->text); }
+int32_t OblanorTextGetHeight(int32_t nId, double *dH) { Obj *o = get(resolve(nId)); if (!o || o->type != GT_EXT_TEXT || o->nnum < 1) return FALSE; *dH = o->num[0]; return TRUE; }
 static int dim(int id, const uint16_t *sText) { if (id >= 0) set_text(id, sText); return id; }
 int32_t OblanorCreateAlignedDimension(int32_t nParentId, double *ptP1, double *ptP2, double *ptDim, const uint16_t *sText, int32_t nRefType)
 { return dim(create(nParentId, GT_EXT_DIMENSION, nRefType, 3, ptP1, ptP2, ptDim), sText); }

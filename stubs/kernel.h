@@ -580,6 +580,7 @@ int32_t OblanorModifyCurveExtrusion(int32_t nId, double *VtExtr, int32_t nRefTyp
 int32_t OblanorModifyCurveStartPoint(int32_t nId, double *PtStart, int32_t nRefType);
 int32_t OblanorModifyCurveThickness(int32_t nId, double dTh);
 int32_t OblanorModifyRawPart(int32_t nRawId, double *ptOrig, double dLength, double dWidth, double dHeight, int32_t *Color);
+int32_t OblanorModifyRawPart2(int32_t nRawId, int32_t nCrvId, double dOverMat, double dHeight, int32_t *Color);
 int32_t OblanorModifyRawPartHeight(int32_t nRawId, double dHeight);
 int32_t OblanorModifyRawPartSize(int32_t nRawId, double dLength, double dWidth, double dHeight);
 int32_t OblanorModifyText(int32_t nId, const uint16_t *sText);

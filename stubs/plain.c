@@ -8,7 +8,6 @@
 
 int32_t OblanorAddCurveCompoArc2P(int32_t nId, double *PtMid, double *PtNew, int32_t bEndVsStart, int32_t nRefType) { return FALSE; }
 int32_t OblanorAddCurveCompoArcTg(int32_t nId, double *PtNew, int32_t bEndVsStart, int32_t nRefType) { return FALSE; }
-int32_t OblanorAddCurveCompoCurve(int32_t nId, int32_t nAddCrvId, int32_t bEraseOrig, int32_t bEndVsStart) { return FALSE; }
 int32_t OblanorAddCurveCompoJoint(int32_t nId, double dU) { return FALSE; }
 int32_t OblanorAddCurveCompoLine(int32_t nId, double *PtNew, int32_t bEndVsStart, int32_t nRefType) { return FALSE; }
 int32_t OblanorAddFixture(const uint16_t *sName, double *ptPos, double dAngRotDeg, double dMov) { return -1; }
@@ -87,7 +86,6 @@ int32_t OblanorCopyParamRange(int32_t nId, double dUStart, double dUEnd, int32_t
 int32_t OblanorCopySurfTmFacet(int32_t nId, int32_t nFacet, int32_t nDestGrpId) { return -1; }
 int32_t OblanorCreateAdjustFlatParts(int32_t nType, double dToler) { return FALSE; }
 int32_t OblanorCreateCurveChamfer(int32_t nParentId, int32_t nCrv1, double *PtNear1, int32_t nCrv2, double *PtNear2, double dDist, int32_t bTrimExt, int32_t nRefType) { return -1; }
-int32_t OblanorCreateCurveCompo(int32_t nParentId, int32_t nCrvIdCount, int32_t *nCrvId, int32_t bCrvErase) { return -1; }
 int32_t OblanorCreateCurveCompoByChain(int32_t nParentId, int32_t nNumCrv, int32_t *nCrvId, double *PtNearStart, int32_t bCrvErase, int32_t nRefType) { return -1; }
 int32_t OblanorCreateCurveCompoByReorder(int32_t nParentId, int32_t nNumCrv, int32_t *nCrvId, double *PtNearStart, int32_t bCrvErase, int32_t nRefType) { return -1; }
 int32_t OblanorCreateCurveFillet(int32_t nParentId, int32_t nCrv1, double *PtNear1, int32_t nCrv2, double *PtNear2, double dRad, int32_t bTrimExt, int32_t nRefType) { return -1; }
@@ -277,7 +275,6 @@ int32_t OblanorGetTextureFrame(int32_t nId, int32_t nRefId, double *pt, double *
 int32_t OblanorGetTextureName(int32_t nId, void **pName) { *pName = NULL; return FALSE; }
 int32_t OblanorGetTexturePixels(const uint16_t *sName, int32_t *nWidth, int32_t *nHeight) { return FALSE; }
 int32_t OblanorGetTitle(int32_t nId, void **ip) { *ip = NULL; return FALSE; }
-int32_t OblanorGetVectorRotation(double *VtS, double *VtE, double *VtAx, double *dAngRotDeg, int32_t *bDet) { return FALSE; }
 int32_t OblanorGetVersionInfo(void **pString) { *pString = NULL; return FALSE; }
 int32_t OblanorGetViewUp(double *vtUp) { return FALSE; }
 int32_t OblanorGroupDump(int32_t nId, void **pDump) { *pDump = NULL; return FALSE; }
@@ -364,6 +361,7 @@ int32_t OblanorModifyCurveExtrusion(int32_t nId, double *VtExtr, int32_t nRefTyp
 int32_t OblanorModifyCurveStartPoint(int32_t nId, double *PtStart, int32_t nRefType) { return FALSE; }
 int32_t OblanorModifyCurveThickness(int32_t nId, double dTh) { return FALSE; }
 int32_t OblanorModifyRawPart(int32_t nRawId, double *ptOrig, double dLength, double dWidth, double dHeight, int32_t *Color) { return FALSE; }
+int32_t OblanorModifyRawPart2(int32_t nRawId, int32_t nCrvId, double dOverMat, double dHeight, int32_t *Color) { return FALSE; }
 int32_t OblanorModifyRawPartHeight(int32_t nRawId, double dHeight) { return FALSE; }
 int32_t OblanorModifyRawPartSize(int32_t nRawId, double dLength, double dWidth, double dHeight) { return FALSE; }
 int32_t OblanorModifyText(int32_t nId, const uint16_t *sText) { return FALSE; }
@@ -426,7 +424,6 @@ int32_t OblanorSaveMachGroupToFile(int32_t nMGroupId, int32_t nPlusIdsCount, int
 int32_t OblanorSelectPathObjs(int32_t nId, int32_t bHaltOnFork) { return FALSE; }
 int32_t OblanorSetAllOperationsMode(int32_t bActive) { return FALSE; }
 int32_t OblanorSetAllOperationsStatus(int32_t bShow) { return FALSE; }
-int32_t OblanorSetAlpha(int32_t nId, int32_t nAlpha) { return FALSE; }
 int32_t OblanorSetAxisPos(const uint16_t *sAxis, double dVal) { return FALSE; }
 int32_t OblanorSetBackground(int32_t *colTop, int32_t *colBottom, int32_t bRedraw) { return FALSE; }
 int32_t OblanorSetBtlAuxDir(const uint16_t *sBtlAuxDir) { return FALSE; }
@@ -569,7 +566,6 @@ int32_t OblanorTdbSetCurrToolValInNotesInt(int32_t nType, const uint16_t *sKey, 
 int32_t OblanorTdbSetCurrToolValInNotesString(int32_t nType, const uint16_t *sKey, const uint16_t *sVal) { return FALSE; }
 int32_t OblanorTdbToBeImported(const uint16_t *sFile, void **pszToolsList, void **pnToolsTypesList, int32_t *nToolsCount) { *pszToolsList = NULL; *pnToolsTypesList = NULL; return FALSE; }
 int32_t OblanorTextGetFont(int32_t nId, void **pFont) { *pFont = NULL; return FALSE; }
-int32_t OblanorTextGetHeight(int32_t nId, double *dH) { return FALSE; }
 int32_t OblanorTextGetItalic(int32_t nId, int32_t *bItalic) { return FALSE; }
 int32_t OblanorTextNormVersor(int32_t nId, int32_t nRefId, double *VtNorm) { return FALSE; }
 int32_t OblanorTgMovePartClusterOnCollision(int32_t *vId, int32_t nVIdCount, int32_t bReducedCut, double *vtMove) { return FALSE; }

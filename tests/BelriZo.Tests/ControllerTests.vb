@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Windows.Forms
 
 ''' <summary>
 ''' The Controller driven as the example drives it: commands through ExecuteCommand, typed input
@@ -154,6 +155,90 @@ Public Class ControllerTests
         Assert.True(m_Controller.ExecuteCommand(Controller.CMD.ANGULARDIMENSION))
         m_Controller.Done("5,5,0")
         Assert.Equal("15,5,0", sShown)
+    End Sub
+
+    <Fact>
+    Public Sub CurveToArcKeepsTheLineIdAndNewProjectLives()
+        Dim nLine As Integer = Line2P("0,0,0", "10,0,0")
+        m_Controller.MouseSelectedObj(nLine, True)
+        Assert.True(m_Controller.ExecuteCommand(Controller.CMD.CURVETOARC))
+        m_Controller.Done("0,0,0")
+        m_Controller.Done("5,3,0")
+        Assert.Equal(GDB_TY.CRV_ARC, OblanorGetType(nLine))
+        Assert.Equal("0.000,0.000,0.000;10.000,0.000,0.000", EndPoints(nLine))
+        OblanorResetModified()
+        Assert.True(m_Controller.NewProject(True))
+        Assert.False(OblanorExistsObj(nLine))
+    End Sub
+
+    <Fact>
+    Public Sub CurveBezierRunsFromTheTypedStartToTheTypedEnd()
+        Assert.True(m_Controller.ExecuteCommand(Controller.CMD.CURVEBEZIER))
+        For Each sText As String In {"0,0,0", "90", "10,0,0", "90", "0.5,0.5"}
+            m_Controller.Done(sText)
+        Next
+        Dim nCurve As Integer = OblanorGetLastInGroup(OblanorGetCurrLayer())
+        Assert.Equal(GDB_TY.CRV_BEZ, OblanorGetType(nCurve))
+        Assert.Equal("0.000,0.000,0.000;10.000,0.000,0.000", EndPoints(nCurve))
+    End Sub
+
+    <Fact>
+    Public Sub ChangeColorColoursTheSelection()
+        Dim nLine As Integer = Line2P("0,0,0", "10,0,0")
+        m_Controller.MouseSelectedObj(nLine, True)
+        Dim colLine As Color3d
+        Assert.False(OblanorGetColor(nLine, colLine))
+        ' the colour dialog is closed with OK as soon as it shows
+        Dim tmrOk As New Timer With {.Interval = 50}
+        AddHandler tmrOk.Tick, Sub() PressOk(tmrOk)
+        tmrOk.Start()
+        Assert.True(m_Controller.ExecuteCommand(Controller.CMD.CHANGECOLOR))
+        Assert.True(OblanorGetColor(nLine, colLine))
+    End Sub
+
+    Private Shared Sub PressOk(tmrOk As Timer)
+        For Each frm As Form In Application.OpenForms
+            Dim btnOk As Button = FindOk(frm)
+            If btnOk IsNot Nothing Then
+                tmrOk.Stop()
+                btnOk.PerformClick()
+                Return
+            End If
+        Next
+    End Sub
+
+    Private Shared Function FindOk(ctl As Control) As Button
+        For Each ctlChild As Control In ctl.Controls
+            If TypeOf ctlChild Is Button AndAlso ctlChild.Text = "OK" Then Return CType(ctlChild, Button)
+            Dim btnOk As Button = FindOk(ctlChild)
+            If btnOk IsNot Nothing Then Return btnOk
+        Next
+        Return Nothing
+    End Function
+
+    <Fact>
+    Public Sub RotateByTwoTypedPoints()
+        Dim nLine As Integer = Line2P("10,0,0", "20,0,0")
+        m_Controller.MouseSelectedObj(nLine, True)
+        Assert.True(m_Controller.ExecuteCommand(Controller.CMD.ROTATE))
+        For Each sText As String In {"0,0,0", "10,0,0", "-10,0,0"}
+            m_Controller.Done(sText)
+        Next
+        Assert.Equal("-10.000,0.000,0.000;-20.000,0.000,0.000", EndPoints(nLine))
+    End Sub
+
+    <Fact>
+    Public Sub ContinueJoinsTheLinesInOneCompositeCurve()
+        m_Controller.SetContinue()
+        Assert.True(m_Controller.ExecuteCommand(Controller.CMD.LINE2P))
+        For Each sText As String In {"0,0,0", "10,0,0", "10,5,0"}
+            m_Controller.Done(sText)
+        Next
+        m_Controller.ResetStatus()
+        Dim nCompo As Integer = OblanorGetFirstInGroup(OblanorGetCurrLayer())
+        Assert.Equal(GDB_TY.CRV_COMPO, OblanorGetType(nCompo))
+        Assert.Equal(GDB_ID_NULL, OblanorGetNext(nCompo))
+        Assert.Equal("0.000,0.000,0.000;10.000,5.000,0.000", EndPoints(nCompo))
     End Sub
 
 End Class
