@@ -20,7 +20,12 @@ Public Class MainForm
     Private WithEvents m_txtInput As New TextBox
     Private WithEvents m_chkInput As New CheckBox
     Private WithEvents m_cboInput As New ComboBox
+    Private ReadOnly m_chkContinue As New CheckBox With {.Text = "Continue", .AutoSize = True}
     Private ReadOnly m_lblStatus As New ToolStripStatusLabel
+    Private ReadOnly m_lblResult As New ToolStripStatusLabel
+    Private ReadOnly m_lblCursor As New ToolStripStatusLabel
+    ' True while the host itself writes the input box, so that only typed text goes to Show
+    Private m_bHostText As Boolean
 
     Public Sub New()
         Text = "BelriZo example"
@@ -45,11 +50,11 @@ Public Class MainForm
         m_cboInput.DropDownStyle = ComboBoxStyle.DropDownList
         m_cboInput.Visible = False
         Dim pnlInput As New FlowLayoutPanel With {.Dock = DockStyle.Bottom, .Height = 32}
-        pnlInput.Controls.AddRange({m_cboCommand, m_lblInput, m_txtInput, m_chkInput, m_cboInput})
+        pnlInput.Controls.AddRange({m_cboCommand, m_chkContinue, m_lblInput, m_txtInput, m_chkInput, m_cboInput})
         AddHandler m_cboCommand.SelectionChangeCommitted, AddressOf Command_Chosen
 
         Dim stsStatus As New StatusStrip
-        stsStatus.Items.Add(m_lblStatus)
+        stsStatus.Items.AddRange({m_lblStatus, m_lblResult, m_lblCursor})
 
         Controls.AddRange({m_Scene, m_gbLookFrom, pnlInput, pnlTools, stsStatus})
     End Sub
@@ -76,6 +81,19 @@ Public Class MainForm
         AddHandler m_Scene.OnMouseSelectedPoint, Sub(s, ptP, nSep, nId) m_Controller.MouseSelectedPoint(ptP, nSep, nId, True)
         AddHandler m_Scene.OnMouseMoveSelPoint, Sub(s, ptP) m_Controller.MouseMoveInSelectionPoint(ptP)
         AddHandler m_Scene.OnMousePointFromSelection, Sub(s, nId, ptP, nAux) m_Controller.SetPointFromSelection(nId, ptP, nAux)
+        ' what the Scene and the Controller report for the host goes to the status line
+        AddHandler m_Scene.OnShowDistance, Sub(s, sText) m_lblResult.Text = sText
+        AddHandler m_Scene.OnCursorPos, Sub(s, sText) m_lblCursor.Text = sText
+        AddHandler m_Scene.OnMouseAnalyzed, Sub(s, nId) m_lblResult.Text = "Analyzed: " & nId
+        AddHandler m_Scene.OnCloseAnalyze, Sub(s) m_tsInfo.btnAnalyze.Checked = False
+        AddHandler m_Scene.OnCloseGetDist, Sub(s) m_tsInfo.btnGetDist.Checked = False
+        AddHandler m_Controller.OnExecutedScript, Sub(s, sFile, bOk, sErr) m_lblResult.Text = If(bOk, sFile & ": ok", sErr)
+        AddHandler m_Controller.OnOpenProject, Sub(s, sFile, bOk) ShowOutcome("Open", sFile, bOk)
+        AddHandler m_Controller.OnSavedProject, Sub(s, sFile, bOk) ShowOutcome("Save", sFile, bOk)
+        AddHandler m_Controller.OnImportedProject, Sub(s, sFile, bOk) ShowOutcome("Import", sFile, bOk)
+        AddHandler m_Controller.OnExportedProject, Sub(s, sFile, bOk) ShowOutcome("Export", sFile, bOk)
+        m_Controller.SetUseCustomColors(True, "Colors", "Custom")
+        m_Controller.SetCommandLog(True, Path.GetTempPath(), "BelriZo.Example.cmd.log")
         m_Controller.NewProject(True)
     End Sub
 
@@ -93,8 +111,20 @@ Public Class MainForm
 
     Private Sub Command_Chosen(sender As Object, e As EventArgs)
         Dim nCmd As Controller.CMD = CType([Enum].Parse(GetType(Controller.CMD), CStr(m_cboCommand.SelectedItem)), Controller.CMD)
-        ' DELETE erases what the host names: here, the selection
-        If nCmd = Controller.CMD.DELETE Then m_Controller.SetLastInteger(GDB_ID.SEL)
+        ' The commands that act on what the host names take it from the input box: its text, and
+        ' its integer value or -1 (none); DELETE erases the selection when no id is typed.
+        Dim sTarget As String = m_txtInput.Text
+        Dim nTarget As Integer
+        If Not Integer.TryParse(sTarget, nTarget) Then nTarget = If(nCmd = Controller.CMD.DELETE, GDB_ID.SEL, -1)
+        Select Case nCmd
+            Case Controller.CMD.EXECLINE, Controller.CMD.GRID, Controller.CMD.SETCURRPARTLAYER, Controller.CMD.SELECTPARTLAYEROBJ,
+                 Controller.CMD.DESELECTPARTLAYEROBJ, Controller.CMD.RELOCATEPARTLAYEROBJ, Controller.CMD.COPYPARTLAYEROBJ,
+                 Controller.CMD.SHOW, Controller.CMD.HIDE, Controller.CMD.SETNAME, Controller.CMD.SETINFO,
+                 Controller.CMD.SELECTGROUP, Controller.CMD.CHANGESTATUS, Controller.CMD.DELETE
+                m_Controller.SetLastString(sTarget)
+                m_Controller.SetLastInteger(nTarget)
+        End Select
+        If m_chkContinue.Checked Then m_Controller.SetContinue()
         m_Controller.ExecuteCommand(nCmd)
         m_txtInput.Focus()
     End Sub
@@ -106,11 +136,15 @@ Public Class MainForm
         m_chkInput.Visible = sCheckLabel <> ""
         m_cboInput.Items.Clear()
         m_cboInput.Visible = bShowCombo
+        m_bHostText = True
         m_txtInput.Clear()
+        m_bHostText = False
     End Sub
 
     Private Sub m_Controller_SetInputBoxText(sText As String) Handles m_Controller.SetInputBoxText
+        m_bHostText = True
         m_txtInput.Text = sText
+        m_bHostText = False
         m_txtInput.SelectAll()
     End Sub
 
@@ -131,7 +165,7 @@ Public Class MainForm
     End Sub
 
     Private Sub m_txtInput_TextChanged(sender As Object, e As EventArgs) Handles m_txtInput.TextChanged
-        If m_txtInput.Focused Then m_Controller.Show(m_txtInput.Text)
+        If m_txtInput.Focused AndAlso Not m_bHostText Then m_Controller.Show(m_txtInput.Text)
     End Sub
 
     Private Sub m_chkInput_CheckedChanged(sender As Object, e As EventArgs) Handles m_chkInput.CheckedChanged
@@ -146,6 +180,10 @@ Public Class MainForm
 #Region "Status line"
     Private Sub m_Controller_OutputInfo(sender As Object, sText As String) Handles m_Controller.OutputInfo
         m_lblStatus.Text = sText
+    End Sub
+
+    Private Sub ShowOutcome(sWhat As String, sFile As String, bOk As Boolean)
+        m_lblResult.Text = sWhat & " " & sFile & If(bOk, ": ok", ": failed")
     End Sub
 
     Private Sub m_Controller_UpdateUI(sender As Object, bReloadUI As Boolean) Handles m_Controller.UpdateUI

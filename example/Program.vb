@@ -9,6 +9,7 @@ Public Module Program
         Dim sDir As String = AppDomain.CurrentDomain.BaseDirectory
         If Not OblanorInit(0, Path.Combine(Path.GetTempPath(), "BelriZo.Example.log")) Then Return
         OblanorLoadMessages(Path.Combine(sDir, "messages.txt"))
+        OblanorSetIniFile(Path.Combine(Path.GetTempPath(), "BelriZo.Example.ini"))
         Application.Run(New MainForm())
         OblanorExit()
     End Sub
