@@ -2,16 +2,16 @@ Imports System.IO
 Imports System.Windows.Forms
 
 ''' <summary>
-''' The Controller driven as the example drives it: commands through ExecuteCommand, typed input
-''' through Done, on a real Scene over the kernel's stand-in.
+''' A real Scene over the kernel's stand-in, joined to a Controller that has a new project with a
+''' part and a layer; lines are drawn as the example draws them, with typed points.
 ''' </summary>
-Public Class ControllerTests
+Public MustInherit Class SceneControllerTestBase
     Implements IDisposable
 
-    Private ReadOnly m_Scene As New Scene
-    Private ReadOnly m_Controller As New Controller
+    Protected ReadOnly m_Scene As New Scene
+    Protected ReadOnly m_Controller As New Controller
 
-    Public Sub New()
+    Protected Sub New()
         Assert.True(m_Scene.Init())
         m_Controller.SetScene(m_Scene)
         OblanorResetModified()
@@ -23,19 +23,28 @@ Public Class ControllerTests
         m_Scene.Dispose()
     End Sub
 
-    Private Function Line2P(sStart As String, sEnd As String) As Integer
+    Protected Function Line2P(sStart As String, sEnd As String) As Integer
         Assert.True(m_Controller.ExecuteCommand(Controller.CMD.LINE2P))
         m_Controller.Done(sStart)
         m_Controller.Done(sEnd)
         Return OblanorGetLastInGroup(OblanorGetCurrLayer())
     End Function
 
-    Private Shared Function EndPoints(nId As Integer) As String
+    Protected Shared Function EndPoints(nId As Integer) As String
         Dim ptS, ptE As Point3d
         Assert.True(OblanorStartPoint(nId, GDB_ID.ROOT, ptS))
         Assert.True(OblanorEndPoint(nId, GDB_ID.ROOT, ptE))
         Return ptS.ToString() & ";" & ptE.ToString()
     End Function
+
+End Class
+
+''' <summary>
+''' The Controller driven as the example drives it: commands through ExecuteCommand, typed input
+''' through Done.
+''' </summary>
+Public Class ControllerTests
+    Inherits SceneControllerTestBase
 
     <Fact>
     Public Sub NewPartAndNewLayerBecomeCurrent()

@@ -9,10 +9,7 @@ Imports System.Windows.Forms
 ''' pixel is 0.25 mm and the centre pixel (220, 220) is the origin, in the top view.
 ''' </summary>
 Public Class SceneMouseTests
-    Implements IDisposable
-
-    Private ReadOnly m_Scene As New Scene
-    Private ReadOnly m_Controller As New Controller
+    Inherits SceneControllerTestBase
 
     ''' <summary> Hands the Scene a left button event, as its window does. </summary>
     Private Sub Mouse(sHandler As String, nX As Integer, nY As Integer)
@@ -25,38 +22,19 @@ Public Class SceneMouseTests
     End Sub
 
     Public Sub New()
-        Assert.True(m_Scene.Init())
         m_Scene.Size = New Size(442, 442)
-        m_Controller.SetScene(m_Scene)
         AddHandler m_Scene.OnMouseSelectedObj, Sub(s, nId, bLast) m_Controller.MouseSelectedObj(nId, bLast)
         AddHandler m_Scene.OnMouseSelectedPoint, Sub(s, ptP, nSep, nId) m_Controller.MouseSelectedPoint(ptP, nSep, nId, True)
         AddHandler m_Scene.OnMousePointFromSelection, Sub(s, nId, ptP, nAux) m_Controller.SetPointFromSelection(nId, ptP, nAux)
-        Assert.True(m_Controller.NewProject(True))
         m_Scene.TopView()
         m_Scene.ZoomAll()
     End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        m_Scene.Terminate()
-        m_Scene.Dispose()
-    End Sub
-
-    Private Function Line2P(sStart As String, sEnd As String) As Integer
-        Assert.True(m_Controller.ExecuteCommand(Controller.CMD.LINE2P))
-        m_Controller.Done(sStart)
-        m_Controller.Done(sEnd)
-        Return OblanorGetLastInGroup(OblanorGetCurrLayer())
-    End Function
 
     Private Function ClickedLine(nX As Integer, nY As Integer) As String
         Assert.True(m_Controller.ExecuteCommand(Controller.CMD.LINE2P))
         Click(220, 220)
         Click(nX, nY)
-        Dim nLine As Integer = OblanorGetLastInGroup(OblanorGetCurrLayer())
-        Dim ptS, ptE As Point3d
-        Assert.True(OblanorStartPoint(nLine, GDB_ID.ROOT, ptS))
-        Assert.True(OblanorEndPoint(nLine, GDB_ID.ROOT, ptE))
-        Return ptS.ToString() & ";" & ptE.ToString()
+        Return EndPoints(OblanorGetLastInGroup(OblanorGetCurrLayer()))
     End Function
 
     <Fact>
