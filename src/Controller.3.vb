@@ -490,7 +490,7 @@ Partial Public Class Controller
         m_ptLast = ptP
     End Sub
     Public Sub SetLastVector3d(ByRef vtV As Vector3d)
-        m_vtCont = vtV
+        m_vtLast = vtV
     End Sub
     Public Sub SetLastDouble(ByVal dVal As Double)
         m_dLast = dVal
