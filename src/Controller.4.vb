@@ -832,6 +832,7 @@ Partial Public Class Controller
     ' se è parte o primo livello la imposto come corrente
     Dim nPid As Integer = OblanorGetParent(nGId)
     If (nPid = GDB_ID_NULL) Then
+      OblanorDisableCommandLogger()
       Return False
     ElseIf (nPid = GDB_ID_DB) Then
       OblanorSetCurrPartLayer(nGId, GDB_ID_NULL)
