@@ -269,6 +269,7 @@ Partial Public Class Controller
             End If
             nObjId = OblanorGetNextSelectedObj()
         End While
+        ReDim Preserve nIds(nN - 1)
         OblanorCreateSurfFlatRegion(GetCurrLayer(), nIds)
         DisableCommandLog()
         m_Scene.ResetStatus(True)
@@ -298,6 +299,7 @@ Partial Public Class Controller
                 End If
                 nObjId = OblanorGetNextSelectedObj()
             End While
+            ReDim Preserve nIds(nN - 1)
             OblanorCreateSurfTmByRegion(GetCurrLayer(), nIds, m_dStmEps)
         End If
         DisableCommandLog()
