@@ -889,6 +889,9 @@ Partial Public Module OblanorInterface
                     OblanorFreeMemory(pnMachiningsTypesList)
                 End If
             End If
+        Else
+            vsMachiningsNames = New String() {}
+            vnMachiningsTypes = New Integer() {}
         End If
         Return bOk
     End Function
@@ -924,6 +927,8 @@ Partial Public Module OblanorInterface
             ' A successful call that returns an empty string still yields a one-element array
             ' holding "".
             vsImported = Split(sImported, vbLf)
+        Else
+            vsImported = New String() {}
         End If
         Return bOk
     End Function
