@@ -562,6 +562,7 @@ Partial Public Module OblanorInterface
 
         ' Aggiunta di una Box globale
         Public Function Add(ByRef b3Box As BBox3d) As Boolean
+            If b3Box.IsEmpty() Then Return True
             Return (Add(b3Box.PtMin) And Add(b3Box.PtMax))
         End Function
 

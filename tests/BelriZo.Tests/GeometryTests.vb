@@ -47,6 +47,8 @@ Public Class BBoxTests
         Assert.False(b3Box.IsEmpty())
         b3Box.Add(New Point3d(4, 2, 3))
         Assert.Equal("1.000,2.000,-2.000,4.000,5.000,3.000", b3Box.ToString())
+        b3Box.Add(New BBox3d)
+        Assert.Equal("1.000,2.000,-2.000,4.000,5.000,3.000", b3Box.ToString())
     End Sub
 
     <Fact>
