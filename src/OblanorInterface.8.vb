@@ -769,7 +769,7 @@ Partial Public Module OblanorInterface
     End Sub
 
     ' Funzioni per ottenere centro pezzi per eseguire rotazioni con utensile alzato
-    Public Function OblanorGetPartClusterCenterGlob(vId() As Integer, ptCen As Point3d, ByRef dRotAngDeg As Double) As Boolean
+    Public Function OblanorGetPartClusterCenterGlob(vId() As Integer, ByRef ptCen As Point3d, ByRef dRotAngDeg As Double) As Boolean
         If IntPtr.Size = 4 Then
             Return OblanorGetPartClusterCenterGlob_32(vId, vId.Count, ptCen)
         Else
