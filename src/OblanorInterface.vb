@@ -135,14 +135,14 @@ Partial Public Module OblanorInterface
     End Function
 
     ''' <summary>
-    ''' Origins only need to match within 0.001. Each axis pair must pass IsZero on its difference,
+    ''' Origins only need to match within 0.001. Each axis pair must pass IsSmall on its difference,
     ''' so all four parts must agree for True.
     ''' </summary>
     Public Function AreSameFrameApprox(ByRef frRef1 As Frame3d, ByRef frRef2 As Frame3d) As Boolean
         Return AreSamePointApprox(frRef1.Orig(), frRef2.Orig()) AndAlso
-               AreSameVectorExact(frRef1.VersX(), frRef2.VersX()) AndAlso
-               AreSameVectorExact(frRef1.VersY(), frRef2.VersY()) AndAlso
-               AreSameVectorExact(frRef1.VersZ(), frRef2.VersZ())
+               AreSameVectorApprox(frRef1.VersX(), frRef2.VersX()) AndAlso
+               AreSameVectorApprox(frRef1.VersY(), frRef2.VersY()) AndAlso
+               AreSameVectorApprox(frRef1.VersZ(), frRef2.VersZ())
     End Function
 
     ''' <summary>
