@@ -1234,17 +1234,18 @@ Partial Public Class Scene
             Return llistTotal.Item(0)
         ElseIf llistTotal.Count > 1 Then
             ' otherwise ask user
-            Dim selMul As SelectMulti = New SelectMulti(llistTotal)
-            ' When several candidates remain, the user picks one in SelectMulti, placed 10 pixels
-            ' right of the click in screen coordinates. StartPosition must be Manual, or Location
-            ' is ignored.
-            selMul.StartPosition = FormStartPosition.Manual
-            Dim ptDlg As Point = PointToScreen(WinXY)
-            ptDlg.Offset(10, 0)
-            selMul.Location = ptDlg
-            If selMul.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                Return selMul.GetId()
-            End If
+            Using selMul As SelectMulti = New SelectMulti(llistTotal)
+                ' When several candidates remain, the user picks one in SelectMulti, placed 10 pixels
+                ' right of the click in screen coordinates. StartPosition must be Manual, or Location
+                ' is ignored.
+                selMul.StartPosition = FormStartPosition.Manual
+                Dim ptDlg As Point = PointToScreen(WinXY)
+                ptDlg.Offset(10, 0)
+                selMul.Location = ptDlg
+                If selMul.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    Return selMul.GetId()
+                End If
+            End Using
         End If
         ' -1 means that nothing was hit, every hit was refused, or the dialog was not closed with
         ' OK.
