@@ -722,9 +722,9 @@ Partial Public Class Scene
                         Dim dPhi As Double
                         Dim dThe As Double
                         Dim dMod As Double
-                        vtDist.ToSpherical(dPhi, dThe, dMod)
+                        vtDist.ToSpherical(dMod, dThe, dPhi)
                         stbDistance.Append(" φ=")
-                        stbDistance.Append(dMod.ToString("F2", CultureInfo.InvariantCulture))
+                        stbDistance.Append(dPhi.ToString("F2", CultureInfo.InvariantCulture))
                         stbDistance.Append(" θ=")
                         stbDistance.Append(dThe.ToString("F2", CultureInfo.InvariantCulture))
 
