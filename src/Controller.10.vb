@@ -173,7 +173,7 @@ Partial Public Class Controller
         End If
         ' invert della superfice
         EnableCommandLog()
-        OblanorInvertSurface(-2)
+        OblanorInvertSurface(GDB_ID.SEL)
         DisableCommandLog()
         ' riporto la scena in stato normale
         m_Scene.ResetStatus(True)
@@ -228,7 +228,7 @@ Partial Public Class Controller
             ' The new vertex position is the nearest vertex plus the displacement from the first
             ' to the last point; for example, a vertex at (10,0,0) with P1 (0,0,0) and last point
             ' (2,3,0) goes to (12,3,0).
-            OblanorSurfTmMoveVertex(nElem, nVertAlt, (ptPAlt + (m_ptLast - m_ptP1)).Loc(-3), -3, True)
+            OblanorSurfTmMoveVertex(nElem, nVertAlt, (ptPAlt + (m_ptLast - m_ptP1)).Loc(GDB_ID.GRID), GDB_RT.GRID, True)
             DisableCommandLog()
             OblanorDraw()
             ' ultimo utilizzo di transformazione
@@ -259,7 +259,7 @@ Partial Public Class Controller
             ' The preview moves the vertex on a copy placed in the drag group, so the selected
             ' surface stays unchanged until step 2 commits; the line from P1 to the current point
             ' shows the displacement.
-            OblanorSurfTmMoveVertex(OblanorCopyGlob(nElem, m_Scene.GetDragGroup, GDB_POS.LAST_SON), nVertAlt, ptPAlt + (m_ptLast - m_ptP1), 0, True)
+            OblanorSurfTmMoveVertex(OblanorCopyGlob(nElem, m_Scene.GetDragGroup, GDB_POS.LAST_SON), nVertAlt, ptPAlt + (m_ptLast - m_ptP1), GDB_RT.GLOB, True)
             OblanorSetGeoLine(m_ptP1, m_ptLast, True)
             OblanorDraw()
         End If
@@ -307,7 +307,7 @@ Partial Public Class Controller
             Dim nFacet As Integer = OblanorSurfTmFacetFromTria(nElem, nTria)
             ' Only the displacement from the first to the last point is passed, not a target
             ' position; P1 (1,1,0) and last point (4,1,0) shift the facet by (3,0,0).
-            OblanorSurfTmMoveFacet(nElem, nFacet, (m_ptLast - m_ptP1).Loc(-3), -3, True)
+            OblanorSurfTmMoveFacet(nElem, nFacet, (m_ptLast - m_ptP1).Loc(GDB_ID.GRID), GDB_RT.GRID, True)
             DisableCommandLog()
             OblanorDraw()
             ' ultimo utilizzo di transformazione
@@ -335,7 +335,7 @@ Partial Public Class Controller
             Dim nFacet As Integer = OblanorSurfTmFacetFromTria(nElem, nTria)
             ' The preview moves the facet on a copy in the drag group, and the line drawn from P1
             ' to the current point shows the displacement.
-            OblanorSurfTmMoveFacet(OblanorCopyGlob(nElem, m_Scene.GetDragGroup, GDB_POS.LAST_SON), nFacet, m_ptLast - m_ptP1, 0, True)
+            OblanorSurfTmMoveFacet(OblanorCopyGlob(nElem, m_Scene.GetDragGroup, GDB_POS.LAST_SON), nFacet, m_ptLast - m_ptP1, GDB_RT.GLOB, True)
             OblanorSetGeoLine(m_ptP1, m_ptLast, True)
             OblanorDraw()
         End If

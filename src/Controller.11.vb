@@ -200,7 +200,7 @@ Partial Public Class Controller
         End If
 
         Call EnableCommandLog()
-        Call OblanorSetColor(-2, cColor, False)
+        Call OblanorSetColor(GDB_ID.SEL, cColor, False)
         Call DisableCommandLog()
         Call m_Scene.ResetStatus(True)
         m_nStep = 0
@@ -224,7 +224,7 @@ Partial Public Class Controller
         End If
 
         Call EnableCommandLog()
-        Call OblanorResetColor(-2)
+        Call OblanorResetColor(GDB_ID.SEL)
         Call DisableCommandLog()
         Call m_Scene.ResetStatus(True)
         m_nStep = 0
@@ -263,7 +263,7 @@ Partial Public Class Controller
                 End If
 
                 Call EnableCommandLog()
-                Call OblanorSetAlpha(-2, m_nLast)
+                Call OblanorSetAlpha(GDB_ID.SEL, m_nLast)
                 Call DisableCommandLog()
                 Call m_Scene.ResetStatus(True)
                 m_nStep = 0
@@ -375,7 +375,7 @@ Partial Public Class Controller
 
                 Dim nCrv As Integer = OblanorGetLastSelectedObj()
                 Call EnableCommandLog()
-                Call OblanorTrimExtendCurveByLen(nCrv, m_dLast, m_ptP1.Loc(-3), GDB_RT.GRID)
+                Call OblanorTrimExtendCurveByLen(nCrv, m_dLast, m_ptP1.Loc(GDB_ID.GRID), GDB_RT.GRID)
                 Call DisableCommandLog()
                 Call m_Scene.ResetStatus(True)
                 m_dLastExtend = m_dLast
@@ -443,7 +443,7 @@ Partial Public Class Controller
         Call OblanorEndPoint(nDrag, ptEnd)
 
         ' se l'entità non è orizzontale
-        If Math.Abs(ptStart.Loc(-3).z - ptEnd.Loc(-3).z) > 0.1 Then
+        If Math.Abs(ptStart.Loc(GDB_ID.GRID).z - ptEnd.Loc(GDB_ID.GRID).z) > 0.1 Then
             Dim nTemp As Integer = OblanorCopy(nDrag, m_Scene.GetDragGroup(), GDB_POS.LAST_SON)
             Call OblanorProjectCurveOnPlane(nTemp, Point3d.ORIG, Vector3d.Z_AX, GDB_RT.GRID)
             bOk = OblanorCurveLengthAtPoint(nTemp, m_ptLast.Loc(nTemp), EXTEND_BIG_ADD, dLen)
@@ -496,7 +496,7 @@ Partial Public Class Controller
                 Dim nCurve As Integer = OblanorGetLastSelectedObj()
 
                 Call EnableCommandLog()
-                Call OblanorSplitCurveAtPoint(nCurve, m_ptLast.Loc(-3), GDB_RT.GRID)
+                Call OblanorSplitCurveAtPoint(nCurve, m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
                 Call OblanorDeselectObj(nCurve)
                 Call DisableCommandLog()
                 Call m_Scene.ResetStatus(True)
@@ -572,10 +572,10 @@ Partial Public Class Controller
 
                     ' The reference point is the start of the first selected curve, moved by its
                     ' start vector. Only that one curve is used, because the loop exits after it.
-                    Call OblanorStartPoint(nSel, -3, ptRef)
+                    Call OblanorStartPoint(nSel, GDB_ID.GRID, ptRef)
                     Dim vtVers As OblanorInterface.Vector3d = Nothing
                     ' If the start vector cannot be read, ptRef stays at the bare start point.
-                    If CBool(OblanorStartVector(nSel, -3, vtVers)) = False Then
+                    If CBool(OblanorStartVector(nSel, GDB_ID.GRID, vtVers)) = False Then
                         Exit While
                     End If
                     ptRef = ptRef + vtVers
@@ -587,7 +587,7 @@ Partial Public Class Controller
 
         Call EnableCommandLog()
         ' Not m_bLast is passed, so a set m_bLast gives False here.
-        Call OblanorCreateCurveCompoByChain(GetCurrLayer(), 1, New Integer() {-2}, ptRef, Not m_bLast, GDB_RT.GRID)
+        Call OblanorCreateCurveCompoByChain(GetCurrLayer(), 1, New Integer() {GDB_ID.SEL}, ptRef, Not m_bLast, GDB_RT.GRID)
         Call DisableCommandLog()
         Call m_Scene.ResetStatus(True)
         m_nStep = 0
@@ -672,7 +672,7 @@ Partial Public Class Controller
                 Dim nCurve As Integer = OblanorGetLastSelectedObj()
 
                 Call EnableCommandLog()
-                Call OblanorChangeClosedCurveStartPoint(nCurve, m_ptLast.Loc(-3), GDB_RT.GRID)
+                Call OblanorChangeClosedCurveStartPoint(nCurve, m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
                 Call OblanorDeselectObj(nCurve)
                 Call DisableCommandLog()
                 Call m_Scene.ResetStatus(True)
@@ -726,9 +726,9 @@ Partial Public Class Controller
                 ' With the check on, the extrusion is set to the grid Z axis before the thickness
                 ' is applied.
                 If m_bLast Then
-                    Call OblanorModifyCurveExtrusion(-2, Vector3d.Z_AX, GDB_RT.GRID)
+                    Call OblanorModifyCurveExtrusion(GDB_ID.SEL, Vector3d.Z_AX, GDB_RT.GRID)
                 End If
-                Call OblanorModifyCurveThickness(-2, m_dLast)
+                Call OblanorModifyCurveThickness(GDB_ID.SEL, m_dLast)
                 Call DisableCommandLog()
                 Call m_Scene.ResetStatus(True)
                 m_nStep = 0

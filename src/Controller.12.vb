@@ -712,11 +712,11 @@ Partial Public Class Controller
                         ' With copy enabled, each selected object is copied and only the copy is
                         ' moved; the originals stay in place.
                         Dim nIdCopy As Integer = DoCopyPartLayerObj(nIdSel, True)
-                        OblanorMove(nIdCopy, (m_ptLast - m_ptP1).Loc(-3), GDB_RT.GRID)
+                        OblanorMove(nIdCopy, (m_ptLast - m_ptP1).Loc(GDB_ID.GRID), GDB_RT.GRID)
                         nIdSel = OblanorGetNextSelectedObj()
                     Loop
                 Else
-                    OblanorMove(-2, (m_ptLast - m_ptP1).Loc(-3), GDB_RT.GRID)
+                    OblanorMove(GDB_ID.SEL, (m_ptLast - m_ptP1).Loc(GDB_ID.GRID), GDB_RT.GRID)
                 End If
                 DisableCommandLog()
 

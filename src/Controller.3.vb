@@ -328,8 +328,8 @@ Partial Public Class Controller
     ' il punto è impostato in globali, qui vado a scrivere nella coordinata locale
     Private Sub SetInputBoxPoint3d(ByVal ptVal As Point3d)
         ' Points are stored in global coordinates, so they are localised before display.
-        ' InputTextToLast applies the inverse Glob(-3) when reading them back.
-        ptVal = ptVal.Loc(-3) ' localizzo ptVal riferito al sistema corrente
+        ' InputTextToLast applies the inverse Glob(GDB_ID.GRID) when reading them back.
+        ptVal = ptVal.Loc(GDB_ID.GRID) ' localizzo ptVal riferito al sistema corrente
         ' 3 coordinate che preparo in stringa
         Dim sbAux As New System.Text.StringBuilder(128)
         sbAux.Append(DoubleToString(OblanorToUiUnits(ptVal.x), 4))
@@ -342,7 +342,7 @@ Partial Public Class Controller
     End Sub
     ' il vettore è impostato in globali, qui vado a scrivere nella coordinata locale
     Private Sub SetInputBoxVector3d(ByVal vtVal As Vector3d)
-        vtVal = vtVal.Loc(-3) ' localizzo vtVal riferito al sistema corrente
+        vtVal = vtVal.Loc(GDB_ID.GRID) ' localizzo vtVal riferito al sistema corrente
         ' 3 coordinate che preparo in stringa
         Dim sbAux As New System.Text.StringBuilder(128)
         ' Vector components get 6 decimals, points only 4.
@@ -394,7 +394,7 @@ Partial Public Class Controller
                     d3Val(2) = OblanorFromUiUnits(d3Val(2))
                     ' Text is in UI units and local coordinates; it is converted back to internal
                     ' units and global coordinates.
-                    m_ptLast = (New Point3d(d3Val(0), d3Val(1), d3Val(2))).Glob(-3)
+                    m_ptLast = (New Point3d(d3Val(0), d3Val(1), d3Val(2))).Glob(GDB_ID.GRID)
                     Return True
                 End If
             Case IBT.TY_VECTOR3D
@@ -403,7 +403,7 @@ Partial Public Class Controller
                     d3Val(0) = OblanorFromUiUnits(d3Val(0))
                     d3Val(1) = OblanorFromUiUnits(d3Val(1))
                     d3Val(2) = OblanorFromUiUnits(d3Val(2))
-                    m_vtLast = (New Vector3d(d3Val(0), d3Val(1), d3Val(2))).Glob(-3)
+                    m_vtLast = (New Vector3d(d3Val(0), d3Val(1), d3Val(2))).Glob(GDB_ID.GRID)
                     Return True
                 End If
             Case IBT.TY_DOUBLE_OR_POINT3d
@@ -414,7 +414,7 @@ Partial Public Class Controller
                     d3Val(0) = OblanorFromUiUnits(d3Val(0))
                     d3Val(1) = OblanorFromUiUnits(d3Val(1))
                     d3Val(2) = OblanorFromUiUnits(d3Val(2))
-                    m_ptLast = (New Point3d(d3Val(0), d3Val(1), d3Val(2))).Glob(-3)
+                    m_ptLast = (New Point3d(d3Val(0), d3Val(1), d3Val(2))).Glob(GDB_ID.GRID)
                     Return True
                 ElseIf TextToDouble(sText, m_dLast) Then
                     ' oppure un double

@@ -220,7 +220,7 @@ Partial Public Class Controller
 				EnableCommandLog()
 				Dim nId As Integer = DoCopyPartLayerObj(m_nLast)
 				' sposto la selezione
-				Dim vtMove As Vector3d = (m_ptLast - m_ptP1).Loc(-3)
+				Dim vtMove As Vector3d = (m_ptLast - m_ptP1).Loc(GDB_ID.GRID)
 				OblanorMove(nId, vtMove, GDB_RT.GRID)
 				DisableCommandLog()
 				OblanorDraw()
@@ -305,7 +305,7 @@ Partial Public Class Controller
 		' solo al primo step
 		If m_nStep <> 0 Then Return False
 		' tutto ?
-		If m_nLast = -2 Then
+		If m_nLast = GDB_ID.SEL Then
 			' per tutte le curve selezionate
 			Dim nId As Integer = OblanorGetFirstSelectedObj()
 			Do While nId <> -1
@@ -501,9 +501,9 @@ Partial Public Class Controller
 				m_Scene.ResetStatus(False)
 				' creo oggetto nella scena
 				EnableCommandLog()
-				' The commit converts with Loc(-3) and GDB_RT.GRID, while the preview uses the
+				' The commit converts with Loc(GDB_ID.GRID) and GDB_RT.GRID, while the preview uses the
 				' same point with GDB_RT.GLOB. Keep both in step when changing coordinates.
-				Dim nId As Integer = OblanorCreateGeoPoint(GetCurrLayer(), m_ptLast.Loc(-3), GDB_RT.GRID)
+				Dim nId As Integer = OblanorCreateGeoPoint(GetCurrLayer(), m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
 				' The continuation point changes only on success, so the next point, vector, frame
 				' or line suggests it.
 				If nId <> -1 Then m_ptCont = m_ptLast
@@ -584,7 +584,7 @@ Partial Public Class Controller
 				m_Scene.ResetStatus(False)
 				' creo oggetto nella scena
 				EnableCommandLog()
-				Dim nId As Integer = OblanorCreateGeoVector(GetCurrLayer(), m_vtLast.Loc(-3), m_ptP1.Loc(-3), GDB_RT.GRID)
+				Dim nId As Integer = OblanorCreateGeoVector(GetCurrLayer(), m_vtLast.Loc(GDB_ID.GRID), m_ptP1.Loc(GDB_ID.GRID), GDB_RT.GRID)
 				If nId <> -1 Then
 					m_ptCont = m_ptP1
 					m_vtCont = m_vtLast
@@ -649,7 +649,7 @@ Partial Public Class Controller
 				' creo oggetto nella scena
 				EnableCommandLog()
 				Dim nLayId As Integer = GetCurrLayer()
-				Dim ofNewFrame As New Frame3d(m_ptLast.Loc(-3))
+				Dim ofNewFrame As New Frame3d(m_ptLast.Loc(GDB_ID.GRID))
 				Dim nId As Integer = OblanorCreateGeoFrame(nLayId, ofNewFrame, GDB_RT.GRID)
 				If nId <> -1 Then m_ptCont = m_ptLast
 				DisableCommandLog()
@@ -744,7 +744,7 @@ Partial Public Class Controller
 				' creo linea nella scena
 				m_Scene.ResetStatus(False)
 				EnableCommandLog()
-				Dim nId As Integer = OblanorCreateLineEx(GetCurrLayer(), m_ptP1.Loc(-3), m_sepP1, m_nIdP1, m_ptLast.Loc(-3), m_sepLast, m_nIdLast, GDB_RT.GRID)
+				Dim nId As Integer = OblanorCreateLineEx(GetCurrLayer(), m_ptP1.Loc(GDB_ID.GRID), m_sepP1, m_nIdP1, m_ptLast.Loc(GDB_ID.GRID), m_sepLast, m_nIdLast, GDB_RT.GRID)
 				' se attivato inserimento continuo
 				If m_bContinue And nId <> -1 Then
 					' se non ancora iniziata composita
@@ -911,7 +911,7 @@ Partial Public Class Controller
 				' creo linea nella scena
 				m_Scene.ResetStatus(False)
 				EnableCommandLog()
-				Dim nId As Integer = OblanorCreateLinePDL(GetCurrLayer(), m_ptP1.Loc(-3), m_dPrev, m_dLast, GDB_RT.GRID)
+				Dim nId As Integer = OblanorCreateLinePDL(GetCurrLayer(), m_ptP1.Loc(GDB_ID.GRID), m_dPrev, m_dLast, GDB_RT.GRID)
 				DisableCommandLog()
 				If nId <> -1 Then
 					' memorizzo punto e direzione di continuazione
@@ -949,11 +949,11 @@ Partial Public Class Controller
 		If m_nStep = 2 Then
 			nId = OblanorGetFirstInGroup(m_Scene.GetDragGroup())
 			If nId = -1 Then
-				OblanorCreateLinePDL(m_Scene.GetDragGroup(), m_ptP1.Loc(-3), m_dLast, m_dAux, GDB_RT.GRID)
+				OblanorCreateLinePDL(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), m_dLast, m_dAux, GDB_RT.GRID)
 			Else
 				' FromPolar(1, angle) gives a unit vector in the grid plane, so the end point lies
 				' exactly m_dAux from the start.
-				Dim ptOld As Point3d = m_ptP1.Loc(-3) + Vector3d.FromPolar(1, m_dLast) * m_dAux
+				Dim ptOld As Point3d = m_ptP1.Loc(GDB_ID.GRID) + Vector3d.FromPolar(1, m_dLast) * m_dAux
 				OblanorModifyCurveEndPoint(nId, ptOld, GDB_RT.GRID)
 			End If
 			OblanorDraw()
@@ -961,9 +961,9 @@ Partial Public Class Controller
 		ElseIf m_nStep = 3 Then
 			nId = OblanorGetFirstInGroup(m_Scene.GetDragGroup())
 			If nId = -1 Then
-				OblanorCreateLinePDL(m_Scene.GetDragGroup(), m_ptP1.Loc(-3), m_dPrev, m_dLast, GDB_RT.GRID)
+				OblanorCreateLinePDL(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), m_dPrev, m_dLast, GDB_RT.GRID)
 			Else
-				Dim ptOld As Point3d = m_ptP1.Loc(-3) + Vector3d.FromPolar(1, m_dPrev) * m_dLast
+				Dim ptOld As Point3d = m_ptP1.Loc(GDB_ID.GRID) + Vector3d.FromPolar(1, m_dPrev) * m_dLast
 				OblanorModifyCurveEndPoint(nId, ptOld, GDB_RT.GRID)
 			End If
 			OblanorDraw()

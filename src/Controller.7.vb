@@ -16,12 +16,12 @@ Partial Public Class Controller
             ' prendo l'oggetto da modificare (creando se serve)
             Dim nObjId As Integer = OblanorInterface.OblanorGetFirstInGroup(m_Scene.GetDragGroup())
             If (nObjId = -1) Then
-                OblanorInterface.OblanorCreateLinePDL(m_Scene.GetDragGroup(), m_ptP1.Loc(-3), m_dLast, m_dAux, GDB_RT.GRID)
+                OblanorInterface.OblanorCreateLinePDL(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), m_dLast, m_dAux, GDB_RT.GRID)
             Else
                 ' The end point is P1 moved m_dAux along the grid angle. With m_dAux = 10, it lies
                 ' 10 units from P1.
                 Dim ptP2 As Point3d = m_ptP1 + GlobDirFromGridAng(m_dLast) * m_dAux
-                OblanorInterface.OblanorModifyCurveEndPoint(nObjId, ptP2.Loc(-3), GDB_RT.GRID)
+                OblanorInterface.OblanorModifyCurveEndPoint(nObjId, ptP2.Loc(GDB_ID.GRID), GDB_RT.GRID)
             End If
             OblanorInterface.OblanorDraw()
         ElseIf m_nStep = 3 Then
@@ -35,18 +35,18 @@ Partial Public Class Controller
             End If
             ' se non è un arco esistente ne creo uno nuovo
             If (nObjId = -1) Then
-                OblanorInterface.OblanorCreateArc2PD(m_Scene.GetDragGroup(), m_ptP1.Loc(-3), m_ptLast.Loc(-3), m_dLast, GDB_RT.GRID)
+                OblanorInterface.OblanorCreateArc2PD(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), m_dLast, GDB_RT.GRID)
             Else
                 ' calcolo la direzione dell'endvector
                 Dim vtLnDir As Vector3d = GlobDirFromGridAng(m_dLast)
                 ' modifico la posizione dell'estremo finale
-                If (Not OblanorInterface.OblanorModifyCurveEndPoint(nObjId, m_ptLast.Loc(-3), GDB_RT.GRID)) Then
+                If (Not OblanorInterface.OblanorModifyCurveEndPoint(nObjId, m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)) Then
                     ' se ci sono state difficoltà rinuncio all'arco e lo trasformo in linea
                     If (m_ptLast - m_ptP1) * vtLnDir > 0.00000001 Then
                         ' cancello l'arco
                         OblanorInterface.OblanorErase(nObjId)
                         ' creo la linea
-                        OblanorInterface.OblanorCreateLine(m_Scene.GetDragGroup(), m_ptP1.Loc(-3), m_ptLast.Loc(-3), GDB_RT.GRID)
+                        OblanorInterface.OblanorCreateLine(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
                     End If
                 End If
             End If
@@ -109,7 +109,7 @@ Partial Public Class Controller
             Case 3
                 m_Scene.ResetStatus(False)
                 EnableCommandLog()
-                Dim nId As Integer = OblanorCreateArc2PV(GetCurrLayer(), m_ptP1.Loc(-3), m_ptLast.Loc(-3), m_vtLast.Loc(-3), GDB_RT.GRID)
+                Dim nId As Integer = OblanorCreateArc2PV(GetCurrLayer(), m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), m_vtLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
                 DisableCommandLog()
                 If nId <> -1 Then
                     m_ptCont = m_ptLast
@@ -134,19 +134,19 @@ Partial Public Class Controller
             ' prendo l'oggetto da modificare (creando se serve)
             Dim nObjId As Integer = OblanorGetFirstInGroup(m_Scene.GetDragGroup())
             If (nObjId = -1) Then
-                OblanorCreateLinePVL(m_Scene.GetDragGroup(), m_ptP1.Loc(-3), m_vtLast.Loc(-3), m_dAux, GDB_RT.GRID)
+                OblanorCreateLinePVL(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), m_vtLast.Loc(GDB_ID.GRID), m_dAux, GDB_RT.GRID)
             Else
                 ' normalizzo il vettore
                 m_vtLast.Normalize(0.001)
                 Dim ptP2 As Point3d = m_ptP1 + m_vtLast * m_dAux
-                OblanorModifyCurveEndPoint(nObjId, ptP2.Loc(-3), GDB_RT.GRID)
+                OblanorModifyCurveEndPoint(nObjId, ptP2.Loc(GDB_ID.GRID), GDB_RT.GRID)
             End If
             OblanorDraw()
         ElseIf m_nStep = 3 Then
             ' svuoto il gruppo
             OblanorEmptyGroup(m_Scene.GetDragGroup())
             ' creo l'oggetto
-            OblanorCreateArc2PV(m_Scene.GetDragGroup(), m_ptP1.Loc(-3), m_ptLast.Loc(-3), m_vtLast.Loc(-3), GDB_RT.GRID)
+            OblanorCreateArc2PV(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), m_vtLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
             OblanorDraw()
         End If
     End Sub
@@ -219,7 +219,7 @@ Partial Public Class Controller
                 ' The biarc parameter is kept in [0.1, 0.9], so 1.5 becomes 0.9 and 0 becomes 0.1.
                 m_dLast = Max(Min(m_dLast, 0.9), 0.1)
                 EnableCommandLog()
-                OblanorCreateBiArc(GetCurrLayer(), m_ptP2.Loc(-3), m_ptP1.Loc(-3), m_dPrev, m_dAux, m_dLast, GDB_RT.GRID)
+                OblanorCreateBiArc(GetCurrLayer(), m_ptP2.Loc(GDB_ID.GRID), m_ptP1.Loc(GDB_ID.GRID), m_dPrev, m_dAux, m_dLast, GDB_RT.GRID)
                 DisableCommandLog()
                 OblanorDraw()
                 RaiseEvent UpdateUI(Me, True)
@@ -235,19 +235,19 @@ Partial Public Class Controller
             ' lavoro il gruppo
             OblanorEmptyGroup(m_Scene.GetDragGroup())
             ' creo la nuova geometria
-            OblanorCreateLinePDL(m_Scene.GetDragGroup(), m_ptP1.Loc(-3), m_dLast, m_dAux, GDB_RT.GRID)
+            OblanorCreateLinePDL(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), m_dLast, m_dAux, GDB_RT.GRID)
             OblanorDraw()
         ElseIf (m_nStep = 3) Then
             ' lavoro il gruppo
             OblanorEmptyGroup(m_Scene.GetDragGroup())
             ' creo la nuova geometria
-            OblanorCreateBiArc(m_Scene.GetDragGroup(), m_ptP2.Loc(-3), m_ptLast.Loc(-3), m_dPrev, 0, 0.5, GDB_RT.GRID)
+            OblanorCreateBiArc(m_Scene.GetDragGroup(), m_ptP2.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), m_dPrev, 0, 0.5, GDB_RT.GRID)
             OblanorDraw()
         ElseIf (m_nStep = 4) Then
             ' lavoro il gruppo
             OblanorEmptyGroup(m_Scene.GetDragGroup())
             ' creo la nuova geometria
-            OblanorCreateBiArc(m_Scene.GetDragGroup(), m_ptP2.Loc(-3), m_ptP1.Loc(-3), m_dPrev, m_dLast, 0.5, GDB_RT.GRID)
+            OblanorCreateBiArc(m_Scene.GetDragGroup(), m_ptP2.Loc(GDB_ID.GRID), m_ptP1.Loc(GDB_ID.GRID), m_dPrev, m_dLast, 0.5, GDB_RT.GRID)
             OblanorDraw()
         ElseIf (m_nStep = 5) Then
             ' lavoro il gruppo
@@ -255,7 +255,7 @@ Partial Public Class Controller
             ' The preview clamps the same way as step 5, so what is shown matches what is created.
             m_dLast = Max(Min(m_dLast, 0.9), 0.1)
             ' creo la nuova geometria
-            OblanorCreateBiArc(m_Scene.GetDragGroup(), m_ptP2.Loc(-3), m_ptP1.Loc(-3), m_dPrev, m_dAux, m_dLast, GDB_RT.GRID)
+            OblanorCreateBiArc(m_Scene.GetDragGroup(), m_ptP2.Loc(GDB_ID.GRID), m_ptP1.Loc(GDB_ID.GRID), m_dPrev, m_dAux, m_dLast, GDB_RT.GRID)
             OblanorDraw()
         End If
     End Sub
@@ -330,7 +330,7 @@ Partial Public Class Controller
                 m_d3Last(0) = Max(Min(m_d3Last(0), 100), 0.01)
                 m_d3Last(1) = Max(Min(m_d3Last(1), 100), 0.01)
                 EnableCommandLog()
-                OblanorCreateCurveBezier(GetCurrLayer(), m_ptP2.Loc(-3), m_ptP1.Loc(-3), m_dPrev, m_dAux, m_d3Last(0), m_d3Last(1), GDB_RT.GRID)
+                OblanorCreateCurveBezier(GetCurrLayer(), m_ptP2.Loc(GDB_ID.GRID), m_ptP1.Loc(GDB_ID.GRID), m_dPrev, m_dAux, m_d3Last(0), m_d3Last(1), GDB_RT.GRID)
                 DisableCommandLog()
                 OblanorDraw()
                 RaiseEvent UpdateUI(Me, True)
@@ -346,19 +346,19 @@ Partial Public Class Controller
             ' lavoro il gruppo
             OblanorEmptyGroup(m_Scene.GetDragGroup())
             ' creo la nuova geometria
-            OblanorCreateLinePDL(m_Scene.GetDragGroup(), m_ptP1.Loc(-3), m_dLast, m_dAux, GDB_RT.GRID)
+            OblanorCreateLinePDL(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), m_dLast, m_dAux, GDB_RT.GRID)
             OblanorDraw()
         ElseIf (m_nStep = 3) Then
             ' lavoro il gruppo
             OblanorEmptyGroup(m_Scene.GetDragGroup())
             ' creo la nuova geometria
-            OblanorCreateCurveBezier(m_Scene.GetDragGroup(), m_ptP2.Loc(-3), m_ptLast.Loc(-3), m_dPrev, 0, 0.5, 0.5, GDB_RT.GRID)
+            OblanorCreateCurveBezier(m_Scene.GetDragGroup(), m_ptP2.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), m_dPrev, 0, 0.5, 0.5, GDB_RT.GRID)
             OblanorDraw()
         ElseIf (m_nStep = 4) Then
             ' lavoro il gruppo
             OblanorEmptyGroup(m_Scene.GetDragGroup())
             ' creo la nuova geometria
-            OblanorCreateCurveBezier(m_Scene.GetDragGroup(), m_ptP2.Loc(-3), m_ptP1.Loc(-3), m_dPrev, m_dLast, 0.5, 0.5, GDB_RT.GRID)
+            OblanorCreateCurveBezier(m_Scene.GetDragGroup(), m_ptP2.Loc(GDB_ID.GRID), m_ptP1.Loc(GDB_ID.GRID), m_dPrev, m_dLast, 0.5, 0.5, GDB_RT.GRID)
             OblanorDraw()
         ElseIf (m_nStep = 5) Then
             ' lavoro il gruppo
@@ -367,7 +367,7 @@ Partial Public Class Controller
             m_d3Last(0) = Max(Min(m_d3Last(0), 100), 0.01)
             m_d3Last(1) = Max(Min(m_d3Last(1), 100), 0.01)
             ' creo la nuova geometria
-            OblanorCreateCurveBezier(m_Scene.GetDragGroup(), m_ptP2.Loc(-3), m_ptP1.Loc(-3), m_dPrev, m_dAux, m_d3Last(0), m_d3Last(1), GDB_RT.GRID)
+            OblanorCreateCurveBezier(m_Scene.GetDragGroup(), m_ptP2.Loc(GDB_ID.GRID), m_ptP1.Loc(GDB_ID.GRID), m_dPrev, m_dAux, m_d3Last(0), m_d3Last(1), GDB_RT.GRID)
             OblanorDraw()
         End If
     End Sub
@@ -396,7 +396,7 @@ Partial Public Class Controller
                 EnableCommandLog()
                 ' The curve picked before the last one is passed first and the last one second.
                 ' The preview uses the same order.
-                OblanorCreateCurveFillet(GetCurrLayer(), nId0, ptS0.Loc(-3), nId1, ptS1.Loc(-3), m_dLast, m_bLast, GDB_RT.GRID)
+                OblanorCreateCurveFillet(GetCurrLayer(), nId0, ptS0.Loc(GDB_ID.GRID), nId1, ptS1.Loc(GDB_ID.GRID), m_dLast, m_bLast, GDB_RT.GRID)
                 DisableCommandLog()
                 OblanorDraw()
                 ' This radius becomes the default for the next fillet.
@@ -421,7 +421,7 @@ Partial Public Class Controller
             ' selected ids themselves.
             nId1 = m_Scene.AddToDragGroup(nId1)
             nId0 = m_Scene.AddToDragGroup(nId0)
-            OblanorCreateCurveFillet(m_Scene.GetDragGroup(), nId0, ptS0.Loc(-3), nId1, ptS1.Loc(-3), m_dLast, m_bLast, GDB_RT.GRID)
+            OblanorCreateCurveFillet(m_Scene.GetDragGroup(), nId0, ptS0.Loc(GDB_ID.GRID), nId1, ptS1.Loc(GDB_ID.GRID), m_dLast, m_bLast, GDB_RT.GRID)
             OblanorDraw()
         End If
     End Sub
@@ -448,7 +448,7 @@ Partial Public Class Controller
                 Dim nId0 As Integer, nIdGrz0 As Integer, ptS0 As Point3d
                 OblanorGetPrevSelInfo(nId0, nIdGrz0, ptS0)
                 EnableCommandLog()
-                OblanorCreateCurveChamfer(GetCurrLayer(), nId0, ptS0.Loc(-3), nId1, ptS1.Loc(-3), m_dLast, m_bLast, GDB_RT.GRID)
+                OblanorCreateCurveChamfer(GetCurrLayer(), nId0, ptS0.Loc(GDB_ID.GRID), nId1, ptS1.Loc(GDB_ID.GRID), m_dLast, m_bLast, GDB_RT.GRID)
                 DisableCommandLog()
                 OblanorDraw()
                 ' This distance becomes the default for the next chamfer.
@@ -473,7 +473,7 @@ Partial Public Class Controller
             ' selected ids themselves.
             nId1 = m_Scene.AddToDragGroup(nId1)
             nId0 = m_Scene.AddToDragGroup(nId0)
-            OblanorCreateCurveChamfer(m_Scene.GetDragGroup(), nId0, ptS0.Loc(-3), nId1, ptS1.Loc(-3), m_dLast, m_bLast, GDB_RT.GRID)
+            OblanorCreateCurveChamfer(m_Scene.GetDragGroup(), nId0, ptS0.Loc(GDB_ID.GRID), nId1, ptS1.Loc(GDB_ID.GRID), m_dLast, m_bLast, GDB_RT.GRID)
             OblanorDraw()
         End If
     End Sub
@@ -501,7 +501,7 @@ Partial Public Class Controller
             Case 2
                 m_Scene.ResetStatus(False)
                 EnableCommandLog()
-                OblanorCreateRectangle2P(GetCurrLayer(), m_ptP1.Loc(-3), m_ptLast.Loc(-3), GDB_RT.GRID)
+                OblanorCreateRectangle2P(GetCurrLayer(), m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
                 DisableCommandLog()
                 OblanorDraw()
                 m_nStep = 0
@@ -516,7 +516,7 @@ Partial Public Class Controller
         If (m_nStep = 2) Then
             ' lavoro il gruppo
             OblanorErase(OblanorGetFirstInGroup(m_Scene.GetDragGroup()))
-            OblanorCreateRectangle2P(m_Scene.GetDragGroup(), m_ptP1.Loc(-3), m_ptLast.Loc(-3), GDB_RT.GRID)
+            OblanorCreateRectangle2P(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
             OblanorDraw()
         End If
     End Sub
@@ -557,9 +557,9 @@ Partial Public Class Controller
                 ' A cleared m_bLast calls FromRadius and a set one calls FromApothem. The preview
                 ' makes the same choice.
                 If (Not m_bLast) Then
-                    OblanorCreatePolygonFromRadius(GetCurrLayer(), m_nLast, m_ptP1.Loc(-3), m_ptLast.Loc(-3), GDB_RT.GRID)
+                    OblanorCreatePolygonFromRadius(GetCurrLayer(), m_nLast, m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
                 Else
-                    OblanorCreatePolygonFromApothem(GetCurrLayer(), m_nLast, m_ptP1.Loc(-3), m_ptLast.Loc(-3), GDB_RT.GRID)
+                    OblanorCreatePolygonFromApothem(GetCurrLayer(), m_nLast, m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
                 End If
                 DisableCommandLog()
                 OblanorDraw()
@@ -579,9 +579,9 @@ Partial Public Class Controller
             ' lavoro il gruppo
             OblanorErase(OblanorGetFirstInGroup(m_Scene.GetDragGroup()))
             If (Not m_bLast) Then
-                OblanorCreatePolygonFromRadius(m_Scene.GetDragGroup(), m_nLast, m_ptP1.Loc(-3), m_ptLast.Loc(-3), GDB_RT.GRID)
+                OblanorCreatePolygonFromRadius(m_Scene.GetDragGroup(), m_nLast, m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
             Else
-                OblanorCreatePolygonFromApothem(m_Scene.GetDragGroup(), m_nLast, m_ptP1.Loc(-3), m_ptLast.Loc(-3), GDB_RT.GRID)
+                OblanorCreatePolygonFromApothem(m_Scene.GetDragGroup(), m_nLast, m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
             End If
             OblanorDraw()
         End If

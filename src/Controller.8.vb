@@ -63,7 +63,7 @@ Partial Public Class Controller
                 m_Scene.ResetStatus(False)
                 ' Abilita Print Log Comando
                 EnableCommandLog()
-                OblanorCreatePolygonFromSide(GetCurrLayer(), m_nLast, m_ptP1.Loc(-3), m_ptLast.Loc(-3), GDB_RT.GRID)
+                OblanorCreatePolygonFromSide(GetCurrLayer(), m_nLast, m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
                 ' Disabilita Print Log Comando
                 DisableCommandLog()
                 OblanorDraw()
@@ -87,7 +87,7 @@ Partial Public Class Controller
             ' Erasing the first item of the drag group before recreating it keeps a single preview
             ' object that follows the cursor.
             OblanorErase(OblanorGetFirstInGroup(m_Scene.GetDragGroup()))
-            OblanorCreatePolygonFromSide(m_Scene.GetDragGroup(), m_nLast, m_ptP1.Loc(-3), m_ptLast.Loc(-3), GDB_RT.GRID)
+            OblanorCreatePolygonFromSide(m_Scene.GetDragGroup(), m_nLast, m_ptP1.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), GDB_RT.GRID)
             OblanorDraw()
         End If
 
@@ -138,7 +138,7 @@ Partial Public Class Controller
                 m_Scene.ResetStatus(False)
                 ' Abilita Print Log Comando
                 EnableCommandLog()
-                OblanorCreateText(GetCurrLayer(), m_ptP1.Loc(-3), m_sLast, m_dLast, GDB_RT.GRID)
+                OblanorCreateText(GetCurrLayer(), m_ptP1.Loc(GDB_ID.GRID), m_sLast, m_dLast, GDB_RT.GRID)
                 ' Disabilita Print Log Comando
                 DisableCommandLog()
                 OblanorDraw()
@@ -161,11 +161,11 @@ Partial Public Class Controller
 
         If m_nStep = 2 Then
             OblanorErase(OblanorGetFirstInGroup(m_Scene.GetDragGroup()))
-            OblanorCreateText(m_Scene.GetDragGroup(), m_ptP1.Loc(-3), m_sLast, m_dLastTextH, GDB_RT.GRID)
+            OblanorCreateText(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), m_sLast, m_dLastTextH, GDB_RT.GRID)
             OblanorDraw()
         ElseIf m_nStep = 3 Then
             OblanorErase(OblanorGetFirstInGroup(m_Scene.GetDragGroup()))
-            OblanorCreateText(m_Scene.GetDragGroup(), m_ptP1.Loc(-3), m_sLast, m_dLast, GDB_RT.GRID)
+            OblanorCreateText(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), m_sLast, m_dLast, GDB_RT.GRID)
             OblanorDraw()
         End If
 
@@ -241,14 +241,14 @@ Partial Public Class Controller
                 If m_nLast >= 0 And m_nLast < m_sFonts.Count Then _
                     sFont = CStr(m_sFonts(m_nLast))
                 ' Calcolo angoli
-                Dim vtDir As Vector3d = (m_ptP2 - m_ptP1).Loc(-3)
+                Dim vtDir As Vector3d = (m_ptP2 - m_ptP1).Loc(GDB_ID.GRID)
                 Dim dXAng As Double, dYAng As Double, dZAng As Double
                 ' Only the third angle from ToSpherical is passed to OblanorCreateTextEx; the
                 ' other two are not used.
                 vtDir.ToSpherical(dXAng, dYAng, dZAng)
                 ' Abilita Print Log Comando
                 EnableCommandLog()
-                OblanorCreateTextEx(GetCurrLayer(), m_ptP1.Loc(-3), dZAng, m_sLast, sFont, m_bLast, m_dLast, GDB_RT.GRID)
+                OblanorCreateTextEx(GetCurrLayer(), m_ptP1.Loc(GDB_ID.GRID), dZAng, m_sLast, sFont, m_bLast, m_dLast, GDB_RT.GRID)
                 ' Disabilita Print Log Comando
                 DisableCommandLog()
                 OblanorDraw()
@@ -271,12 +271,12 @@ Partial Public Class Controller
         ElseIf m_nStep = 3 Then
             OblanorSetGeoLine(m_ptP1, m_ptP2, True)
             OblanorErase(OblanorGetFirstInGroup(m_Scene.GetDragGroup()))
-            Dim vtDir As Vector3d = (m_ptP2 - m_ptP1).Loc(-3)
+            Dim vtDir As Vector3d = (m_ptP2 - m_ptP1).Loc(GDB_ID.GRID)
             Dim dXAng As Double, dYAng As Double, dZAng As Double
             vtDir.ToSpherical(dXAng, dYAng, dZAng)
             ' Height, font and italic are not entered yet at this step. The preview therefore uses
             ' the last text height, an empty font name and no italic.
-            OblanorCreateTextEx(m_Scene.GetDragGroup(), m_ptP1.Loc(-3), dZAng, m_sLast, "", False, m_dLastTextH, GDB_RT.GRID)
+            OblanorCreateTextEx(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), dZAng, m_sLast, "", False, m_dLastTextH, GDB_RT.GRID)
             OblanorDraw()
         ElseIf m_nStep = 4 Then
             OblanorSetGeoLine(m_ptP1, m_ptP2, True)
@@ -286,10 +286,10 @@ Partial Public Class Controller
             If m_nLast >= 0 And m_nLast < m_sFonts.Count Then _
                 sFont = CStr(m_sFonts(m_nLast))
             ' Calcolo angoli
-            Dim vtDir As Vector3d = (m_ptP2 - m_ptP1).Loc(-3)
+            Dim vtDir As Vector3d = (m_ptP2 - m_ptP1).Loc(GDB_ID.GRID)
             Dim dXAng As Double, dYAng As Double, dZAng As Double
             vtDir.ToSpherical(dXAng, dYAng, dZAng)
-            OblanorCreateTextEx(m_Scene.GetDragGroup(), m_ptP1.Loc(-3), dZAng, m_sLast, sFont, m_bLast, m_dLast, GDB_RT.GRID)
+            OblanorCreateTextEx(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), dZAng, m_sLast, sFont, m_bLast, m_dLast, GDB_RT.GRID)
             OblanorDraw()
         End If
 
@@ -347,7 +347,7 @@ Partial Public Class Controller
                 ' Calcolo tipo dimensione
                 CalcLinearDimensionType(ptP3)
 
-                OblanorCreateLinearDimension(GetCurrLayer(), m_nLinDimType, m_ptP1.Loc(-3), m_ptP2.Loc(-3), ptP3.Loc(-3), m_sLast, GDB_RT.GRID)
+                OblanorCreateLinearDimension(GetCurrLayer(), m_nLinDimType, m_ptP1.Loc(GDB_ID.GRID), m_ptP2.Loc(GDB_ID.GRID), ptP3.Loc(GDB_ID.GRID), m_sLast, GDB_RT.GRID)
                 ' Disabilita Print Log Comando
                 DisableCommandLog()
                 OblanorDraw()
@@ -373,7 +373,7 @@ Partial Public Class Controller
             Dim ptP3 As Point3d = AdjustPointForDimension(m_ptLast)
             ' Calcolo tipo dimensione
             CalcLinearDimensionType(m_ptLast)
-            OblanorCreateLinearDimension(m_Scene.GetDragGroup(), m_nLinDimType, m_ptP1.Loc(-3), m_ptP2.Loc(-3), ptP3.Loc(-3), "<>", GDB_RT.GRID)
+            OblanorCreateLinearDimension(m_Scene.GetDragGroup(), m_nLinDimType, m_ptP1.Loc(GDB_ID.GRID), m_ptP2.Loc(GDB_ID.GRID), ptP3.Loc(GDB_ID.GRID), "<>", GDB_RT.GRID)
             OblanorDraw()
         ElseIf m_nStep = 4 Then
             OblanorSetGeoLine(m_ptP1, m_ptP2, True)
@@ -382,7 +382,7 @@ Partial Public Class Controller
             Dim ptP3 As Point3d = AdjustPointForDimension(m_ptP3)
             ' Calcolo tipo dimensione
             CalcLinearDimensionType(ptP3)
-            OblanorCreateLinearDimension(m_Scene.GetDragGroup(), m_nLinDimType, m_ptP1.Loc(-3), m_ptP2.Loc(-3), ptP3.Loc(-3), m_sLast, GDB_RT.GRID)
+            OblanorCreateLinearDimension(m_Scene.GetDragGroup(), m_nLinDimType, m_ptP1.Loc(GDB_ID.GRID), m_ptP2.Loc(GDB_ID.GRID), ptP3.Loc(GDB_ID.GRID), m_sLast, GDB_RT.GRID)
             OblanorDraw()
         End If
     End Sub
@@ -397,8 +397,8 @@ Partial Public Class Controller
     ''' (4, -3) and 2 for text at (12, 2).
     ''' </summary>
     Private Sub CalcLinearDimensionType(ByVal ptText As Point3d)
-        Dim ptP1 As Point3d = m_ptP1.Loc(-3)
-        Dim ptP2 As Point3d = m_ptP2.Loc(-3)
+        Dim ptP1 As Point3d = m_ptP1.Loc(GDB_ID.GRID)
+        Dim ptP2 As Point3d = m_ptP2.Loc(GDB_ID.GRID)
         If Point3d.SameApprox(ptP1, ptP2) Then
             m_nLinDimType = 0
         ElseIf Math.Abs(ptP1.y - ptP2.y) < 0.001 Then
@@ -406,7 +406,7 @@ Partial Public Class Controller
         ElseIf Math.Abs(ptP1.x - ptP2.x) < 0.001 Then
             m_nLinDimType = 2
         Else
-            Dim ptT As Point3d = ptText.Loc(-3)
+            Dim ptT As Point3d = ptText.Loc(GDB_ID.GRID)
             Dim dMinX As Double = Math.Min(ptP1.x, ptP2.x)
             Dim dMaxX As Double = Math.Max(ptP1.x, ptP2.x)
             Dim dMinY As Double = Math.Min(ptP1.y, ptP2.y)
@@ -432,7 +432,7 @@ Partial Public Class Controller
     ''' </summary>
     Private Function AdjustPointForDimension(ByVal ptP As Point3d) As Point3d
         ' Adatto punto per dimensioni non verticali
-        Dim ptP1 As Point3d = m_ptP1.Loc(-3)
+        Dim ptP1 As Point3d = m_ptP1.Loc(GDB_ID.GRID)
         If Math.Abs(ptP1.z) < 0.001 Then
             Return ptP
         Else
@@ -440,8 +440,8 @@ Partial Public Class Controller
             Dim dAng1 As Double, dAng2 As Double
             OblanorGetGenericView(dAng1, dAng2)
             Dim vtV As Vector3d = Vector3d.FromSpherical(1, dAng1, dAng2)
-            vtV = vtV.Loc(-3)
-            Dim vtN As Vector3d = (ptP1.z * vtV / vtV.z).Glob(-3)
+            vtV = vtV.Loc(GDB_ID.GRID)
+            Dim vtN As Vector3d = (ptP1.z * vtV / vtV.z).Glob(GDB_ID.GRID)
             Return ptP + vtN
         End If
     End Function
@@ -492,7 +492,7 @@ Partial Public Class Controller
                 m_Scene.ResetStatus(False)
                 ' Abilita Print Log Comando
                 EnableCommandLog()
-                OblanorCreateAlignedDimension(GetCurrLayer(), m_ptP1.Loc(-3), m_ptP2.Loc(-3), m_ptP3.Loc(-3), m_sLast, GDB_RT.GRID)
+                OblanorCreateAlignedDimension(GetCurrLayer(), m_ptP1.Loc(GDB_ID.GRID), m_ptP2.Loc(GDB_ID.GRID), m_ptP3.Loc(GDB_ID.GRID), m_sLast, GDB_RT.GRID)
                 ' Disabilita Print Log Comando
                 DisableCommandLog()
                 OblanorDraw()
@@ -514,12 +514,12 @@ Partial Public Class Controller
         ElseIf m_nStep = 3 Then
             OblanorSetGeoLine(m_ptP1, m_ptP2, True)
             OblanorErase(OblanorGetFirstInGroup(m_Scene.GetDragGroup()))
-            OblanorCreateAlignedDimension(m_Scene.GetDragGroup(), m_ptP1.Loc(-3), m_ptP2.Loc(-3), m_ptLast.Loc(-3), "<>", GDB_RT.GRID)
+            OblanorCreateAlignedDimension(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), m_ptP2.Loc(GDB_ID.GRID), m_ptLast.Loc(GDB_ID.GRID), "<>", GDB_RT.GRID)
             OblanorDraw()
         ElseIf m_nStep = 4 Then
             OblanorSetGeoLine(m_ptP1, m_ptP2, True)
             OblanorErase(OblanorGetFirstInGroup(m_Scene.GetDragGroup()))
-            OblanorCreateAlignedDimension(m_Scene.GetDragGroup(), m_ptP1.Loc(-3), m_ptP2.Loc(-3), m_ptP3.Loc(-3), m_sLast, GDB_RT.GRID)
+            OblanorCreateAlignedDimension(m_Scene.GetDragGroup(), m_ptP1.Loc(GDB_ID.GRID), m_ptP2.Loc(GDB_ID.GRID), m_ptP3.Loc(GDB_ID.GRID), m_sLast, GDB_RT.GRID)
             OblanorDraw()
         End If
     End Sub
@@ -579,7 +579,7 @@ Partial Public Class Controller
                 m_Scene.ResetStatus(False)
                 ' Abilita Print Log Comando
                 EnableCommandLog()
-                OblanorCreateAngularDimension(GetCurrLayer(), m_ptV.Loc(-3), m_ptP1.Loc(-3), m_ptP2.Loc(-3), m_ptP3.Loc(-3), m_sLast, GDB_RT.GRID)
+                OblanorCreateAngularDimension(GetCurrLayer(), m_ptV.Loc(GDB_ID.GRID), m_ptP1.Loc(GDB_ID.GRID), m_ptP2.Loc(GDB_ID.GRID), m_ptP3.Loc(GDB_ID.GRID), m_sLast, GDB_RT.GRID)
                 ' Disabilita Print Log Comando
                 DisableCommandLog()
                 OblanorDraw()
@@ -613,13 +613,13 @@ Partial Public Class Controller
             If AreSamePointApprox(ptP3, m_ptP1) OrElse AreSamePointApprox(ptP3, m_ptP2) OrElse AreSamePointApprox(ptP3, m_ptV) Then
                 ptP3 = Point3d.Media(m_ptP1, m_ptP2, 0.5)
             End If
-            OblanorCreateAngularDimension(m_Scene.GetDragGroup(), m_ptV.Loc(-3), m_ptP1.Loc(-3), m_ptP2.Loc(-3), ptP3.Loc(-3), "<>", GDB_RT.GRID)
+            OblanorCreateAngularDimension(m_Scene.GetDragGroup(), m_ptV.Loc(GDB_ID.GRID), m_ptP1.Loc(GDB_ID.GRID), m_ptP2.Loc(GDB_ID.GRID), ptP3.Loc(GDB_ID.GRID), "<>", GDB_RT.GRID)
             OblanorDraw()
         ElseIf m_nStep = 5 Then
             OblanorResetGeoLine(False)
             OblanorSetGeoTria(m_ptV, m_ptP1, m_ptP2, True)
             OblanorErase(OblanorGetFirstInGroup(m_Scene.GetDragGroup()))
-            OblanorCreateAngularDimension(m_Scene.GetDragGroup(), m_ptV.Loc(-3), m_ptP1.Loc(-3), m_ptP2.Loc(-3), m_ptP3.Loc(-3), m_sLast, GDB_RT.GRID)
+            OblanorCreateAngularDimension(m_Scene.GetDragGroup(), m_ptV.Loc(GDB_ID.GRID), m_ptP1.Loc(GDB_ID.GRID), m_ptP2.Loc(GDB_ID.GRID), m_ptP3.Loc(GDB_ID.GRID), m_sLast, GDB_RT.GRID)
             OblanorDraw()
         End If
     End Sub

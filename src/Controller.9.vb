@@ -65,11 +65,11 @@ Partial Public Class Controller
                 EnableCommandLog()
                 ' Only the creation call sits between EnableCommandLog and DisableCommandLog.
                 OblanorCreateAngularDimensionEx(GetCurrLayer(),
-                                            m_ptV.Loc(-3),
-                                            m_ptP1.Loc(-3),
-                                            m_ptW.Loc(-3),
-                                            m_ptP2.Loc(-3),
-                                            m_ptP3.Loc(-3),
+                                            m_ptV.Loc(GDB_ID.GRID),
+                                            m_ptP1.Loc(GDB_ID.GRID),
+                                            m_ptW.Loc(GDB_ID.GRID),
+                                            m_ptP2.Loc(GDB_ID.GRID),
+                                            m_ptP3.Loc(GDB_ID.GRID),
                                             m_sLast, Gdb_rt.GRID)
                 DisableCommandLog()
                 OblanorDraw()
@@ -111,11 +111,11 @@ Partial Public Class Controller
                 ptLast = Point3d.Media(m_ptP1, m_ptP2, 0.5)
             End If
             OblanorCreateAngularDimensionEx(m_Scene.GetDragGroup(),
-                           m_ptV.Loc(-3),
-                           m_ptP1.Loc(-3),
-                           m_ptW.Loc(-3),
-                           m_ptP2.Loc(-3),
-                           ptLast.Loc(-3),
+                           m_ptV.Loc(GDB_ID.GRID),
+                           m_ptP1.Loc(GDB_ID.GRID),
+                           m_ptW.Loc(GDB_ID.GRID),
+                           m_ptP2.Loc(GDB_ID.GRID),
+                           ptLast.Loc(GDB_ID.GRID),
                            "<>", Gdb_rt.GRID)
             OblanorDraw()
         ElseIf m_nStep = 6 Then
@@ -124,11 +124,11 @@ Partial Public Class Controller
             OblanorErase(OblanorGetFirstInGroup(m_Scene.GetDragGroup()))
             ' m_sLast is used here so the preview follows the text as it is typed.
             OblanorCreateAngularDimensionEx(m_Scene.GetDragGroup(),
-                           m_ptV.Loc(-3),
-                           m_ptP1.Loc(-3),
-                           m_ptW.Loc(-3),
-                           m_ptP2.Loc(-3),
-                           m_ptP3.Loc(-3),
+                           m_ptV.Loc(GDB_ID.GRID),
+                           m_ptP1.Loc(GDB_ID.GRID),
+                           m_ptW.Loc(GDB_ID.GRID),
+                           m_ptP2.Loc(GDB_ID.GRID),
+                           m_ptP3.Loc(GDB_ID.GRID),
                            m_sLast, Gdb_rt.GRID)
             OblanorDraw()
         End If
@@ -167,7 +167,7 @@ Partial Public Class Controller
                 Dim nObjId = OblanorGetLastSelectedObj()
                 ' The text point is read from m_ptLast, which is not copied at step 1, so it must
                 ' still hold that point here.
-                OblanorCreateDiametralDimension(GetCurrLayer(), nObjId, m_ptLast.Loc(-3), m_sLast, Gdb_rt.GRID)
+                OblanorCreateDiametralDimension(GetCurrLayer(), nObjId, m_ptLast.Loc(GDB_ID.GRID), m_sLast, Gdb_rt.GRID)
                 DisableCommandLog()
                 OblanorDraw()
                 m_nStep = 0
@@ -184,12 +184,12 @@ Partial Public Class Controller
         If m_nStep = 1 Then
             OblanorErase(OblanorGetFirstInGroup(m_Scene.GetDragGroup()))
             Dim nObjId = OblanorGetLastSelectedObj()
-            OblanorCreateDiametralDimension(m_Scene.GetDragGroup(), nObjId, m_ptLast.Loc(-3), "<>", Gdb_rt.GRID)
+            OblanorCreateDiametralDimension(m_Scene.GetDragGroup(), nObjId, m_ptLast.Loc(GDB_ID.GRID), "<>", Gdb_rt.GRID)
             OblanorDraw()
         ElseIf m_nStep = 2 Then
             OblanorErase(OblanorGetFirstInGroup(m_Scene.GetDragGroup()))
             Dim nObjId = OblanorGetLastSelectedObj()
-            OblanorCreateDiametralDimension(m_Scene.GetDragGroup(), nObjId, m_ptLast.Loc(-3), m_sLast, Gdb_rt.GRID)
+            OblanorCreateDiametralDimension(m_Scene.GetDragGroup(), nObjId, m_ptLast.Loc(GDB_ID.GRID), m_sLast, Gdb_rt.GRID)
             OblanorDraw()
         End If
     End Sub
@@ -222,7 +222,7 @@ Partial Public Class Controller
                 m_Scene.ResetStatus(False)
                 EnableCommandLog()
                 Dim nObjId = OblanorGetLastSelectedObj()
-                OblanorCreateRadialDimension(GetCurrLayer(), nObjId, m_ptLast.Loc(-3), m_sLast, Gdb_rt.GRID)
+                OblanorCreateRadialDimension(GetCurrLayer(), nObjId, m_ptLast.Loc(GDB_ID.GRID), m_sLast, Gdb_rt.GRID)
                 DisableCommandLog()
                 OblanorDraw()
                 m_nStep = 0
@@ -239,12 +239,12 @@ Partial Public Class Controller
         If m_nStep = 1 Then
             OblanorErase(OblanorGetFirstInGroup(m_Scene.GetDragGroup()))
             Dim nObjId = OblanorGetLastSelectedObj()
-            OblanorCreateRadialDimension(m_Scene.GetDragGroup(), nObjId, m_ptLast.Loc(-3), "<>", Gdb_rt.GRID)
+            OblanorCreateRadialDimension(m_Scene.GetDragGroup(), nObjId, m_ptLast.Loc(GDB_ID.GRID), "<>", Gdb_rt.GRID)
             OblanorDraw()
         ElseIf m_nStep = 2 Then
             OblanorErase(OblanorGetFirstInGroup(m_Scene.GetDragGroup()))
             Dim nObjId = OblanorGetLastSelectedObj()
-            OblanorCreateRadialDimension(m_Scene.GetDragGroup(), nObjId, m_ptLast.Loc(-3), m_sLast, Gdb_rt.GRID)
+            OblanorCreateRadialDimension(m_Scene.GetDragGroup(), nObjId, m_ptLast.Loc(GDB_ID.GRID), m_sLast, Gdb_rt.GRID)
             OblanorDraw()
         End If
     End Sub
@@ -428,7 +428,7 @@ Partial Public Class Controller
                 ' reverses it.
                 Dim vtAxis As Vector3d = m_ptLast - m_ptP1
                 OblanorCreateSurfTmByRevolve(GetCurrLayer(), OblanorGetLastSelectedObj(),
-                                         m_ptP1.Loc(-3), vtAxis.Loc(-3),
+                                         m_ptP1.Loc(GDB_ID.GRID), vtAxis.Loc(GDB_ID.GRID),
                                          m_bLast, m_dStmEps, Gdb_rt.GRID)
                 DisableCommandLog()
                 OblanorDraw()
@@ -448,7 +448,7 @@ Partial Public Class Controller
             OblanorEmptyGroup(m_Scene.GetDragGroup())
             Dim vtAxis As Vector3d = m_ptLast - m_ptP1
             ' The preview passes the axis point and vector as they are with GLOB, while the final
-            ' call passes Loc(-3) values with GRID. Keep each pair together when changing either.
+            ' call passes Loc(GDB_ID.GRID) values with GRID. Keep each pair together when changing either.
             OblanorCreateSurfTmByRevolve(m_Scene.GetDragGroup(), OblanorGetLastSelectedObj(),
                                          m_ptP1, vtAxis, m_bLast, 0.5, Gdb_rt.GLOB)
             OblanorDraw()
@@ -505,7 +505,7 @@ Partial Public Class Controller
                 ' The axis runs from the first axis point toward the second.
                 Dim vtAxis As Vector3d = m_ptP2 - m_ptP1
                 OblanorCreateSurfTmByScrewing(GetCurrLayer(), OblanorGetLastSelectedObj(),
-                                         m_ptP1.Loc(-3), vtAxis.Loc(-3),
+                                         m_ptP1.Loc(GDB_ID.GRID), vtAxis.Loc(GDB_ID.GRID),
                                          m_dPrev, m_dLast, m_bLast, m_dStmEps, Gdb_rt.GRID)
                 DisableCommandLog()
                 OblanorDraw()

@@ -1336,14 +1336,14 @@ Partial Public Class Scene
                 RaiseEvent OnCursorPos(Me, msg.ToString())
             Else
                 ' visualizzazione coordinate in sistema CP
-                Dim ptCurr = ptRefr.Loc(-3)
+                Dim ptCurr = ptRefr.Loc(GDB_ID.GRID)
                 ' retrieve view direction
                 Dim dPhi As Double, dTheta As Double
                 OblanorGetGenericView(dPhi, dTheta)
-                Dim vtDir = Vector3d.FromSpherical(1.0, dPhi, dTheta).Loc(-3)
+                Dim vtDir = Vector3d.FromSpherical(1.0, dPhi, dTheta).Loc(GDB_ID.GRID)
                 ' build message according with view direction
                 Dim msg As New StringBuilder
-                ' The axes are chosen from the view direction, converted with the same Loc(-3) as
+                ' The axes are chosen from the view direction, converted with the same Loc(GDB_ID.GRID) as
                 ' the point. A component under 0.001 counts as zero, so a direction of (0, 0, 1)
                 ' shows X and Y, and oblique views get three spaces.
                 If (Math.Abs(vtDir.x) < 0.001 And Math.Abs(vtDir.y) < 0.001) Then
