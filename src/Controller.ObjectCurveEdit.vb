@@ -567,7 +567,7 @@ Partial Public Class Controller
         Dim nSel As Integer = OblanorGetFirstSelectedObj()
         While nSel <> -1
 
-            Select Case CInt(OblanorGetType(nSel))
+            Select Case OblanorGetType(nSel)
                 Case GDB_TY.CRV_LINE, GDB_TY.CRV_ARC, GDB_TY.CRV_BEZ, GDB_TY.CRV_COMPO
 
                     ' The reference point is the start of the first selected curve, moved by its
@@ -575,7 +575,7 @@ Partial Public Class Controller
                     Call OblanorStartPoint(nSel, GDB_ID.GRID, ptRef)
                     Dim vtVers As OblanorInterface.Vector3d = Nothing
                     ' If the start vector cannot be read, ptRef stays at the bare start point.
-                    If CBool(OblanorStartVector(nSel, GDB_ID.GRID, vtVers)) = False Then
+                    If OblanorStartVector(nSel, GDB_ID.GRID, vtVers) = False Then
                         Exit While
                     End If
                     ptRef = ptRef + vtVers
@@ -612,7 +612,7 @@ Partial Public Class Controller
             ' The walk then never depends on the selection state after the change.
             Dim nNext As Integer = OblanorGetNextSelectedObj()
 
-            Select Case CType(OblanorGetType(nCurve), GDB_TY)
+            Select Case OblanorGetType(nCurve)
                 Case GDB_TY.CRV_COMPO
                     Dim nRes As Integer = Nothing
                     Call OblanorExplodeCurveCompo(nCurve, nRes)
@@ -709,7 +709,7 @@ Partial Public Class Controller
 
                 Dim nCurve As Integer = OblanorGetLastSelectedObj()
                 Dim dThick As Double = Nothing
-                If CBool(OblanorCurveThickness(nCurve, dThick)) Then
+                If OblanorCurveThickness(nCurve, dThick) Then
                     m_dLast = dThick
                 Else
                     ' A curve whose thickness cannot be read starts from 0.
@@ -969,7 +969,7 @@ Partial Public Class Controller
                 Dim sFont As String = String.Empty
                 ' m_nLast is the chosen font index. Outside 0 to Count-1 an empty font name is
                 ' passed.
-                If CBool(m_nLast >= 0 And m_nLast < m_sFonts.Count) Then
+                If m_nLast >= 0 And m_nLast < m_sFonts.Count Then
                     sFont = CStr(m_sFonts(m_nLast))
                 End If
                 Call OblanorChangeTextFont(nRefId, sFont)

@@ -71,18 +71,18 @@ Partial Public Class Controller
     ''' 101.6.
     ''' </summary>
     Private m_dLastDiam As Double = If(OblanorInterface.OblanorUiUnitsAreMM, 20.0, 1 * 25.4)
-    Private m_dLastFillet As Double = If(OblanorInterface.OblanorUiUnitsAreMM, 10.0, CDbl(0.5 * 25.4))
-    Private m_dLastChamfer As Double = If(OblanorInterface.OblanorUiUnitsAreMM, 10.0, CDbl(0.5 * 25.4))
-    Private m_dLastTextH As Double = If(OblanorInterface.OblanorUiUnitsAreMM, 10.0, CDbl(0.5 * 25.4))
+    Private m_dLastFillet As Double = If(OblanorInterface.OblanorUiUnitsAreMM, 10.0, 0.5 * 25.4)
+    Private m_dLastChamfer As Double = If(OblanorInterface.OblanorUiUnitsAreMM, 10.0, 0.5 * 25.4)
+    Private m_dLastTextH As Double = If(OblanorInterface.OblanorUiUnitsAreMM, 10.0, 0.5 * 25.4)
     Private m_bLastCapEndsCheck As Boolean = False
-    Private m_dLastExtrude As Double = If(OblanorInterface.OblanorUiUnitsAreMM, 20.0, CDbl(1.0 * 25.4))
-    Private m_dLastExtend As Double = If(OblanorInterface.OblanorUiUnitsAreMM, 50.0, CDbl(2.0 * 25.4))
+    Private m_dLastExtrude As Double = If(OblanorInterface.OblanorUiUnitsAreMM, 20.0, 1.0 * 25.4)
+    Private m_dLastExtend As Double = If(OblanorInterface.OblanorUiUnitsAreMM, 50.0, 2.0 * 25.4)
     Private m_bLastRuledCheck As Boolean = False
     Private m_bLastBooleanCheck As Boolean = False
     Private m_bLastTransfCheck As Boolean = False
     Private m_bLastAcceptOnCheck As Boolean = False
     Private m_bLastOffsetCheck As Boolean = True
-    Private m_dLastOffset As Double = If(OblanorInterface.OblanorUiUnitsAreMM, 10.0, CDbl(0.5 * 25.4))
+    Private m_dLastOffset As Double = If(OblanorInterface.OblanorUiUnitsAreMM, 10.0, 0.5 * 25.4)
     Private m_nLinDimType As Integer = 0
 
     Private m_bModifyCurveByMove As Boolean = False
