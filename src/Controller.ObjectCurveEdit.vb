@@ -348,7 +348,8 @@ Partial Public Class Controller
                 Call OblanorCurveNearestExtremityToPoint(nCrv, ptP.Loc(nCrv), bAtStart)
                 If bAtStart Then
                     m_bLast = True
-                    m_ptP1 = ptP
+                    Call OblanorStartPoint(nCrv, m_ptP1)
+                    m_ptP1 = m_ptP1.Glob(nCrv)
                     Call OblanorStartVector(nCrv, m_vtCont)
                     ' At the start the continuation direction is the start tangent reversed, so it
                     ' points outward like the end tangent does at the other end. It is turned into
@@ -357,9 +358,10 @@ Partial Public Class Controller
                 Else
                     m_bLast = False
                     Call OblanorEndPoint(nCrv, m_ptP1)
-                    ' Either way m_ptP1 ends up as the picked point, which tells
-                    ' OblanorTrimExtendCurveByLen which end to change.
-                    m_ptP1 = ptP
+                    ' Either way m_ptP1 ends up as the chosen end in the global frame: it tells
+                    ' OblanorTrimExtendCurveByLen which end to change, and a picked length is
+                    ' measured from it.
+                    m_ptP1 = m_ptP1.Glob(nCrv)
                     Call OblanorEndVector(nCrv, m_vtCont)
                     m_vtCont = m_vtCont.Glob(nCrv)
                 End If
