@@ -1268,7 +1268,7 @@ Partial Public Module OblanorInterface
     Private Function OblanorSetFixtureMobile_32(ByVal nFixtId As Integer, ByVal dMov As Double) As Boolean
     End Function
     ' Gestione DataBase Tools
-    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbGetToolNewName", CallingConvention:=C_nCallConv)>
+    <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbGetToolNewName", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
     Private Function OblanorTdbGetToolNewName_32(ByVal sName As String, ByRef nPtr As IntPtr) As Boolean
     End Function
     <DllImport(C_sDllEgn, EntryPoint:="OblanorTdbAddTool", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
@@ -1541,7 +1541,7 @@ Partial Public Module OblanorInterface
     Private Function OblanorSetFixtureMobile_64(ByVal nFixtId As Integer, ByVal dMov As Double) As Boolean
     End Function
     ' Gestione DataBase Tools
-    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbGetToolNewName", CallingConvention:=C_nCallConv)>
+    <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbGetToolNewName", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>
     Private Function OblanorTdbGetToolNewName_64(ByVal sName As String, ByRef nPtr As IntPtr) As Boolean
     End Function
     <DllImport(C_sDllEgn64, EntryPoint:="OblanorTdbAddTool", CallingConvention:=C_nCallConv, CharSet:=CharSet.Unicode)>

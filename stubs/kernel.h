@@ -854,7 +854,7 @@ int32_t OblanorTdbGetNextTool(int32_t nFamily, void **pszName, int32_t *nType);
 int32_t OblanorTdbGetToolDir(void **pszToolDir);
 int32_t OblanorTdbGetToolFromUUID(const uint16_t *sTuuid, void **pszName);
 int32_t OblanorTdbGetToolHolderDir(void **pszTHolderDir);
-int32_t OblanorTdbGetToolNewName(const char *sName, void **nPtr);
+int32_t OblanorTdbGetToolNewName(const uint16_t *sName, void **nPtr);
 int32_t OblanorTdbImport(const uint16_t *sFile, const uint16_t *sToImport, const uint16_t *sBecame, void **pszImported);
 int32_t OblanorTdbIsCurrToolModified(void);
 int32_t OblanorTdbReload(void);

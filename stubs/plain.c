@@ -547,7 +547,7 @@ int32_t OblanorTdbGetNextTool(int32_t nFamily, void **pszName, int32_t *nType) {
 int32_t OblanorTdbGetToolDir(void **pszToolDir) { *pszToolDir = NULL; return FALSE; }
 int32_t OblanorTdbGetToolFromUUID(const uint16_t *sTuuid, void **pszName) { *pszName = NULL; return FALSE; }
 int32_t OblanorTdbGetToolHolderDir(void **pszTHolderDir) { *pszTHolderDir = NULL; return FALSE; }
-int32_t OblanorTdbGetToolNewName(const char *sName, void **nPtr) { *nPtr = NULL; return FALSE; }
+int32_t OblanorTdbGetToolNewName(const uint16_t *sName, void **nPtr) { *nPtr = NULL; return FALSE; }
 int32_t OblanorTdbImport(const uint16_t *sFile, const uint16_t *sToImport, const uint16_t *sBecame, void **pszImported) { *pszImported = NULL; return FALSE; }
 int32_t OblanorTdbIsCurrToolModified(void) { return FALSE; }
 int32_t OblanorTdbReload(void) { return FALSE; }
